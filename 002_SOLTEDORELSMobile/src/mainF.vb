@@ -199,8 +199,8 @@ Partial Public Class mainF
         ELS_MOBILE.LANGUAGE = "SP"
       Case Else
         'Settings in registry
-        If CreateNewUserKey("Software", "NorroRen") AndAlso _
-         CreateNewUserKey("Software\NorroRen", "ELSmobile") Then
+        If CreateNewUserKey("Software", "SOLTEDOR Sicherheitstechnik") AndAlso _
+         CreateNewUserKey("Software\SOLTEDOR Sicherheitstechnik", "ELSmobile") Then
           addReg("PC_COMPORT", "NET (TCP/IP)")          'media interface
           addReg("PC_COMPORTADDR", "localhost")         'additional interface info
           addReg("ACTISYS_COMPORT", "COM1:")
