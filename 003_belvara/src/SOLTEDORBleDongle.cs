@@ -459,7 +459,7 @@ namespace belvara
             BleAdvertisementData blead = BleAdvertisementData.CreateAdvertisementDataFromBytes(arg.data);
 
             BlePacketType packetType = (BlePacketType)arg.packet_type;
-            if (packetType == BlePacketType.ScanableUndirected)
+            if (packetType == BlePacketType.Connectable)
             {
                 // Undirected advertisements count only if the two bytes at offsets 11..12, read
                 // little-endian, equal 1231. The device fields start at offset 13.
