@@ -273,7 +273,7 @@ Friend Class frm_MasterCardManagement
 
     Public IgnoreEnterKey As Boolean = False
 
-    Public SelectedMasterCard As Objects.MasterCard = Nothing
+    Public SelectedMasterCard As MasterCard = Nothing
     Public CanMasterCardSelect As Boolean = False
 
     ''' <summary>

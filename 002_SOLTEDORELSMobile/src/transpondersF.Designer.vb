@@ -25,7 +25,7 @@ Partial Class transpondersF
         Me.picTop = New System.Windows.Forms.PictureBox()
         Me.lblTitle = New System.Windows.Forms.Label()
         Me.txtTrspCnt = New System.Windows.Forms.TextBox()
-        Me.lvTransponders = New ELS.skctrl4.ctrl_lv()
+        Me.lvTransponders = New skctrl4.ctrl_lv()
         Me.cmsTransponder = New System.Windows.Forms.ContextMenuStrip(Me.components)
         Me.imgSmallIcons = New System.Windows.Forms.ImageList(Me.components)
         Me.Panel3 = New System.Windows.Forms.Panel()
@@ -320,7 +320,7 @@ Partial Class transpondersF
     Public WithEvents picTop As System.Windows.Forms.PictureBox
     Public WithEvents lblTitle As System.Windows.Forms.Label
     Public WithEvents txtTrspCnt As System.Windows.Forms.TextBox
-    Friend WithEvents lvTransponders As ELS.skctrl4.ctrl_lv
+    Friend WithEvents lvTransponders As skctrl4.ctrl_lv
     Friend WithEvents imgSmallIcons As System.Windows.Forms.ImageList
     Friend WithEvents cmsTransponder As System.Windows.Forms.ContextMenuStrip
     Friend WithEvents Panel3 As System.Windows.Forms.Panel

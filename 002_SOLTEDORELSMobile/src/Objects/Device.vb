@@ -119,7 +119,7 @@ Namespace Objects
         ''' <returns>Returns the new created device or nothing if an error occurred.</returns>
         Public Shared Function Create(ByVal deviceType As Byte, ByVal serialNumber As Integer, ByVal description As String, ByVal masterCard As MasterCard) As Device
             'insert into database first to get the automatic DB ID
-            Objects.MasterCard.SelectedMasterCard = Nothing
+            Mobile.MasterCard.SelectedMasterCard = Nothing
 
             ' The device row is inserted first so the database assigns the ID. The master card is
             ' then linked through a DeviceExtendedDataExtensions record. SelectedMasterCard is
@@ -166,7 +166,7 @@ Namespace Objects
                             ' scan stops at the first missing row, or at the first row of type
                             ' NONE; the UID check on that row runs first.
                             For index = 0 To 199
-                                Dim tempMasterCard As Objects.MasterCard = MultiMasterCardDBConnector.Load(index)
+                                Dim tempMasterCard As Mobile.MasterCard = MultiMasterCardDBConnector.Load(index)
                                 If tempMasterCard IsNot Nothing Then
                                     If tempMasterCard.TransponderUID = masterCard.TransponderUID Then
                                         masterCard = tempMasterCard 'masterCard variable is no a database masterCard!
@@ -191,7 +191,7 @@ Namespace Objects
                             ' This table has rows 0 to 9. A matching UID reuses that row. The
                             ' first missing row or NONE row gets the card saved into it.
                             For indexNewMasterCard = 0 To 9
-                                Dim tempMasterCard As Objects.MasterCard = NewMultiMasterCardDBConnector.Load(indexNewMasterCard)
+                                Dim tempMasterCard As Mobile.MasterCard = NewMultiMasterCardDBConnector.Load(indexNewMasterCard)
                                 If tempMasterCard IsNot Nothing Then
                                     If tempMasterCard.TransponderUID = masterCard.TransponderUID Then
                                         masterCard = tempMasterCard 'masterCard variable is no a database masterCard!
