@@ -744,7 +744,7 @@ Public Class domcom
         End Get
     End Property
 
-    Public Sub Set_DataAddr(ByVal dLen As Byte, ByVal dAdr As Integer)
+    Public Sub Set_DataAddr(ByVal dLen As Byte, Optional ByVal dAdr As Integer = 0)
         Data_dLen = dLen
         Data_dAdr = dAdr
     End Sub
