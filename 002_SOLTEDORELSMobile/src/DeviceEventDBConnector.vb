@@ -3,8 +3,8 @@
 ''' </summary>
 Public Class DeviceEventDBConnector
 
-    Declare Unicode Sub ELS_DBwriteEvents Lib "soltedorComDll32" (ByVal devType As Byte, ByVal DevNum As Integer, ByVal blockNum As Short, ByVal evtString As String, ByVal strLen As Byte)
-    Declare Unicode Sub ELS_DBwriteProtectorEvents Lib "soltedorComDll32" (ByVal devType As Byte, ByVal DevNum As Integer, ByVal blockNum As Short, ByVal evtString As String, ByVal strLen As Byte)
+    Declare Unicode Sub ELS_DBwriteEvents Lib "soltedorComDll32" (ByVal devType As Byte, ByVal DevNum As Integer, ByVal blockNum As Short, <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.LPWStr)> ByVal evtString As String, ByVal strLen As Byte)
+    Declare Unicode Sub ELS_DBwriteProtectorEvents Lib "soltedorComDll32" (ByVal devType As Byte, ByVal DevNum As Integer, ByVal blockNum As Short, <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.LPWStr)> ByVal evtString As String, ByVal strLen As Byte)
 
 #Region "Save Userdefined Protector Events to DB"
 

@@ -8,7 +8,7 @@ Public Class SerialCardReader
 
     Public Declare Unicode Function AM_PDAgetTransponder Lib "soltedorComDll32" (ByRef trdTyp As Byte, ByRef trdNum As Int32, ByRef auth As Byte) As Byte
     Public Declare Unicode Function AM_PDAreadBlock Lib "soltedorComDll32" (ByVal blockNum As Byte, ByRef page0 As Int32, ByRef page1 As Int32, ByRef page2 As Int32, ByRef page3 As Int32) As Byte
-    Public Declare Unicode Function AM_PDAwriteBlock Lib "soltedorComDll32" (ByVal blockNum As Byte, ByVal blockData As String) As Byte
+    Public Declare Unicode Function AM_PDAwriteBlock Lib "soltedorComDll32" (ByVal blockNum As Byte, <MarshalAs(UnmanagedType.LPWStr)> ByVal blockData As String) As Byte
     Public Declare Unicode Function AM_PDAreadPage Lib "soltedorComDll32" (ByVal pageNum As Byte, ByRef data As Int32) As Byte
     Public Declare Unicode Function AM_PDAwritePage Lib "soltedorComDll32" (ByVal pageNum As Byte, ByVal pageData As String) As Byte
 

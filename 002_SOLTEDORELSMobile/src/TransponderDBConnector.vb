@@ -8,8 +8,8 @@ Public Class TransponderDBConnector
 #Region "guiComLib Declares"
     Declare Unicode Function ELS_DBnewTransponder Lib "soltedorComDll32" (ByVal Ttype As Byte, ByVal devNumI As Integer) As Integer
     Declare Unicode Function ELS_DBfindTransponderID Lib "soltedorComDll32" (ByVal Ttype As Byte, ByVal devNumI As Integer) As Integer
-    Declare Unicode Function ELS_DBgetTransponder Lib "soltedorComDll32" (ByVal ID As Integer, ByRef Ttype As Byte, ByRef Tnum As Integer, ByVal Surname As String, ByVal Firstname As String, ByVal info As String) As Byte
-    Declare Unicode Function ELS_DBsetTransponder Lib "soltedorComDll32" (ByVal ID As Integer, ByVal Ttype As Byte, ByVal Tnum As Integer, ByVal Surname As String, ByVal Firstname As String, ByVal info As String) As Byte
+    Declare Unicode Function ELS_DBgetTransponder Lib "soltedorComDll32" (ByVal ID As Integer, ByRef Ttype As Byte, ByRef Tnum As Integer, <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.LPWStr)> ByVal Surname As String, <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.LPWStr)> ByVal Firstname As String, <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.LPWStr)> ByVal info As String) As Byte
+    Declare Unicode Function ELS_DBsetTransponder Lib "soltedorComDll32" (ByVal ID As Integer, ByVal Ttype As Byte, ByVal Tnum As Integer, <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.LPWStr)> ByVal Surname As String, <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.LPWStr)> ByVal Firstname As String, <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.LPWStr)> ByVal info As String) As Byte
     Declare Unicode Function ELS_DBdeleteTransponderID Lib "soltedorComDll32" (ByVal ID As Integer) As Boolean
 #End Region
 

@@ -32,7 +32,7 @@ Module DLL_DECLARES
     ''' library.
     ''' </summary>
     Public Declare Unicode Function AM3_PDAwriteHolidays Lib "soltedorComDll32" () As Byte
-    Public Declare Unicode Function AM3_PDAwriteTimezone Lib "soltedorComDll32" (ByVal zoneNum As Byte, ByVal zoneCode As String) As Byte
+    Public Declare Unicode Function AM3_PDAwriteTimezone Lib "soltedorComDll32" (ByVal zoneNum As Byte, <MarshalAs(UnmanagedType.LPWStr)> ByVal zoneCode As String) As Byte
     Public Declare Unicode Function AM3_PDAflushBlTransponders Lib "soltedorComDll32" () As Byte
     Public Declare Unicode Function AM3_PDAWriteBlBlock Lib "soltedorComDll32" (ByVal blockNum As Byte) As Byte
     Public Declare Unicode Function AM3_PDAdelAllBl Lib "soltedorComDll32" () As Byte
@@ -108,7 +108,7 @@ Module DLL_DECLARES
     ''' CByte(24) fit.
     ''' </summary>
     Public Declare Unicode Function PROTECTOR_setDateAndTime Lib "soltedorComDll32" (ByVal dayI As Byte, ByVal monthI As Byte, ByVal centuryI As Byte, ByVal yearI As Byte, ByVal weekdayI As Byte, ByVal hourI As Byte, ByVal minuteI As Byte, ByVal secondI As Byte) As Byte
-    Public Declare Unicode Function PROTECTOR_writeTimezone Lib "soltedorComDll32" (ByVal zoneNum As Byte, ByVal zoneCode As String) As Byte
+    Public Declare Unicode Function PROTECTOR_writeTimezone Lib "soltedorComDll32" (ByVal zoneNum As Byte, <MarshalAs(UnmanagedType.LPWStr)> ByVal zoneCode As String) As Byte
     ''' <summary>
     ''' No data is passed, so the holidays written come from state already held in the native
     ''' library.
@@ -154,9 +154,9 @@ Module DLL_DECLARES
     ''' Because of Declare Unicode, the returned Char is marshaled as one 16-bit UTF-16 code unit.
     ''' </summary>
     Public Declare Unicode Function dllChr Lib "soltedorComDll32" (ByVal number As Int32) As Char
-    Public Declare Unicode Function dllMID Lib "soltedorComDll32" (ByVal midString As String, ByVal Position As Int32) As Byte
-    Public Declare Unicode Sub dllSetMID Lib "soltedorComDll32" (ByVal midString As String, ByVal Position As Int32, ByVal value As Byte)
-    Public Declare Unicode Function dllMIDB Lib "soltedorComDll32" (ByVal myStr As String, ByVal pos As Int32) As Byte
+    Public Declare Unicode Function dllMID Lib "soltedorComDll32" (<MarshalAs(UnmanagedType.LPWStr)> ByVal midString As String, ByVal Position As Int32) As Byte
+    Public Declare Unicode Sub dllSetMID Lib "soltedorComDll32" (<MarshalAs(UnmanagedType.LPWStr)> ByVal midString As String, ByVal Position As Int32, ByVal value As Byte)
+    Public Declare Unicode Function dllMIDB Lib "soltedorComDll32" (<MarshalAs(UnmanagedType.LPWStr)> ByVal myStr As String, ByVal pos As Int32) As Byte
     Public Declare Unicode Sub dllSetMIDB Lib "soltedorComDll32" (ByVal midString As String, ByVal Position As Int32, ByVal value As Byte)
 
     Public Declare Unicode Function dllMIDInt Lib "soltedorComDll32" (ByVal myInt As Int32, ByVal pos As Int32) As Byte
@@ -232,7 +232,7 @@ Module DLL_DECLARES
     Public Declare Unicode Function ELS_P_PDAwriteHolidays Lib "soltedorComDll32" () As Byte
     Public Declare Unicode Sub ELS_P_clearHolidays Lib "soltedorComDll32" ()
     Public Declare Unicode Sub ELS_P_setHoliday Lib "soltedorComDll32" (ByVal holidayNumber As Byte, ByVal TDay As Byte, ByVal TMonth As Byte, ByVal TCent As Byte, ByVal TYear As Byte)
-    Public Declare Unicode Function ELS_P_PDAwriteTimezone Lib "soltedorComDll32" (ByVal zoneNum As Byte, ByVal zoneCode As String) As Byte
+    Public Declare Unicode Function ELS_P_PDAwriteTimezone Lib "soltedorComDll32" (ByVal zoneNum As Byte, <MarshalAs(UnmanagedType.LPWStr)> ByVal zoneCode As String) As Byte
     Public Declare Unicode Function PDA_suspendPCclient Lib "soltedorComDll32" () As Int32
     Public Declare Unicode Function PDA_resumePCclient Lib "soltedorComDll32" () As Int32
     Public Declare Unicode Function PDA_PDAAUTHDONE Lib "soltedorComDll32" () As Int32

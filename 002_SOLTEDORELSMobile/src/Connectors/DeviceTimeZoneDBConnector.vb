@@ -10,7 +10,7 @@ Namespace Connectors
                     CharSet:=CharSet.Unicode, _
                     SetLastError:=True)> _
         Public Shared Function ELS_DBwriteTim(ByVal num As Byte, _
-                                              <MarshalAs(UnmanagedType.VBByRefStr)> ByRef timezone As String) As Byte
+                                              <MarshalAs(UnmanagedType.LPWStr)> ByVal timezone As String) As Byte
         End Function
 
         <DllImport("soltedorComDll32", _
@@ -19,7 +19,7 @@ Namespace Connectors
                     CharSet:=CharSet.Unicode, _
                     SetLastError:=True)> _
         Public Shared Function ELS_DBreadTim(ByVal num As Byte, _
-                                             <MarshalAs(UnmanagedType.VBByRefStr)> ByRef timezone As String) As Byte
+                                             <MarshalAs(UnmanagedType.LPWStr)> ByVal timezone As String) As Byte
         End Function
 
         <DllImport("soltedorComDll32", _
@@ -42,7 +42,7 @@ Namespace Connectors
 
         Public Shared Function Load(ByVal timeZoneId As Byte) As Objects.DeviceTimeZone
             Dim tz As New Objects.DeviceTimeZone(timeZoneId)
-            ' VBByRefStr hands the native code a writable string buffer. The 84 spaces set how
+            ' The native code writes into this string in place (LPWStr). The 84 spaces set how
             ' much text it can write back.
             Dim timeString As String = Space(84)
 

@@ -18,13 +18,13 @@ Namespace Connectors
                                                   ByVal spezialTransponderType As Byte, _
                                                   ByVal version As Byte, _
                                                   ByVal valid As Byte, _
-                                                  <MarshalAs(UnmanagedType.VBByRefStr)> ByRef transponderUID As String, _
-                                                  <MarshalAs(UnmanagedType.VBByRefStr)> ByRef objectID As String, _
-                                                  <MarshalAs(UnmanagedType.VBByRefStr)> ByRef objectPWD As String, _
-                                                  <MarshalAs(UnmanagedType.VBByRefStr)> ByRef servicePrivateKey As String, _
-                                                  <MarshalAs(UnmanagedType.VBByRefStr)> ByRef servicePublicKey As String, _
-                                                  <MarshalAs(UnmanagedType.VBByRefStr)> ByRef hrNumber As String, _
-                                                  <MarshalAs(UnmanagedType.VBByRefStr)> ByRef oldServicePrivateKey As String) As Byte
+                                                  <MarshalAs(UnmanagedType.LPWStr)> ByVal transponderUID As String, _
+                                                  <MarshalAs(UnmanagedType.LPWStr)> ByVal objectID As String, _
+                                                  <MarshalAs(UnmanagedType.LPWStr)> ByVal objectPWD As String, _
+                                                  <MarshalAs(UnmanagedType.LPWStr)> ByVal servicePrivateKey As String, _
+                                                  <MarshalAs(UnmanagedType.LPWStr)> ByVal servicePublicKey As String, _
+                                                  <MarshalAs(UnmanagedType.LPWStr)> ByVal hrNumber As String, _
+                                                  <MarshalAs(UnmanagedType.LPWStr)> ByVal oldServicePrivateKey As String) As Byte
         End Function
 
         <DllImport("soltedorComDll32", _
@@ -37,13 +37,13 @@ Namespace Connectors
                                                  ByRef spezialTransponderType As Byte, _
                                                  ByRef version As Byte, _
                                                  ByRef valid As Byte, _
-                                                 <MarshalAs(UnmanagedType.VBByRefStr)> ByRef transponderUID As String, _
-                                                 <MarshalAs(UnmanagedType.VBByRefStr)> ByRef objectID As String, _
-                                                 <MarshalAs(UnmanagedType.VBByRefStr)> ByRef objectPWD As String, _
-                                                 <MarshalAs(UnmanagedType.VBByRefStr)> ByRef servicePrivateKey As String, _
-                                                 <MarshalAs(UnmanagedType.VBByRefStr)> ByRef servicePublicKey As String, _
-                                                 <MarshalAs(UnmanagedType.VBByRefStr)> ByRef hrNumber As String, _
-                                                 <MarshalAs(UnmanagedType.VBByRefStr)> ByRef oldServicePrivateKey As String) As Byte
+                                                 <MarshalAs(UnmanagedType.LPWStr)> ByVal transponderUID As String, _
+                                                 <MarshalAs(UnmanagedType.LPWStr)> ByVal objectID As String, _
+                                                 <MarshalAs(UnmanagedType.LPWStr)> ByVal objectPWD As String, _
+                                                 <MarshalAs(UnmanagedType.LPWStr)> ByVal servicePrivateKey As String, _
+                                                 <MarshalAs(UnmanagedType.LPWStr)> ByVal servicePublicKey As String, _
+                                                 <MarshalAs(UnmanagedType.LPWStr)> ByVal hrNumber As String, _
+                                                 <MarshalAs(UnmanagedType.LPWStr)> ByVal oldServicePrivateKey As String) As Byte
         End Function
 #End Region
 
