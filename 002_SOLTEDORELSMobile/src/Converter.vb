@@ -27,10 +27,10 @@ Public Module Converter
 
         ' Only the lowest ArrayLength * 2 hex digits survive, so higher bytes of value are
         ' dropped. Example: 258 with length 4 gives "00000102".
-        StrTemp = Strings.Right(StrTemp & Conversion.Hex(value), ArrayLength * 2)
+        StrTemp = Microsoft.VisualBasic.Strings.Right(StrTemp & Conversion.Hex(value), ArrayLength * 2)
 
         For I = 0 To ArrayLength - 1
-            Retorno(ArrayLength - 1 - I) = CByte("&H" & Strings.Mid(StrTemp, 1 + (I * 2), 2))
+            Retorno(ArrayLength - 1 - I) = CByte("&H" & Microsoft.VisualBasic.Strings.Mid(StrTemp, 1 + (I * 2), 2))
         Next
 
         Return Retorno
@@ -114,10 +114,10 @@ Public Module Converter
 
         ' Hex of a negative Long yields its two's-complement digits, which are then cut to
         ' ArrayLength bytes like any other value.
-        StrTemp = Strings.Right(StrTemp & Conversion.Hex(value), ArrayLength * 2)
+        StrTemp = Microsoft.VisualBasic.Strings.Right(StrTemp & Conversion.Hex(value), ArrayLength * 2)
 
         For I = 0 To ArrayLength - 1
-            Retorno(ArrayLength - 1 - I) = CByte("&H" & Strings.Mid(StrTemp, 1 + (I * 2), 2))
+            Retorno(ArrayLength - 1 - I) = CByte("&H" & Microsoft.VisualBasic.Strings.Mid(StrTemp, 1 + (I * 2), 2))
         Next
 
         Return Retorno

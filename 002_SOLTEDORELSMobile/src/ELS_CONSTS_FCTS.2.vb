@@ -299,8 +299,8 @@ L1:
         ByteArrayToUnicodeString = s0
     End Function
 
-    Public Function ByteArrayToHexAscii(ByVal bData As Byte(), ByVal InsertDots As Boolean) As String
-        Dim strB As New Text.StringBuilder
+    Public Function ByteArrayToHexAscii(ByVal bData As Byte(), Optional ByVal InsertDots As Boolean = False) As String
+        Dim strB As New System.Text.StringBuilder
         Dim i As Integer
         Dim lg As Integer = bData.Length
         For i = 0 To lg - 1
@@ -330,7 +330,7 @@ L1:
         Dim i As Integer
         Dim c As String
         Dim Lg As Integer
-        Dim Hex2xB As New Text.StringBuilder()
+        Dim Hex2xB As New System.Text.StringBuilder()
         Lg = Len(s)
         For i = 1 To Lg
             c = hex0(Asc(Mid(s, i, 1)), 2)

@@ -240,7 +240,7 @@ expErrExit:
             WorkingDir &= "\"
         End If
 
-        soltedorCOM.DC_Initialize()
+        DC_Initialize()
         Return True
     End Function
 

@@ -635,7 +635,7 @@ Error0:
     ''' Pending events are pumped before and after the modal box so the screen is repainted around
     ''' it.
     ''' </summary>
-    Public Function MsgBox1(ByVal xText As String, ByVal xType As MsgBoxStyle, Optional ByVal xCaption As String = "") As MsgBoxResult
+    Public Function MsgBox1(ByVal xText As String, Optional ByVal xType As MsgBoxStyle = MsgBoxStyle.OkOnly, Optional ByVal xCaption As String = "") As MsgBoxResult
         DoEvents()
         If xCaption = "" Then
             MsgBox1 = MsgBox(xText, xType, ELS_MOBILE.AppTitle)
@@ -643,6 +643,11 @@ Error0:
             MsgBox1 = MsgBox(xText, xType, xCaption)
         End If
         DoEvents()
+    End Function
+
+    ' Styles joined with + are an Integer in the files that set Option Strict On.
+    Public Function MsgBox1(ByVal xText As String, ByVal xType As Integer, Optional ByVal xCaption As String = "") As MsgBoxResult
+        Return MsgBox1(xText, CType(xType, MsgBoxStyle), xCaption)
     End Function
 
     Public Function Format2(ByVal s1 As String, ByVal s2 As String) As String

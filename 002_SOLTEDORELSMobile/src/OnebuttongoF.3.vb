@@ -918,7 +918,7 @@ Partial Public Class OnebuttongoF
 
 																For x = 0 To 129
 
-																	Dim currentBlacklist As Objects.Transponder() = SOLTEDOR.ELS.Mobile.Connectors.BlacklistDBConnector.LoadBlacklistTransponder20(x)
+																	Dim currentBlacklist As Objects.Transponder() = SOLTEDOR.ELS.Mobile.BlacklistDBConnector.LoadBlacklistTransponder20(x)
 
 																	For Each blacklistElement As SOLTEDOR.ELS.Mobile.Objects.Transponder In currentBlacklist
 

@@ -352,7 +352,7 @@ Partial Public Class OnebuttongoF
         If sendinfo <> retinfo Then
             domcom.domcom5e.Set_DataAddr(12, -1)
             domcom.domcom5e.set_DataHexBuf(sendinfo)
-            If send_domcom(deviceTyp, deviceSNr, deviceDesc, "A6", -1, retinfo) = False Then
+            If Send_SoltedorCom(deviceTyp, deviceSNr, deviceDesc, "A6", -1, retinfo) = False Then
                 DisplayDebug("Command: A6 (Write SF_WP) failed.!", True)
                 AppendText(Translation.Translate("txtBadConnection") + vbCrLf)
                 Exit Function
@@ -400,7 +400,7 @@ Partial Public Class OnebuttongoF
             ' when nothing in it changed.
             domcom.domcom5e.Set_DataAddr(12, -1)
             domcom.domcom5e.set_DataHexBuf(retinfo)
-            If (send_domcom(deviceTyp, deviceSNr, deviceDesc, "M6", -1, retinfo) = False) Then
+            If (Send_SoltedorCom(deviceTyp, deviceSNr, deviceDesc, "M6", -1, retinfo) = False) Then
                 DisplayDebug("Command: M6 (SetSpecialTimes) failed.!", True)
                 AppendText(Translation.Translate("txtBadConnection") + vbCrLf)
                 Exit Function

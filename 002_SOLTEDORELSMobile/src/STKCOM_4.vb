@@ -101,7 +101,7 @@ Module STKCOM_4
             If (._00_DEST_TYP_SNR = "01FFFFFFFF") Then
                 ' Der zu meldende Empfänger hat keine Stammbaumzugehörigkeit.
 
-                If (FUNCTIONS1.GetProtocolForDeviceType(myDeviceType) = Enums.CommunicationProtocol.Undefined) Then
+                If (FUNCTIONS1.GetProtocolForDeviceType(myDeviceType) = Enums.CommunicationProtocol.None) Then
                     errortext = using1S(Translation.Translate("Daten von Gerät: # wurde empfangen."), txt_theDevice) & vbNewLine
                     errortext = errortext & using1S(Translation.Translate("Dieser Gerätetyp wird nicht Unterstützt!"), Mid(._00_DEST_TYP_SNR, 3, 8))
                     MsgBox1(errortext, MsgBoxStyle.Exclamation, "")
@@ -146,7 +146,7 @@ Module STKCOM_4
                         Dim dummy As String = ""
                         ' The device is routed to the active master card. It is then given 15
                         ' seconds before its broadcast is awaited again.
-                        ProgrammSetMasterRouting(Mid(._02_DEVICE_TYP_SNR, 1, 2), Mid(._02_DEVICE_TYP_SNR, 3, 8), "", ._04_KEY_DEV_PUB, activeMasterCard.ObjectID, activeMasterCard.ServicePublicKey, dummy)
+                        MifareProtocol.ProgrammSetMasterRouting(Mid(._02_DEVICE_TYP_SNR, 1, 2), Mid(._02_DEVICE_TYP_SNR, 3, 8), "", ._04_KEY_DEV_PUB, activeMasterCard.ObjectID, activeMasterCard.ServicePublicKey, dummy)
                         Pause(15000)
 
                         ' nach autorisation Broadcast wieder holen falls Script mit Nocnce 1 arbeitet 
@@ -450,10 +450,10 @@ continue_with_Waiting_Commands:
         Dim azt As Integer
         Select Case (mode)
             Case 1
-                bc_az = CInt(Timer * 100) : bc_ba = msec \ 10
+                bc_az = CInt(DateAndTime.Timer * 100) : bc_ba = msec \ 10
 
             Case 2
-                azt = Timer * 100
+                azt = DateAndTime.Timer * 100
                 ' A start value larger than the current clock means midnight has passed, and this
                 ' also counts as expired. bc_ba is set to 0 so that every later check returns
                 ' True.
@@ -699,11 +699,11 @@ continue_with_Waiting_Commands:
 
         ' The current source device and protocol flags are saved here and restored after
         ' Unpack_PacketData, whichever branch is taken.
-        Call domcom4e.Get_SourceDevice(myPacketDeviceTyp, myPacketDeviceSNr)
+        Call domcom.domcom5e.Get_SourceDevice(myPacketDeviceTyp, myPacketDeviceSNr)
 
-        savePCrypto = domcom4e.RTI_Crypto
-        savePSignature = domcom4e.RTI_Signature
-        savePNonceEn = domcom4e.RTI_NonceEnabled
+        savePCrypto = domcom.domcom5e.RTI_Crypto
+        savePSignature = domcom.domcom5e.RTI_Signature
+        savePNonceEn = domcom.domcom5e.RTI_NonceEnabled
         '
         ' Warum muß ich hier die Protocol-Flags setzen????????
         '  Die richtigen Variablen werden in "Unpack_PacketData" konsistent gesetzt ???????????
@@ -751,34 +751,34 @@ continue_with_Waiting_Commands:
                 GoTo Data_End
             End If
 
-            domcom4e.RTI_Crypto = &H1
-            domcom4e.RTI_Signature = &H1
-            domcom4e.RTI_NonceEnabled = True
+            domcom.domcom5e.RTI_Crypto = &H1
+            domcom.domcom5e.RTI_Signature = &H1
+            domcom.domcom5e.RTI_NonceEnabled = True
 
         Else
             '------------ das ist nicht von domcom!!!!!
-            Call domcom4e.Set_SourceDevice(PacketDeviceTyp, PacketDeviceSNr)
-            domcom4e.RTI_Crypto = &H0
-            domcom4e.RTI_Signature = &H0
-            domcom4e.RTI_NonceEnabled = False
+            Call domcom.domcom5e.Set_SourceDevice(PacketDeviceTyp, PacketDeviceSNr)
+            domcom.domcom5e.RTI_Crypto = &H0
+            domcom.domcom5e.RTI_Signature = &H0
+            domcom.domcom5e.RTI_NonceEnabled = False
 
         End If
 
         ' Message handler mode stays on only for the decoding call and is switched off again
         ' below.
-        domcom4e.DLL_Mode = 1 'messagehandler mode
+        domcom.domcom5e.DLL_Mode = 1 'messagehandler mode
         MessageBox1n = &H80
-        rc = domcom4e.Unpack_PacketData(PacketCrypto, PacketSignature, sPacketData,
+        rc = domcom.domcom5e.Unpack_PacketData(PacketCrypto, PacketSignature, sPacketData,
                                         Command, MessageBox1n, sPacketBinary)
-        Call domcom4e.Set_SourceDevice(myPacketDeviceTyp, myPacketDeviceSNr)
+        Call domcom.domcom5e.Set_SourceDevice(myPacketDeviceTyp, myPacketDeviceSNr)
         '
         ' Set-back necessary Protocol-Flags
         '  !!!
-        domcom4e.RTI_Crypto = savePCrypto
-        domcom4e.RTI_Signature = savePSignature
-        domcom4e.RTI_NonceEnabled = savePNonceEn
+        domcom.domcom5e.RTI_Crypto = savePCrypto
+        domcom.domcom5e.RTI_Signature = savePSignature
+        domcom.domcom5e.RTI_NonceEnabled = savePNonceEn
 
-        domcom4e.DLL_Mode = 0 'messagehandler mode off
+        domcom.domcom5e.DLL_Mode = 0 'messagehandler mode off
 
         ' A decoding error, or an empty payload, is reported as a data error.
         If (rc <> 0) Then

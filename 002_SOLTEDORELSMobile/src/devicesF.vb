@@ -443,8 +443,8 @@ Partial Friend Class devicesF
                     ' The DLL's source device is realigned to the broadcast destination. The dots
                     ' of Get_SourceDevice are removed before comparing, and only the part after
                     ' the first two characters is passed as the number.
-                    If Not Replace(domcom4e.Get_SourceDevice(), ".", "") = ._00_DEST_TYP_SNR Then
-                        domcom4e.Set_SourceDevice(1, valHexStrI(Mid(._00_DEST_TYP_SNR, 3)))
+                    If Not Replace(domcom.domcom5e.Get_SourceDevice(), ".", "") = ._00_DEST_TYP_SNR Then
+                        domcom.domcom5e.Set_SourceDevice(1, valHexStrI(Mid(._00_DEST_TYP_SNR, 3)))
                     End If
 
                     Select Case GetProtocolForDeviceType(DeviceTyp)

@@ -45,7 +45,7 @@ Partial Friend Class editDevicesF
 
             ' Each byte is padded to two hex digits so the raw value always has six characters.
             ' For example, 5, 171 and 0 show as [05AB00].
-            FUNCTIONS1.MsgBox1(Translate("txtTimezone") & ": " & LP.TimeZone & Chr(13) & Chr(10) & Translate("subSpecialFunction") & ": " & Chr(13) & Chr(10) & SpecialFunctions & " [" & Right("00" & Hex(LP.SPS1), 2) & Right("00" & Hex(LP.SPS2), 2) & Right("00" & Hex(LP.SPS3), 2) & "]" & Chr(13) & Chr(10) & Translate("txtTransponderFunction") & ": " & TransponderFunctions, MsgBoxStyle.Information, "[!]")
+            FUNCTIONS1.MsgBox1(Translate("txtTimezone") & ": " & LP.TimeZone & Chr(13) & Chr(10) & Translate("subSpecialFunction") & ": " & Chr(13) & Chr(10) & SpecialFunctions & " [" & Microsoft.VisualBasic.Right("00" & Hex(LP.SPS1), 2) & Microsoft.VisualBasic.Right("00" & Hex(LP.SPS2), 2) & Microsoft.VisualBasic.Right("00" & Hex(LP.SPS3), 2) & "]" & Chr(13) & Chr(10) & Translate("txtTransponderFunction") & ": " & TransponderFunctions, MsgBoxStyle.Information, "[!]")
         Else
             FUNCTIONS1.MsgBox1(Translate("txtSaveChangesFirst"), MsgBoxStyle.Critical, "[!]")
         End If

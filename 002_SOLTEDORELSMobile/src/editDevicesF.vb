@@ -104,13 +104,13 @@ Partial Friend Class editDevicesF
                         ' Each character code becomes two hex digits, padded on the left. For
                         ' example, codes 0, 10, 171 and 255 give "000AABFF". A code above 255
                         ' would keep only its last two hex digits.
-                        TXT_Rd1.Text = Strings.Right("00" & Hex(AscW(Mid(Dev_one.Info.ToString(), 2, 1))), 2) & Strings.Right("00" & Hex(AscW(Mid(Dev_one.Info.ToString(), 3, 1))), 2) & Strings.Right("00" & Hex(AscW(Mid(Dev_one.Info.ToString(), 4, 1))), 2) & Strings.Right("00" & Hex(AscW(Mid(Dev_one.Info.ToString(), 5, 1))), 2)
+                        TXT_Rd1.Text = Microsoft.VisualBasic.Strings.Right("00" & Hex(AscW(Mid(Dev_one.Info.ToString(), 2, 1))), 2) & Microsoft.VisualBasic.Strings.Right("00" & Hex(AscW(Mid(Dev_one.Info.ToString(), 3, 1))), 2) & Microsoft.VisualBasic.Strings.Right("00" & Hex(AscW(Mid(Dev_one.Info.ToString(), 4, 1))), 2) & Microsoft.VisualBasic.Strings.Right("00" & Hex(AscW(Mid(Dev_one.Info.ToString(), 5, 1))), 2)
                         ' The slots are chained. When a slot is empty, the later slots are
                         ' blanked without being read.
                         If AscW(Mid(Dev_one.Info.ToString(), 6, 1)) <> 255 Then
-                            TXT_Rd2.Text = Strings.Right("00" & Hex(AscW(Mid(Dev_one.Info.ToString(), 7, 1))), 2) & Strings.Right("00" & Hex(AscW(Mid(Dev_one.Info.ToString(), 8, 1))), 2) & Strings.Right("00" & Hex(AscW(Mid(Dev_one.Info.ToString(), 9, 1))), 2) & Strings.Right("00" & Hex(AscW(Mid(Dev_one.Info.ToString(), 10, 1))), 2)
+                            TXT_Rd2.Text = Microsoft.VisualBasic.Strings.Right("00" & Hex(AscW(Mid(Dev_one.Info.ToString(), 7, 1))), 2) & Microsoft.VisualBasic.Strings.Right("00" & Hex(AscW(Mid(Dev_one.Info.ToString(), 8, 1))), 2) & Microsoft.VisualBasic.Strings.Right("00" & Hex(AscW(Mid(Dev_one.Info.ToString(), 9, 1))), 2) & Microsoft.VisualBasic.Strings.Right("00" & Hex(AscW(Mid(Dev_one.Info.ToString(), 10, 1))), 2)
                             If AscW(Mid(Dev_one.Info.ToString(), 11, 1)) <> 255 Then
-                                TXT_Rd3.Text = Strings.Right("00" & Hex(AscW(Mid(Dev_one.Info.ToString(), 12, 1))), 2) & Strings.Right("00" & Hex(AscW(Mid(Dev_one.Info.ToString(), 13, 1))), 2) & Strings.Right("00" & Hex(AscW(Mid(Dev_one.Info.ToString(), 14, 1))), 2) & Strings.Right("00" & Hex(AscW(Mid(Dev_one.Info.ToString(), 15, 1))), 2)
+                                TXT_Rd3.Text = Microsoft.VisualBasic.Strings.Right("00" & Hex(AscW(Mid(Dev_one.Info.ToString(), 12, 1))), 2) & Microsoft.VisualBasic.Strings.Right("00" & Hex(AscW(Mid(Dev_one.Info.ToString(), 13, 1))), 2) & Microsoft.VisualBasic.Strings.Right("00" & Hex(AscW(Mid(Dev_one.Info.ToString(), 14, 1))), 2) & Microsoft.VisualBasic.Strings.Right("00" & Hex(AscW(Mid(Dev_one.Info.ToString(), 15, 1))), 2)
                             Else
                                 TXT_Rd3.Text = ""
                             End If
@@ -130,13 +130,13 @@ Partial Friend Class editDevicesF
                     ' least 3 characters long here. The markers sit at 3, 8 and 13, and each
                     ' serial is in the next four characters.
                     If altre_porte > 0 And AscW(Mid(Dev_one.Info.ToString(), 3, 1)) = reader_key Then
-                        TXT_Rd1.Text = Strings.Right("00" & Hex(AscW(Mid(Dev_one.Info.ToString(), 4, 1))), 2) & Strings.Right("00" & Hex(AscW(Mid(Dev_one.Info.ToString(), 5, 1))), 2) & Strings.Right("00" & Hex(AscW(Mid(Dev_one.Info.ToString(), 6, 1))), 2) & Strings.Right("00" & Hex(AscW(Mid(Dev_one.Info.ToString(), 7, 1))), 2)
+                        TXT_Rd1.Text = Microsoft.VisualBasic.Strings.Right("00" & Hex(AscW(Mid(Dev_one.Info.ToString(), 4, 1))), 2) & Microsoft.VisualBasic.Strings.Right("00" & Hex(AscW(Mid(Dev_one.Info.ToString(), 5, 1))), 2) & Microsoft.VisualBasic.Strings.Right("00" & Hex(AscW(Mid(Dev_one.Info.ToString(), 6, 1))), 2) & Microsoft.VisualBasic.Strings.Right("00" & Hex(AscW(Mid(Dev_one.Info.ToString(), 7, 1))), 2)
                         ' A slot is shown only when every earlier slot matched. For example, a
                         ' count of 3 with a wrong marker at 8 shows only reader 1.
                         If altre_porte > 1 And AscW(Mid(Dev_one.Info.ToString(), 8, 1)) = reader_key Then
-                            TXT_Rd2.Text = Strings.Right("00" & Hex(AscW(Mid(Dev_one.Info.ToString(), 9, 1))), 2) & Strings.Right("00" & Hex(AscW(Mid(Dev_one.Info.ToString(), 10, 1))), 2) & Strings.Right("00" & Hex(AscW(Mid(Dev_one.Info.ToString(), 11, 1))), 2) & Strings.Right("00" & Hex(AscW(Mid(Dev_one.Info.ToString(), 12, 1))), 2)
+                            TXT_Rd2.Text = Microsoft.VisualBasic.Strings.Right("00" & Hex(AscW(Mid(Dev_one.Info.ToString(), 9, 1))), 2) & Microsoft.VisualBasic.Strings.Right("00" & Hex(AscW(Mid(Dev_one.Info.ToString(), 10, 1))), 2) & Microsoft.VisualBasic.Strings.Right("00" & Hex(AscW(Mid(Dev_one.Info.ToString(), 11, 1))), 2) & Microsoft.VisualBasic.Strings.Right("00" & Hex(AscW(Mid(Dev_one.Info.ToString(), 12, 1))), 2)
                             If altre_porte > 2 And AscW(Mid(Dev_one.Info.ToString(), 13, 1)) = reader_key Then
-                                TXT_Rd3.Text = Strings.Right("00" & Hex(AscW(Mid(Dev_one.Info.ToString(), 14, 1))), 2) & Strings.Right("00" & Hex(AscW(Mid(Dev_one.Info.ToString(), 15, 1))), 2) & Strings.Right("00" & Hex(AscW(Mid(Dev_one.Info.ToString(), 16, 1))), 2) & Strings.Right("00" & Hex(AscW(Mid(Dev_one.Info.ToString(), 17, 1))), 2)
+                                TXT_Rd3.Text = Microsoft.VisualBasic.Strings.Right("00" & Hex(AscW(Mid(Dev_one.Info.ToString(), 14, 1))), 2) & Microsoft.VisualBasic.Strings.Right("00" & Hex(AscW(Mid(Dev_one.Info.ToString(), 15, 1))), 2) & Microsoft.VisualBasic.Strings.Right("00" & Hex(AscW(Mid(Dev_one.Info.ToString(), 16, 1))), 2) & Microsoft.VisualBasic.Strings.Right("00" & Hex(AscW(Mid(Dev_one.Info.ToString(), 17, 1))), 2)
                             Else
                                 TXT_Rd3.Text = ""
                             End If
@@ -239,11 +239,11 @@ Partial Friend Class editDevicesF
                 ' This branch fills the reader rows with the same character-position layout as
                 ' AccessManager.
                 If altre_porte > 0 And AscW(Mid(Dev_one.Info.ToString(), 3, 1)) = reader_key Then
-                    TXT_Rd1.Text = Strings.Right("00" & Hex(AscW(Mid(Dev_one.Info.ToString(), 4, 1))), 2) & Strings.Right("00" & Hex(AscW(Mid(Dev_one.Info.ToString(), 5, 1))), 2) & Strings.Right("00" & Hex(AscW(Mid(Dev_one.Info.ToString(), 6, 1))), 2) & Strings.Right("00" & Hex(AscW(Mid(Dev_one.Info.ToString(), 7, 1))), 2)
+                    TXT_Rd1.Text = Microsoft.VisualBasic.Strings.Right("00" & Hex(AscW(Mid(Dev_one.Info.ToString(), 4, 1))), 2) & Microsoft.VisualBasic.Strings.Right("00" & Hex(AscW(Mid(Dev_one.Info.ToString(), 5, 1))), 2) & Microsoft.VisualBasic.Strings.Right("00" & Hex(AscW(Mid(Dev_one.Info.ToString(), 6, 1))), 2) & Microsoft.VisualBasic.Strings.Right("00" & Hex(AscW(Mid(Dev_one.Info.ToString(), 7, 1))), 2)
                     If altre_porte > 1 And AscW(Mid(Dev_one.Info.ToString(), 8, 1)) = reader_key Then
-                        TXT_Rd2.Text = Strings.Right("00" & Hex(AscW(Mid(Dev_one.Info.ToString(), 9, 1))), 2) & Strings.Right("00" & Hex(AscW(Mid(Dev_one.Info.ToString(), 10, 1))), 2) & Strings.Right("00" & Hex(AscW(Mid(Dev_one.Info.ToString(), 11, 1))), 2) & Strings.Right("00" & Hex(AscW(Mid(Dev_one.Info.ToString(), 12, 1))), 2)
+                        TXT_Rd2.Text = Microsoft.VisualBasic.Strings.Right("00" & Hex(AscW(Mid(Dev_one.Info.ToString(), 9, 1))), 2) & Microsoft.VisualBasic.Strings.Right("00" & Hex(AscW(Mid(Dev_one.Info.ToString(), 10, 1))), 2) & Microsoft.VisualBasic.Strings.Right("00" & Hex(AscW(Mid(Dev_one.Info.ToString(), 11, 1))), 2) & Microsoft.VisualBasic.Strings.Right("00" & Hex(AscW(Mid(Dev_one.Info.ToString(), 12, 1))), 2)
                         If altre_porte > 2 And AscW(Mid(Dev_one.Info.ToString(), 13, 1)) = reader_key Then
-                            TXT_Rd3.Text = Strings.Right("00" & Hex(AscW(Mid(Dev_one.Info.ToString(), 14, 1))), 2) & Strings.Right("00" & Hex(AscW(Mid(Dev_one.Info.ToString(), 15, 1))), 2) & Strings.Right("00" & Hex(AscW(Mid(Dev_one.Info.ToString(), 16, 1))), 2) & Strings.Right("00" & Hex(AscW(Mid(Dev_one.Info.ToString(), 17, 1))), 2)
+                            TXT_Rd3.Text = Microsoft.VisualBasic.Strings.Right("00" & Hex(AscW(Mid(Dev_one.Info.ToString(), 14, 1))), 2) & Microsoft.VisualBasic.Strings.Right("00" & Hex(AscW(Mid(Dev_one.Info.ToString(), 15, 1))), 2) & Microsoft.VisualBasic.Strings.Right("00" & Hex(AscW(Mid(Dev_one.Info.ToString(), 16, 1))), 2) & Microsoft.VisualBasic.Strings.Right("00" & Hex(AscW(Mid(Dev_one.Info.ToString(), 17, 1))), 2)
                         Else
                             TXT_Rd3.Text = ""
                         End If

@@ -35,7 +35,7 @@ Public Class events2F
         Dim ed As DatasetEvent
         ' Tag must be set before Load; CStr turns Nothing into "", which counts as not pro.
         Dim deviceTypeString As String = CStr(Me.lv1.Tag)
-        IsProDevice = Strings.Left(deviceTypeString, 1) = "4"
+        IsProDevice = Microsoft.VisualBasic.Strings.Left(deviceTypeString, 1) = "4"
 
         ' Restores the size and position saved on FormClosing.
         LoadFormSettings(Me)

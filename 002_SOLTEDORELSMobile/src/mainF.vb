@@ -485,7 +485,7 @@ Partial Public Class mainF
       domcom.ANLAGEN_NR = valI(tmpStr1)
       tmpStr2 = str0(domcom.ANLAGEN_NR, 8, False)
     End If
-    domcom4e.Set_SourceDevice(1, valHexStrI(tmpStr2))
+    domcom.domcom5e.Set_SourceDevice(1, valHexStrI(tmpStr2))
 
     isToDoListMaximized = False
     regenerateComPortsINVISIBLE()
@@ -744,7 +744,7 @@ unloadProg:
         domcom.ANLAGEN_NR = valI(tmpStr1)
         tmpStr2 = str0(domcom.ANLAGEN_NR, 8, False)
       End If
-      domcom4e.Set_SourceDevice(1, valHexStrI(tmpStr2))
+      domcom.domcom5e.Set_SourceDevice(1, valHexStrI(tmpStr2))
       show_ToDo()
     End If
     PIC_PcConnection.Image = PIC_PcConnection2.InitialImage

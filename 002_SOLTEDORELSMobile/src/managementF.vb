@@ -48,7 +48,7 @@ Friend Class managementF
             If DeviceShowCounter > 8 Then DeviceShowCounter = 1
             ' Item 3 is the devices entry, and the count check keeps that index in range. Without
             ' a master card the whole list is rebuilt instead.
-            If IsMasterCardExistAtDB() And LVI_Menu.Items.Count > 4 Then
+            If MasterCard.IsMasterCardExistAtDB() And LVI_Menu.Items.Count > 4 Then
                 Select Case DeviceShowCounter
                     Case Is = 3, 4
                         LVI_Menu.Items.Item(3).ImageKey = "GUARD"

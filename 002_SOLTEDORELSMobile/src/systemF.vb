@@ -1243,7 +1243,7 @@ WAIT_LOOP:
         If CardReader.GetTransponder(TRD, UID, MID_Version) = 1 AndAlso UID <> 0 AndAlso TRD = 1 Then
             ' Hex gives no leading zeros, so the UID is left-padded to 8 digits. For example, UID
             ' &H1A2B becomes "00001A2B". This must match how ReadMasterCard builds TransponderUID.
-            If mid.TransponderUID <> Strings.Right("00000000" & Hex(UID), 8) Then
+            If mid.TransponderUID <> Microsoft.VisualBasic.Strings.Right("00000000" & Hex(UID), 8) Then
                 MousePointer = 0
                 MsgBox1(String.Format(Translation.Translate("txtMIDifUIDERROR"), mid.HRNumber), MsgBoxStyle.Critical, "")
                 Return False
@@ -1352,7 +1352,7 @@ WAIT_LOOP:
                 Dim ReadMID As New MasterCard
                 'MId Tansktionen
                 ReadMID.TransponderType = TransponderType.HITAG1
-                ReadMID.TransponderUID = Strings.Right("00000000" & Hex(UID), 8)
+                ReadMID.TransponderUID = Microsoft.VisualBasic.Strings.Right("00000000" & Hex(UID), 8)
 
                 'BLOCK_00_To_08
                 If CardReader.GetBlockFromTransponder(TRD, UID, 8, BLOCK_00_To_08) <> 1 Then

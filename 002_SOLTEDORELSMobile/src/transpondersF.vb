@@ -87,9 +87,9 @@ Friend Class transpondersF
 
         End If
 
-        With CardReader
+        With New CardReader
 
-            If .GetTransponderReaderType() = CAReaderTypes.NoReader Then
+            If .GetTransponderReaderType() = Enums.TransponderReaderType.NONE Then
                 MsgBox1(Translation.Translate("txtNoTLFound"), MsgBoxStyle.Exclamation, "")
                 'Next retry...
 
@@ -697,7 +697,7 @@ Friend Class transpondersF
 
             If MsgBox1(Translation.Translate("txtShallNewTransponderBeEdited"), MsgBoxStyle.YesNo, "[?]") = MsgBoxResult.Yes Then
                 edittranspondersF.LoadForm()
-                edittranspondersF.trdID2edit(trdType) = trdNum
+                edittranspondersF.set_trdID2edit(trdType, trdNum)
                 edittranspondersF.ShowDialog()
                 Pause(50)
                 ' After a new entry the list is reloaded whatever the edit dialog returns, because
@@ -711,7 +711,7 @@ Friend Class transpondersF
 
             If MsgBox1(Translation.Translate("txtShallOldTransponderBeEdited"), MsgBoxStyle.YesNo, "[?]") = MsgBoxResult.Yes Then
                 edittranspondersF.LoadForm()
-                edittranspondersF.trdID2edit(trdType) = trdNum
+                edittranspondersF.set_trdID2edit(trdType, trdNum)
                 Dim result As DialogResult = edittranspondersF.ShowDialog()
                 Pause(50)
                 If result = DialogResult.OK Then
@@ -834,7 +834,7 @@ Friend Class transpondersF
                 If Not myUnit Is Nothing Then
 
                     edittranspondersF.LoadForm()
-                    edittranspondersF.trdID2edit(CType(myUnit.TransponderType, Byte)) = myUnit.TransponderUID
+                    edittranspondersF.set_trdID2edit(CType(myUnit.TransponderType, Byte), myUnit.TransponderUID)
                     Dim result As DialogResult = edittranspondersF.ShowDialog()
                     Pause(50)
                     If result = DialogResult.OK Then

@@ -70,22 +70,22 @@ Friend Class vacationsF
         ' ascending sort set on the list in slot order, so a selected index is also the slot
         ' number.
         For i As Byte = 0 To 14
-            LST_Vacations.Items.Insert(i, "[" & Strings.Right("00" & CStr(i + 1), 2) & "]", 0)
+            LST_Vacations.Items.Insert(i, "[" & Microsoft.VisualBasic.Strings.Right("00" & CStr(i + 1), 2) & "]", 0)
             Dim b As Vacation = VacationDBConnector.Load(i)
             ' An empty slot keeps its number and shows no dates.
             If b Is Nothing = False Then
                 If LST_Vacations.Items(i).SubItems.Count > 1 Then
                     ' Each date part is padded to two digits and a four-digit year keeps only its
                     ' last two, e.g. day 7 gives "07".
-                    LST_Vacations.Items(i).SubItems(1).Text = Strings.Right("00" & b.StartDay.Day, 2) & "." & Strings.Right("00" & b.StartDay.Month, 2) & "." & Strings.Right("00" & b.StartDay.Year, 2)
+                    LST_Vacations.Items(i).SubItems(1).Text = Microsoft.VisualBasic.Strings.Right("00" & b.StartDay.Day, 2) & "." & Microsoft.VisualBasic.Strings.Right("00" & b.StartDay.Month, 2) & "." & Microsoft.VisualBasic.Strings.Right("00" & b.StartDay.Year, 2)
                 Else
-                    LST_Vacations.Items(i).SubItems.Insert(1, New System.Windows.Forms.ListViewItem.ListViewSubItem(Nothing, Strings.Right("00" & b.StartDay.Day, 2) & "." & Strings.Right("00" & b.StartDay.Month, 2) & "." & Strings.Right("00" & b.StartDay.Year, 2)))
+                    LST_Vacations.Items(i).SubItems.Insert(1, New System.Windows.Forms.ListViewItem.ListViewSubItem(Nothing, Microsoft.VisualBasic.Strings.Right("00" & b.StartDay.Day, 2) & "." & Microsoft.VisualBasic.Strings.Right("00" & b.StartDay.Month, 2) & "." & Microsoft.VisualBasic.Strings.Right("00" & b.StartDay.Year, 2)))
                 End If
 
                 If LST_Vacations.Items(i).SubItems.Count > 2 Then
-                    LST_Vacations.Items(i).SubItems(2).Text = Strings.Right("00" & b.EndDay.Day, 2) & "." & Strings.Right("00" & b.EndDay.Month, 2) & "." & Strings.Right("00" & b.EndDay.Year, 2)
+                    LST_Vacations.Items(i).SubItems(2).Text = Microsoft.VisualBasic.Strings.Right("00" & b.EndDay.Day, 2) & "." & Microsoft.VisualBasic.Strings.Right("00" & b.EndDay.Month, 2) & "." & Microsoft.VisualBasic.Strings.Right("00" & b.EndDay.Year, 2)
                 Else
-                    LST_Vacations.Items(i).SubItems.Insert(2, New System.Windows.Forms.ListViewItem.ListViewSubItem(Nothing, Strings.Right("00" & b.EndDay.Day, 2) & "." & Strings.Right("00" & b.EndDay.Month, 2) & "." & Strings.Right("00" & b.EndDay.Year, 2)))
+                    LST_Vacations.Items(i).SubItems.Insert(2, New System.Windows.Forms.ListViewItem.ListViewSubItem(Nothing, Microsoft.VisualBasic.Strings.Right("00" & b.EndDay.Day, 2) & "." & Microsoft.VisualBasic.Strings.Right("00" & b.EndDay.Month, 2) & "." & Microsoft.VisualBasic.Strings.Right("00" & b.EndDay.Year, 2)))
                 End If
 
             End If
