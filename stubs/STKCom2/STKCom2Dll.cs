@@ -122,6 +122,7 @@ namespace STKCom2
             uint id = 0;
             CancelReceive(ref id);
             receiveCancelled = false;
+            stick.Reset();
             transactionId = ++transaction;
             StickStandIn s = stick;
             receiveThread = new Thread(() => Receive(s, milliSeconds, autoSetNextReceive, handleReceivedPackets || ELSCommunication));
