@@ -1,5 +1,8 @@
 Partial Module ELS_CONSTS_FCTS
 
+    ' Stand-in value: the maker's feature code key (enableFeature) is not in the repository.
+    Public Const FEATURECODEENCRYPTION1 As Integer = &H0
+
     Public Const REGSET_CHANNEL_0 As String = "06.2E.00.01.D3.91.FF.A4.45.00.00.0A.00.21.65.6A.3C.C6.16.32.F8.56.07.00.18.1D.1C.07.05.B3.87.6B.F8.B6.17.EA.2A.00.1F.41.00.59.7F.3F.88.31.09"
 
     Public Const REGSET_CHANNEL_1 As String = "06.2E.00.01.D3.91.FF.A4.45.00.00.0A.00.21.74.AD.3C.C6.16.32.F8.56.07.00.18.1D.1C.07.05.B3.87.6B.F8.B6.17.EA.2A.00.1F.41.00.59.7F.3F.88.31.09"
