@@ -485,7 +485,8 @@ Partial Public Class mainF
       domcom.ANLAGEN_NR = valI(tmpStr1)
       tmpStr2 = str0(domcom.ANLAGEN_NR, 8, False)
     End If
-    domcom.domcom5e.Set_SourceDevice(1, valHexStrI(tmpStr2))
+    ' The comm objects are created in mainF_Shown, which sets the source device again.
+    If domcom.domcom5e IsNot Nothing Then domcom.domcom5e.Set_SourceDevice(1, valHexStrI(tmpStr2))
 
     isToDoListMaximized = False
     regenerateComPortsINVISIBLE()
