@@ -8,8 +8,10 @@ Public Class frm_DeviceDeauthentisate
     ''' </summary>
     Public Sub SetDevice(ByVal dv As Objects.Device)
         If dv Is Nothing Then Exit Sub
+        ' The stored description is padded with NULs.
+        Dim desc As String = Trim(Split(dv.Description & ChrW(0), ChrW(0))(0))
         DeviceString = hex0(dv.DeviceType, 2) & "." & hex0(dv.SerialNumber, 8)
-        If Trim(dv.Description) <> "" Then DeviceString = DeviceString & " (" & Trim(dv.Description) & ")"
+        If desc <> "" Then DeviceString = DeviceString & " (" & desc & ")"
     End Sub
 
     Public Sub SetDeviceString(ByVal devString As String)
