@@ -31,12 +31,6 @@ Public Class serviceF
         Dim tmp As String
 
         txtService.Text = ""
-        If DEMO_MODE Then
-            If LG_GR Then tmp = "ELSmobile im DEMO-Modus ohne gültige Lizenznummer.!" Else tmp = "ELSmobile in DEMO-Mode without valid license number.!"
-            Call MsgBox1(tmp, MsgBoxStyle.Exclamation Or MsgBoxStyle.OkOnly, "")
-            Exit Sub
-        End If
-
         If Not Handle_DeviceBroadcast4("", "FFFFFFFF", StringS("0", 24), True) Then Exit Sub
         dpt = Mid(domcom.xBroadcastData._02_DEVICE_TYP_SNR, 1, 2)
         dpn = Mid(domcom.xBroadcastData._02_DEVICE_TYP_SNR, 3)
