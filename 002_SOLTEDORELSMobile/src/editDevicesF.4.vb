@@ -93,14 +93,17 @@ Partial Friend Class editDevicesF
     End Sub
 
     ''' <summary>
-    ''' Asks to save unsaved changes. OK tells devicesF to refresh its list when anything was saved
-    ''' since the form was shown.
+    ''' Asks to save unsaved changes; any other answer than Yes discards them, so a second call
+    ''' (Mono raises FormClosing before Click) does not ask again. OK tells devicesF to refresh its
+    ''' list when anything was saved since the form was shown.
     ''' </summary>
     Private Sub btnBack_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnBack.Click
         If Not dataSaved Then
             Dim dialog As New frm_SaveChanges
             If dialog.ShowDialog = System.Windows.Forms.DialogResult.Yes Then
                 BUT_Save_Click(BUT_Save, New System.EventArgs)
+            Else
+                dataSaved = True
             End If
         End If
         SaveFormSettings(Me)
