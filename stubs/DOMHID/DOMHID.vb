@@ -1,7 +1,7 @@
 ' Replacement for the maker's USB-HID wrapper DOMHID (not to be had): the members 001 (domcom5e) and 002
 ' (HIDCardReader) call, handed on to HidSharp (hidraw on Linux). Finds no device when none is attached.
 ' Reports: report ID 0, then the number of data bytes in this report, then the data (this replacement's framing).
-' A device stand-in can slot in as a DeviceComm subclass that overrides the Overridable members.
+' A device stand-in can slot in as a DeviceComm subclass that overrides the Overridable members: DeskReaderStandIn.vb.
 Imports HidSharp
 
 ''' <summary>The HID devices of one vendor and product ID.</summary>
@@ -12,6 +12,7 @@ Public Class FindDevices
         For Each d As HidDevice In DeviceList.Local.GetHidDevices(vid, pid)
             Found.Add(New DeviceComm(d))
         Next
+        DeskReaderStandIn.Attach(Found, vid, pid)
     End Sub
 
     Public Function GetFoundCount() As Integer
