@@ -223,6 +223,8 @@ NOANSWER(U8, PROTECTOR_writeVacation, void)
 NOANSWER(U8, PROTECTOR_delAllAuthorisations, void)
 NOANSWER(U8, PROTECTOR_delBlackList, void)
 NOANSWER(U8, PROTECTOR_flushAuthorisations, void)
+NOANSWER(U8, PROTECTOR_ReadRFNMConfig, wch **d)
+NOANSWER(U8, PROTECTOR_WriteRFNMConfig, wch **d)
 NOANSWER(U8, PROTECTOR_addAuthorisation, U8 t, I32 n, U8 a, U8 sd, U8 sm, U8 sy, U8 sh, U8 smi, U8 ed, U8 em,
          U8 ey, U8 eh, U8 emi, U8 tz, U8 sp, U8 c)
 NOANSWER(U8, PROTECTOR_getBattery, U8 *w, U8 *c, U8 *v, U8 *m1, U8 *m2)
