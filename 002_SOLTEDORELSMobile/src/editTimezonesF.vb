@@ -222,6 +222,7 @@ Friend Class editTimezonesF
             Dim style As New DataGridViewCellStyle
             style.BackColor = Color.FromArgb(255, 235, 235, 235)
             style.Font = New Font("Verdana", 8, FontStyle.Regular)
+            style.ForeColor = SystemColors.ControlText
             .DefaultCellStyle = style
 
 
