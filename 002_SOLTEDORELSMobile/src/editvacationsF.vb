@@ -41,7 +41,7 @@ Friend Class editvacationsF
             ElseIf DateTimePicker1.Value > DateTimePicker2.Value Then
                 MsgBox1(Translation.Translate("txtWrongHolInterval"), MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, "[!]")
 
-            ElseIf Connectors.VacationDBConnector.Save(tmpVacation) Then
+            ElseIf Not Connectors.VacationDBConnector.Save(tmpVacation) Then
                 DLL_DECLARES.PDA_log("VAC: Could not write vacations due to errors [138]")
             End If
         End If
