@@ -675,12 +675,12 @@ PROCE1:
                 ' When no device is requested, the previously selected slot is found again by its
                 ' row name.
                 If currentDevID = -1 AndAlso Not FoundIt AndAlso item.Name = cSel Then
-                    accID = idx
+                    accID = item.Index
                     FoundIt = True
                 End If
                 ' An explicit currentDevID selects that slot instead.
                 If Not FoundIt AndAlso idx = currentDevID Then
-                    accID = idx
+                    accID = item.Index
                     FoundIt = True
                 End If
 
