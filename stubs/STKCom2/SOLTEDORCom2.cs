@@ -158,6 +158,8 @@ namespace STKCom2
         /// <summary>Takes apart a frame the device sent by itself: proCmd = its command without the status bit 7.</summary>
         public bool Check_PRO_RFData(ushort sync, byte[] recvData, ref byte proCmd, ref byte[] sendData, ref uint dwRes)
         {
+            if (!IsFrame(sync, recvData))
+                return false; // not a PRO frame (e.g. a lock's broadcast): not for this handler, dwRes as it was
             byte[] payload = FramePayload(sync, recvData, ref dwRes);
             if (payload == null)
                 return false;

@@ -123,6 +123,7 @@ namespace STKCom2
             CancelReceive(ref id);
             receiveCancelled = false;
             stick.Reset();
+            stick.Listen();
             transactionId = ++transaction;
             StickStandIn s = stick;
             receiveThread = new Thread(() => Receive(s, milliSeconds, autoSetNextReceive, handleReceivedPackets || ELSCommunication));

@@ -1,11 +1,21 @@
 // Device stand-in (not the real hardware): the CC1101 radio stick with one radio lock in reach, chosen by the
 // port name "STANDIN" (STKCom2Dll.FindPortNameAndOpen; environment variable STKCOM2_PORT=STANDIN). The stick
-// keeps the registers and PA table written to it; the lock hears frames sent on its sync word (0xD391) or on
+// keeps the registers and PA table written to it; the lock hears frames sent on its sync word (below) or on
 // 0xFFFF, acknowledges them (PHY ack) and answers whole commands. The lock keeps what is written to it (the
 // payload of a command, under its block number) and hands it back to a command without payload; command
 // CMD_AESChallengeParams sets its AES key, CMD_CGetChallenge gives and checks a challenge.
+// Wake-up: the lock broadcasts once, 300 ms after a receive is started while the stick listens on the broadcast sync
+// word 0xFFFF (002's Wait_BroadcastPacket4; the user waking the lock). Nothing the program sends before names a
+// device, so the lock always answers as itself: the setting STKCOM2_LOCK = "TT.SSSSSSSS,IIIIIIII" (type, serial and
+// the installation, i.e. the ObjectID of the master card it is coupled to; FFFFFFFF: a new lock), by default
+// "47.0000D391,00000000" (an ELS Pro coupled to installation 00000000). Its sync word follows from the serial's last
+// 4 hex digits (0000, 5555, AAAA: 7FFF, D554, 2AA9), 0xD391 by default. The broadcast: [0] 0x58, [1] 0x80, [2..4] 0,
+// [5..6] its sync word (LE), [7] 0, then a plain packet of the vbntsvc5 replacement (libvbntsvc5.so) from the lock to
+// 01.IIIIIIII holding command 0x61 with 61 bytes: type, serial, CPU id (12 zero bytes), its X25519 public key (32),
+// routing number 1, downlink and uplink counters (0), crypto, signature and nonce (1 when coupled, else 0).
 using System;
 using System.Collections.Generic;
+using System.Runtime.InteropServices;
 using System.Security.Cryptography;
 using System.Threading;
 
@@ -22,6 +32,7 @@ namespace STKCom2
         internal readonly byte[] Registers = new byte[47];
         internal readonly byte[] PATable = new byte[8];
         private readonly Queue<byte[]> received = new Queue<byte[]>();
+        private DateTime? wakeUp; // when the lock sends its broadcast
 
         internal StickStandIn()
         {
@@ -40,11 +51,24 @@ namespace STKCom2
                 received.Clear();
         }
 
+        /// <summary>A receive starts: on the broadcast sync word the lock is woken and broadcasts.</summary>
+        internal void Listen()
+        {
+            wakeUp = SyncWord == 0xFFFF ? DateTime.Now.AddMilliseconds(300) : (DateTime?)null;
+        }
+
         /// <summary>A frame received and not yet read, or null.</summary>
         internal byte[] Take()
         {
             lock (received)
+            {
+                if (wakeUp != null && DateTime.Now >= wakeUp)
+                {
+                    wakeUp = null;
+                    received.Enqueue(Lock.Broadcast());
+                }
                 return received.Count > 0 ? received.Dequeue() : null;
+            }
         }
 
         /// <summary>
@@ -89,6 +113,58 @@ namespace STKCom2
         private readonly Dictionary<int, byte[]> memory = new Dictionary<int, byte[]>();
         private List<byte> command; // header (12 bytes) and data of a command coming in fragments
         private readonly Queue<byte[]> parts = new Queue<byte[]>(); // answer parts not yet asked for
+        private readonly byte[] privateKey = new byte[32];
+
+        [DllImport("vbntsvc5")]
+        private static extern int DIALOGS_packPacket3([Out] byte[] resp, int respSize, byte[] routing, long utc, int cnt,
+            byte timeout, byte type, byte[] data, int dataLen, byte[] typSnr);
+        [DllImport("vbntsvc5")]
+        private static extern int DIALOGS_CreatePublicFromPrivateKey([Out] byte[] pub, byte[] priv);
+
+        internal RadioLock()
+        {
+            using (RandomNumberGenerator rng = RandomNumberGenerator.Create())
+                rng.GetBytes(privateKey);
+        }
+
+        /// <summary>The lock's wake-up broadcast (layout at the top of this file).</summary>
+        internal byte[] Broadcast()
+        {
+            string[] id = (Environment.GetEnvironmentVariable("STKCOM2_LOCK") ?? "47.0000D391,00000000").ToUpperInvariant().Replace(".", "").Split(',');
+            string installation = id.Length > 1 ? id[1] : "FFFFFFFF";
+            byte secured = (byte)(installation == "FFFFFFFF" ? 0 : 1);
+            byte[] routing = new byte[84];
+            routing[0] = 1;
+            Hex(installation, routing, 1);
+            byte[] device = new byte[5];
+            Hex(id[0], device, 0);
+            string sn4 = id[0].Substring(6, 4); // its sync word, as 002 (WaitForDeviceBroadcast4) expects it
+            SyncWord = sn4 == "0000" ? (ushort)0x7FFF : sn4 == "5555" ? (ushort)0xD554 : sn4 == "AAAA" ? (ushort)0x2AA9 : Convert.ToUInt16(sn4, 16);
+            byte[] data = new byte[63];
+            data[0] = 0x61;
+            data[1] = 61;
+            Array.Copy(device, 0, data, 2, 5);
+            byte[] pub = new byte[32];
+            DIALOGS_CreatePublicFromPrivateKey(pub, privateKey);
+            Array.Copy(pub, 0, data, 19, 32);
+            data[51] = 1;
+            data[60] = data[61] = data[62] = secured;
+            byte[] packet = new byte[81];
+            DIALOGS_packPacket3(packet, packet.Length, routing, 0, 0, 0, 0, data, data.Length, device);
+            byte[] frame = new byte[89];
+            frame[0] = 88;
+            frame[1] = 0x80;
+            frame[5] = (byte)SyncWord;
+            frame[6] = (byte)(SyncWord >> 8);
+            Array.Copy(packet, 0, frame, 8, packet.Length);
+            return frame;
+        }
+
+        private static void Hex(string hex, byte[] buf, int at)
+        {
+            for (int i = 0; i + 1 < hex.Length && at + i / 2 < buf.Length; i += 2)
+                buf[at + i / 2] = Convert.ToByte(hex.Substring(i, 2), 16);
+        }
 
         internal void Receive(byte[] f, Queue<byte[]> send)
         {
