@@ -87,7 +87,6 @@ Module GLOBAL_SYMBOLS
     ''' crypto, signature or nonce), until SetDeviceParams sets it up from the broadcast.
     ''' </summary>
     Public Sub Set_DefaultService(ByVal typ2 As String, ByVal snr8 As String)
-        If domcom.domcom5e Is Nothing Then Exit Sub
         domcom.domcom5e.Set_SourceDevice(typ2, snr8)
         domcom.domcom5e.RTI_Crypto = 0
         domcom.domcom5e.RTI_Signature = 0

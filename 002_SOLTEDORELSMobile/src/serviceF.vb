@@ -63,11 +63,7 @@ Public Class serviceF
     Private Sub serviceF_Shown(ByVal Sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         Reading = True
         Me.Cursor = Cursors.WaitCursor
-        Try
-            ReadServiceData()
-        Catch ex As Exception
-            MsgBox1(ex.Message, MsgBoxStyle.Exclamation, "")
-        End Try
+        ReadServiceData()
         Me.Cursor = Cursors.Default
         Reading = False
         btnBack.Focus()

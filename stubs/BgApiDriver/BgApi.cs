@@ -1,6 +1,6 @@
 // Replacement for the third-party BGAPI driver (namespace BgApiDriver), which can't be had.
-// Written from its callers in 003_belvara and holding only the members they use. It talks the
-// BGAPI serial protocol of a Bluetooth LE dongle: a packet is a 4-byte header (bit 7: event,
+// It holds only the members 003_belvara uses, and talks the BGAPI serial protocol of a
+// Bluetooth LE dongle: a packet is a 4-byte header (bit 7: event,
 // bits 6..3: technology 0 = BLE, bits 2..0: length high bits; length low byte; class id;
 // command id) and its payload. A command waits for the response of the same class and id;
 // events are raised through the protected virtual ble_evt_* callbacks. Mono never raises

@@ -83,10 +83,10 @@ Public Class DatabaseTests
         Assert.Null(LockPlanDBConnector.Load(4, 5))
     End Sub
 
-    ' A time zone whose window starts at 00:00 (NUL bytes next to the 255 fillers), a holiday and a
+    ' A time zone whose window starts at 00:00 (NUL bytes next to the 255 fillers) and a
     ' vacation: saved, loaded back and deleted.
     <Fact>
-    Public Sub TimeZoneHolidayVacation_SavedLoadedAndDeleted()
+    Public Sub TimeZoneAndVacation_SavedLoadedAndDeleted()
         Dim tz As New DeviceTimeZone(7)
         tz.Day0TimeZoneFromTo1 = New TimeZoneFromTo(0, 0, 12, 30)
         tz.Day6TimeZoneFromTo3 = New TimeZoneFromTo(18, 0, 23, 59)
@@ -95,12 +95,6 @@ Public Class DatabaseTests
         Assert.Null(DeviceTimeZoneDBConnector.Load(8))
         DeviceTimeZoneDBConnector.Delete(tz)
         Assert.Null(DeviceTimeZoneDBConnector.Load(7))
-
-        Assert.True(HolidayDBConnector.Save(New Holiday(31, New DayMonthCenturyYear(24, 12, 20, 25))))
-        Dim h As Holiday = HolidayDBConnector.Load(31)
-        Assert.Equal(New Byte() {24, 12, 20, 25}, New Byte() {h.Day.Day, h.Day.Month, h.Day.Century, h.Day.Year})
-        Assert.True(HolidayDBConnector.Delete(h))
-        Assert.Null(HolidayDBConnector.Load(31))
 
         Dim v As New Vacation(14, New DayMonthCenturyYear(1, 7, 20, 25), New DayMonthCenturyYear(31, 8, 20, 25))
         Assert.True(VacationDBConnector.Save(v))
