@@ -2,8 +2,12 @@
 // port name "STANDIN" (STKCom2Dll.FindPortNameAndOpen; environment variable STKCOM2_PORT=STANDIN). The stick
 // keeps the registers and PA table written to it; the lock hears frames sent on its sync word (below) or on
 // 0xFFFF, acknowledges them (PHY ack) and answers whole commands. The lock keeps what is written to it (the
-// payload of a command, under its block number) and hands it back to a command without payload; command
-// CMD_AESChallengeParams sets its AES key, CMD_CGetChallenge gives and checks a challenge.
+// payload of a command, under its block number; a set/get pair of domcom4 under the pair and block) and hands it
+// back to a command without payload. As an ELS Pro it answers: "N" its type, serial and installation (9 bytes),
+// "O" its device key (16 bytes; random, set by CMD_AESChallengeParams, which also keys its AES frames), "R" with a
+// payload (authentication) its type and serial, "Q" its firmware version, "88" its service data (wake-ups and
+// commands answered, UInt32 LE each), "C" (address LoHi, count) that many bytes of its memory (64 KB, type,
+// serial and installation at 0). CMD_CGetChallenge gives and checks a challenge.
 // Wake-up: the lock broadcasts once, 300 ms after a receive is started while the stick listens on the broadcast sync
 // word 0xFFFF (002's Wait_BroadcastPacket4; the user waking the lock). Nothing the program sends before names a
 // device, so the lock always answers as itself: the setting STKCOM2_LOCK = "TT.SSSSSSSS,IIIIIIII" (type, serial and
@@ -108,9 +112,18 @@ namespace STKCom2
     internal class RadioLock
     {
         internal ushort SyncWord = 0xD391;
-        private byte[] key;
+        private readonly byte[] key = new byte[16];
         private byte[] challenge = new byte[16];
         private readonly Dictionary<int, byte[]> memory = new Dictionary<int, byte[]>();
+        private readonly byte[] eeprom = new byte[0x10000];
+        private static readonly byte[] Version = { 0x01, 0x12, 0x26, 0x10 }; // dd mm yy, version 1.0 (002's Build_Version)
+        private uint wakeUps, commands;
+        // domcom4's set/get pairs (D/E, 68/78, U8/V8, H8/T8, Q8/R8, F/T): command -> its set command
+        private static readonly Dictionary<byte, byte> Pairs = new Dictionary<byte, byte>
+        {
+            { 0x44, 0x44 }, { 0x45, 0x44 }, { 0xB6, 0xB6 }, { 0xB7, 0xB6 }, { 0xD5, 0xD5 }, { 0xD6, 0xD5 },
+            { 0xC8, 0xC8 }, { 0xD4, 0xC8 }, { 0xD1, 0xD1 }, { 0xD2, 0xD1 }, { 0x46, 0x46 }, { 0x54, 0x46 },
+        };
         private List<byte> command; // header (12 bytes) and data of a command coming in fragments
         private readonly Queue<byte[]> parts = new Queue<byte[]>(); // answer parts not yet asked for
         private readonly byte[] privateKey = new byte[32];
@@ -124,21 +137,33 @@ namespace STKCom2
         internal RadioLock()
         {
             using (RandomNumberGenerator rng = RandomNumberGenerator.Create())
+            {
                 rng.GetBytes(privateKey);
+                rng.GetBytes(key);
+            }
+        }
+
+        /// <summary>Its identity from STKCOM2_LOCK, kept at the start of its memory: type, serial, installation.</summary>
+        private string Identity()
+        {
+            string[] id = (Environment.GetEnvironmentVariable("STKCOM2_LOCK") ?? "47.0000D391,00000000").ToUpperInvariant().Replace(".", "").Split(',');
+            string installation = id.Length > 1 ? id[1] : "FFFFFFFF";
+            Hex(id[0] + installation, eeprom, 0);
+            return installation;
         }
 
         /// <summary>The lock's wake-up broadcast (layout at the top of this file).</summary>
         internal byte[] Broadcast()
         {
-            string[] id = (Environment.GetEnvironmentVariable("STKCOM2_LOCK") ?? "47.0000D391,00000000").ToUpperInvariant().Replace(".", "").Split(',');
-            string installation = id.Length > 1 ? id[1] : "FFFFFFFF";
+            string installation = Identity();
+            wakeUps++;
             byte secured = (byte)(installation == "FFFFFFFF" ? 0 : 1);
             byte[] routing = new byte[84];
             routing[0] = 1;
             Hex(installation, routing, 1);
             byte[] device = new byte[5];
-            Hex(id[0], device, 0);
-            string sn4 = id[0].Substring(6, 4); // its sync word, as 002 (WaitForDeviceBroadcast4) expects it
+            Array.Copy(eeprom, device, 5);
+            string sn4 = BitConverter.ToString(eeprom, 3, 2).Replace("-", ""); // its sync word, as 002 (WaitForDeviceBroadcast4) expects it
             SyncWord = sn4 == "0000" ? (ushort)0x7FFF : sn4 == "5555" ? (ushort)0xD554 : sn4 == "AAAA" ? (ushort)0x2AA9 : Convert.ToUInt16(sn4, 16);
             byte[] data = new byte[63];
             data[0] = 0x61;
@@ -228,8 +253,11 @@ namespace STKCom2
             int block = cmd[10] | cmd[11] << 8;
             byte error = 0;
             byte[] answer = new byte[0];
+            byte set;
+            int at = Pairs.TryGetValue(cmd[7], out set) ? set << 16 | block : block;
+            commands++;
             if (cmd[7] == (byte)STKComOps.CMD_AESChallengeParams && payload.Length == 16)
-                key = payload;
+                Array.Copy(payload, key, 16);
             else if (cmd[7] == (byte)STKComOps.CMD_CGetChallenge && payload.Length == 0)
             {
                 using (RandomNumberGenerator rng = RandomNumberGenerator.Create())
@@ -238,14 +266,36 @@ namespace STKCom2
             }
             else if (cmd[7] == (byte)STKComOps.CMD_CGetChallenge)
             {
-                byte[] expected = SOLTEDORCom2.Aes(key ?? new byte[16], null, challenge, true);
+                byte[] expected = SOLTEDORCom2.Aes(key, null, challenge, true);
                 error = (byte)(Convert.ToBase64String(expected) == Convert.ToBase64String(payload) ? 0 : 1);
                 answer = new byte[] { 0 }; // no button press needed
             }
+            else if (cmd[7] == 'N' || (cmd[7] == 'R' && payload.Length > 0)) // R with a payload: authentication
+            {
+                Identity();
+                answer = new byte[cmd[7] == 'N' ? 9 : 5];
+                Array.Copy(eeprom, answer, answer.Length);
+            }
+            else if (cmd[7] == 'O')
+                answer = (byte[])key.Clone();
+            else if (cmd[7] == 'Q')
+                answer = Version;
+            else if (cmd[7] == 0xB8) // 88
+            {
+                answer = new byte[8];
+                BitConverter.GetBytes(wakeUps).CopyTo(answer, 0);
+                BitConverter.GetBytes(commands).CopyTo(answer, 4);
+            }
+            else if (cmd[7] == 'C' && payload.Length == 3)
+            {
+                int addr = payload[0] | payload[1] << 8;
+                answer = new byte[payload[2]];
+                Array.Copy(eeprom, addr, answer, 0, Math.Min(answer.Length, eeprom.Length - addr));
+            }
             else if (payload.Length > 0)
-                memory[block] = payload;
-            else if (memory.ContainsKey(block))
-                answer = memory[block];
+                memory[at] = payload;
+            else if (memory.ContainsKey(at))
+                answer = memory[at];
 
             int aesSeq = data.Length > 0 ? data[0] | data[1] << 8 : 0;
             byte[] frame = SOLTEDORCom2.BuildFrame(SyncWord, cmd[3], encrypted ? key : null, aesSeq, error, cmd[7], cmd[9], block, answer);
