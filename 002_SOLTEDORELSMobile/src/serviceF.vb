@@ -51,7 +51,7 @@ Public Class serviceF
         tmp = Translate("txtDevice") & ": " & dpt & "." & dpn & " " & Trim(Split(device.Description & ChrW(0), ChrW(0))(0)) & vbCrLf
         tmp = tmp & Translate("txtFirmware") & ": " & ValueOrFailed(OnebuttongoF.GetFirmwareVersion(dpt, dpn, xans)) & vbCrLf
         tmp = tmp & Translate("Servicedaten") & ": " & ValueOrFailed(OnebuttongoF.GetServiceData(dpt, dpn, xans)) & vbCrLf
-        tmp = tmp & Translate("txtEEPROM") & ": " & ValueOrFailed(OnebuttongoF.GetEEPromData(dpt, dpn, xans, EEPROM_LEN, EEPROM_ADDR))
+        tmp = tmp & "EEPROM" & ": " & ValueOrFailed(OnebuttongoF.GetEEPromData(dpt, dpn, xans, EEPROM_LEN, EEPROM_ADDR))
         txtService.Text = tmp
     End Sub
 
