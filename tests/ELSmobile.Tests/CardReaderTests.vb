@@ -48,28 +48,12 @@ Public Class CardReaderTests
         End Try
     End Sub
 
-    Private Class SilentReader
-        Inherits DOMHID.DeviceComm
-        Public Overrides Function GetDeviceName() As String
-            Return "silent reader"
-        End Function
-        Public Overrides Function IsOpen() As Boolean
-            Return True
-        End Function
-        Public Overrides Function Read() As Byte()
-            Return Nothing
-        End Function
-        Public Overrides Function Write(ByVal data() As Byte) As Boolean
-            Return True
-        End Function
-    End Class
-
     ' Without a reader the start goes on (-1); a reader found before that doesn't answer reads no transponder.
     <Fact>
     Public Sub NoReaderOrOneThatDoesNotAnswer()
         Dim dc As domcom5e.domcom = NewSession(New CardReader With {.Type = &H24, .SerialNumber = 1})
         Assert.Equal(-1, HIDCardReader.Init())
-        dc.USB_Object = New SilentReader()
+        dc.USB_Object = New Domcom5eTests.Reader()   ' no answers queued: it never answers
         Dim trd, auth As Byte, uid As Integer
         Assert.Equal(0, CInt(HIDCardReader.ReadTransponder(trd, uid, auth)))
     End Sub

@@ -61,7 +61,7 @@ Public Class Domcom5eTests
     End Sub
 
     ' The device side of the USB path: each write gets the queued frames as answer, one frame a read.
-    Private Class Reader
+    Friend Class Reader
         Inherits DOMHID.DeviceComm
         Public Answers As New Queue(Of Byte())
         Private ReadOnly _Out As New Queue(Of Byte())
