@@ -72,16 +72,20 @@ int16_t CRC16_DataOnTransponder(const uint8_t *data, int32_t len)
     return (int16_t)crc;
 }
 
-/* X25519: 0 = OK. */
+/* X25519: 0 = OK. An all-zero key is the point or scalar zero: every product with it is all zeros. The callers
+ * take such keys as a pair: a master card's default service keys are both all zeros (MasterCard.vb, the demo
+ * master card), and HIDCardReader's first contact derives its key from an all-zero peer key. */
 int32_t DIALOGS_CreatePublicFromPrivateKey(uint8_t *pub, const uint8_t *priv)
 {
     if (sodium_init() < 0) return -1;
+    if (sodium_is_zero(priv, 32)) { memset(pub, 0, 32); return 0; }
     return crypto_scalarmult_base(pub, priv);
 }
 
 int32_t DIALOGS_CreateSharedFromPublicAndPrivateKey(uint8_t *shared, const uint8_t *pub, const uint8_t *priv)
 {
     if (sodium_init() < 0) return -1;
+    if (sodium_is_zero(priv, 32) || sodium_is_zero(pub, 32)) { memset(shared, 0, 32); return 0; }
     return crypto_scalarmult(shared, priv, pub);
 }
 

@@ -1,5 +1,7 @@
 Imports System.Reflection
 Imports SOLTEDOR.ELS.Mobile
+Imports SOLTEDOR.ELS.Mobile.Connectors
+Imports SOLTEDOR.ELS.Mobile.Enums
 
 ' The USB desk reader (issue 12) through 002's own code, HIDCardReader.Init and MifareProtocol, on the reader
 ' stand-in behind DOMHID (attached with DOMHID_DESK_READER=1): the start sets it up, the master card is read
@@ -19,13 +21,15 @@ Public Class CardReaderTests
         Return dc.GetProperty("domcom5e").GetValue(Nothing)
     End Function
 
-    ' As at the start (mainF_Shown) and in Setup: a new reader is reprogrammed into encrypted mode, then found
-    ' encrypted; the master card read as ReadMasterCard reads it: transponder, header block 8, blank block 9
-    ' written and read back.
+    ' As at a DEMO start (mainF_Shown) and in Setup: with the demo master card in slot 0 (its default, all-zero
+    ' key pair), a new reader is reprogrammed into encrypted mode, then found encrypted; the master card read as
+    ' ReadMasterCard reads it: transponder, header block 8, blank block 9 written and read back.
     <Fact>
     Public Sub DeskReaderIsSetUpAndItsCardReadAndWritten()
         Dim reader As New CardReader()
         NewSession(reader)
+        Assert.True(MultiMasterCardDBConnector.Save(0, New MasterCard With {.TransponderType = TransponderType.HITAG1,
+            .SpezialTransponderType = SpezialTransponderTypeMifare.MasterCard, .TransponderUID = "EEFFEEFF", .Valid = True}))
         Environment.SetEnvironmentVariable("DOMHID_DESK_READER", "1")
         Try
             Assert.Equal(1, HIDCardReader.Init())
