@@ -5,8 +5,9 @@ Partial Friend Class editDevicesF
     Inherits System.Windows.Forms.Form
 
     Private FormShown As Boolean
-    ' Set by show_sps for the radio locks that keep a wait time for the second card.
-    Private mifareLock As Boolean
+    ' Set by show_sps for the radio locks that keep a wait time for the second card, and for the
+    ' type whose extended data keeps the anti-passback times (38).
+    Private mifareLock, passBackKept As Boolean
 
     Private Property MousePointer() As Integer
         Get
@@ -132,6 +133,7 @@ Partial Friend Class editDevicesF
         Dim prot As Boolean = False
         Dim unused As Boolean
         mifareLock = False
+        passBackKept = (t = 38)
         Select Case t
             Case 64, 65, 73, 75, 77, 79 : prot = True
             Case 38, 40, 41, 45, 46, 47, 71, 72, 83 : mifareLock = True
@@ -192,6 +194,9 @@ Partial Friend Class editDevicesF
             CMB_DepassivNo.Enabled = prot : CMB_DepassivNo.Visible = prot : LAB_DepassivNo.Visible = prot
             CB_BuzzerActive.Enabled = mifareLock : CB_BuzzerActive.Visible = mifareLock : LB_BuzzerActive.Visible = mifareLock
 
+            ' As show_dev shows it: a stored 0 or 255 counts as unset and shows the default of 20.
+            Dim wait As Byte = ext.TimeSecondTransponderShown
+            If mifareLock Then TextBoxWaitSecondCard.Text = CStr(If(wait = 0 OrElse wait = 255, 20, wait))
             Dim sf As Byte = dev.Info.SpecialFunction
             select_item(CMB_CouplingTime, dev.Info.CouplingTime, data_modified)
             select_item(CMB_FreeOpenTZ, dev.Info.FreeDoorTZ, data_modified)
@@ -286,7 +291,7 @@ Partial Friend Class editDevicesF
     ''' <summary>
     ''' Adapts the controls to the function code of the entry (not its index): 1 four-eyes, 3 and 4
     ''' office function and 5 permanently closed take a time zone, 2 anti-passback takes one and the
-    ''' pass-back times; the radio locks wait for the second card with 1, 3 and 4.
+    ''' pass-back times where they are kept; the radio locks wait for the second card with 1, 3 and 4.
     ''' </summary>
     Private Sub cbSpecialFunction_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbSpecialFunction.SelectedIndexChanged
         Dim code As Integer = 0
@@ -295,8 +300,9 @@ Partial Friend Class editDevicesF
         If code > 0 Then lblOfficeTZ.Text = cbSpecialFunction.Text & " TZ"
         Dim waitTime As Boolean = mifareLock AndAlso (code = 1 OrElse code = 3 OrElse code = 4)
         LabelWaitSecondCard.Visible = waitTime : TextBoxWaitSecondCard.Visible = waitTime
-        LB_PassBack_Time.Visible = (code = 2) : DTP_PassBack_Time.Visible = (code = 2)
-        LB_PassBack_ResetTime.Visible = (code = 2) : DTP_PassBack_ResetTime.Visible = (code = 2)
+        Dim passBack As Boolean = passBackKept AndAlso code = 2
+        LB_PassBack_Time.Visible = passBack : DTP_PassBack_Time.Visible = passBack
+        LB_PassBack_ResetTime.Visible = passBack : DTP_PassBack_ResetTime.Visible = passBack
         data_changed(sender, e)
     End Sub
 
@@ -356,16 +362,11 @@ Partial Friend Class editDevicesF
     Private Sub move_selected(ByVal source As ListBox, ByVal target As ListBox)
         If source.Items.Count < 1 Then Exit Sub
         MousePointer = 11
-        Dim i As Integer = 0
-        ' i only advances when nothing was removed, because RemoveAt shifts the following items.
-        While i < source.Items.Count
-            If source.GetSelected(i) Then
-                target.Items.Add(source.Items(i))
-                source.Items.RemoveAt(i)
-            Else
-                i += 1
-            End If
-        End While
+        ' The selected items are taken first: Mono keeps the selected indices as items are removed.
+        For Each item As Object In New ArrayList(source.SelectedItems)
+            target.Items.Add(item)
+            source.Items.Remove(item)
+        Next
         LAB_Access.Text = Translate("txtAuthorized") & " (" & LST_Access.Items.Count & ")"
         LAB_NoAccess.Text = Translate("txtNotAuthorized") & " (" & LST_NoAccess.Items.Count & ")"
         MousePointer = 0

@@ -10,7 +10,7 @@ Public Class EditDevicesTests
     Private Declare Unicode Function DLL_OpenDatabase Lib "soltedorComDll32" (ByRef pathToDB As String) As Byte
     Private Shared ReadOnly App As Assembly = GetType(Device).Assembly
 
-    ' A new database holding one device of the given type (with info changed by setUp) and two
+    ' A new database holding one device of the given type (with info changed by setUp) and four
     ' transponders, the first with access; returns editDevicesF opened on the device.
     Private Shared Function OpenDevice(ByVal type As Byte, ByVal setUp As Action(Of Device), ByRef dev As Device, ByRef trd() As Integer) As Object
         Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "editdevices" & Guid.NewGuid().ToString("N")) & "/"
@@ -22,8 +22,8 @@ Public Class EditDevicesTests
         dev = Device.Create(type, &H1234, "Door", Nothing)
         setUp(dev)
         DeviceDBConnector.Save(dev)
-        trd = New Integer(1) {}
-        For i As Integer = 0 To 1
+        trd = New Integer(3) {}
+        For i As Integer = 0 To 3
             Dim t As Transponder = SOLTEDOR.ELS.Mobile.TransponderDBConnector.Create(SOLTEDOR.ELS.Mobile.Enums.TransponderType.HITAG1, 100 + i)
             t.Surname = "Pan" & i : t.FirstName = "Peter"
             SOLTEDOR.ELS.Mobile.TransponderDBConnector.Save(t)
@@ -74,8 +74,11 @@ Public Class EditDevicesTests
             Pick(f.cbSpecialFunction, 2)
             Assert.True(f.cbOfficeTZ.Enabled)
             Pick(f.cbOfficeTZ, 7)
+            ' Two transponders that aren't next to each other move at once, and only those.
             f.LST_NoAccess.SetSelected(0, True)
+            f.LST_NoAccess.SetSelected(2, True)
             Handler(f, "BUT_Add_Click")
+            Assert.Equal(New Integer() {trd(0), trd(1), trd(3)}, (From o As Object In CType(f.LST_Access.Items, IEnumerable) Select CInt(o.ItemData)).ToArray())
             f.LST_Access.SetSelected(0, True)
             Handler(f, "BUT_Remove_Click")
             Assert.True(f.BUT_Save.Enabled)
@@ -98,6 +101,8 @@ Public Class EditDevicesTests
             Assert.Equal(7, CInt(DeviceExtendedDataDBConnector.Load(stored).TimeZonePermanentlyClose))
             Assert.Null(LockPlanDBConnector.Load(dev.ID, trd(0)))
             Assert.Equal(32, CInt(LockPlanDBConnector.Load(dev.ID, trd(1)).TimeZone))
+            Assert.Null(LockPlanDBConnector.Load(dev.ID, trd(2)))
+            Assert.Equal(32, CInt(LockPlanDBConnector.Load(dev.ID, trd(3)).TimeZone))
 
             f.set_devID2edit(dev.ID)
             Assert.Equal(2, Code(f.cbSpecialFunction))
