@@ -179,6 +179,7 @@ Friend Class editTimezonesF
         splashF.Refresh()
 
         DLL_FUNCTIONS.DB_Save(False, True)
+        splashF.Hide()
 
         ask_save = True
     End Function

@@ -536,6 +536,7 @@ Friend Class edittranspondersF
         splashF.BringToFront()
         splashF.Refresh()
         DB_Save(False, True)
+        splashF.Hide()
         MousePointer = 0
         saving = False
         show_trd()
