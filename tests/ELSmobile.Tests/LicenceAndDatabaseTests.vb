@@ -26,7 +26,7 @@ Public Class LicenceAndDatabaseTests
     End Function
 
     ' Runs a handler of f as its button's click does, answering the forms it shows in turn: each step acts
-    ' on the first new visible form of its type (MessageBoxForm for MsgBox, DialogForm for a file dialog);
+    ' on the first new visible form of its type (Mono's MessageBoxForm for MsgBox, DialogForm for a file dialog);
     ' a modal form beyond the steps is closed. Returns what was shown modally: a MsgBox's text, else the
     ' form's type.
     Private Shared Function Run(ByVal f As Object, ByVal handlerName As String, ByVal ParamArray steps() As Tuple(Of String, Action(Of Form))) As String()
@@ -83,10 +83,11 @@ Public Class LicenceAndDatabaseTests
         Return b
     End Function
 
+    ' A registry key with its values and subkeys, as text.
     Private Shared Function RegistryText(ByVal k As RegistryKey) As String
         If k Is Nothing Then Return ""
         Dim s As New Text.StringBuilder(k.Name)
-        For Each n As String In k.GetValueNames() : s.Append("|" & n & "=" & CStr(k.GetValue(n))) : Next
+        For Each n As String In k.GetValueNames() : s.Append("|" & n & "=" & Convert.ToString(k.GetValue(n))) : Next
         For Each n As String In k.GetSubKeyNames()
             Using sub1 As RegistryKey = k.OpenSubKey(n) : s.Append(RegistryText(sub1)) : End Using
         Next
