@@ -1,0 +1,197 @@
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports SOLTEDOR.ELS.Mobile
+Imports SOLTEDOR.ELS.Mobile.Connectors
+Imports SOLTEDOR.ELS.Mobile.Enums
+Imports SOLTEDOR.ELS.Mobile.Objects
+
+' Time zones, vacations and the master card list (issue 18) through the program's own forms on the
+' soltedorComDll32 replacement.
+<Collection("soltedorComDll32 database")>
+Public Class CalendarJobsTests
+    Private Declare Unicode Function DLL_OpenDatabase Lib "soltedorComDll32" (ByRef pathToDB As String) As Byte
+    Private Shared ReadOnly App As Assembly = GetType(Device).Assembly
+
+    ' A new database in its own folder, with WorkingDir and AppTitle as the program's start sets them.
+    Private Shared Function OpenNewDatabase() As String
+        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "calendarjobs" & Guid.NewGuid().ToString("N")) & "/"
+        IO.Directory.CreateDirectory(dir)
+        App.GetType("SOLTEDOR.ELS.Mobile.ELS_MOBILE").GetField("WorkingDir").SetValue(Nothing, dir)
+        App.GetType("SOLTEDOR.ELS.Mobile.ELS_MOBILE").GetField("AppTitle").SetValue(Nothing, "ELSmobile")
+        Assert.Equal(1, CInt(DLL_OpenDatabase(dir)))
+        Return dir
+    End Function
+
+    ' Acts on the dialog named typeName once it is shown modally by the call that follows.
+    Private Shared Sub OnDialog(ByVal typeName As String, ByVal act As Action(Of Form))
+        Dim t As New Timer With {.Interval = 50}
+        AddHandler t.Tick, Sub()
+                               For Each f As Form In Application.OpenForms
+                                   If f.GetType().Name = typeName AndAlso f.Visible Then t.Stop() : act(f) : Exit For
+                               Next
+                           End Sub
+        t.Start()
+    End Sub
+
+    ' Answers the next MsgBox (Mono's MessageBoxForm) with its first button and hands on its text.
+    Private Shared Sub OnMessage(ByVal shown As Action(Of String))
+        OnDialog("MessageBoxForm", Sub(f)
+                                       shown(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
+                                       f.Controls.OfType(Of Button)().First().PerformClick()
+                                   End Sub)
+    End Sub
+
+    Private Shared Function Ctl(ByVal f As Form, ByVal name As String) As Control
+        Return f.Controls.Find(name, True)(0)
+    End Function
+
+    Private Shared Sub Handler(ByVal f As Object, ByVal name As String, ByVal e As EventArgs)
+        f.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, New Object() {f, e})
+    End Sub
+
+    ' J13/J14: timezonesF lists the stored profile; the editor opened on it refuses an interval that
+    ' ends before it starts, takes a second Monday interval, and Back with Save stores it in the
+    ' database file; the list shows it.
+    <Fact>
+    Public Sub TimeZoneIsListedEditedAndKept()
+        Dim dir As String = OpenNewDatabase()
+        Dim tz As New DeviceTimeZone(3)
+        tz.Day0TimeZoneFromTo1 = New TimeZoneFromTo(8, 0, 12, 0)
+        DeviceTimeZoneDBConnector.Save(tz)
+
+        Dim f As Object = Activator.CreateInstance(App.GetType("SOLTEDOR.ELS.Mobile.timezonesF"), True)
+        f.Show()
+        Try
+            Dim tree As TreeView = f.TRE_Timezones
+            Assert.Equal(32, tree.Nodes.Count)
+            Assert.Equal(7, tree.Nodes("TZ03").Nodes.Count)
+            Assert.Equal(0, tree.Nodes("TZ04").Nodes.Count)
+            Assert.Contains("08:00-12:00  --:-----:--", tree.Nodes("TZ03").Nodes(0).Text)
+
+            Dim shown As String = Nothing, message As String = Nothing, tuesday As String = Nothing
+            tree.SelectedNode = tree.Nodes("TZ03")
+            OnDialog("editTimezonesF", Sub(d)
+                                           Dim grid As DataGridView = Ctl(d, "GRD_Timezone")
+                                           Dim from As DateTimePicker = Ctl(d, "DateTimePicker1"), [to] As DateTimePicker = Ctl(d, "DateTimePicker2")
+                                           shown = CStr(grid.Item(1, 0).Value)
+                                           from.Value = from.Value.Date.AddHours(16) : [to].Value = [to].Value.Date.AddHours(10)
+                                           OnMessage(Sub(m) message = m)
+                                           grid.CurrentCell = grid.Item(1, 1)
+                                           tuesday = CStr(grid.Item(1, 1).Value)
+                                           from.Value = from.Value.Date.AddHours(13) : [to].Value = [to].Value.Date.AddHours(17.5)
+                                           grid.CurrentCell = grid.Item(2, 0)
+                                           OnDialog("frm_SaveChanges", Sub(s) DirectCast(Ctl(s, "BUT_Yes"), Button).PerformClick())
+                                           DirectCast(Ctl(d, "BUT_back"), Button).PerformClick()
+                                       End Sub)
+            DirectCast(f.BUT_EditTimezones, Button).PerformClick()
+            Assert.Equal("08:00-12:00", shown)
+            Assert.Equal(Translation.Translate("txtWrongInterval"), message)
+            Assert.Equal("", tuesday)
+            Assert.Contains("08:00-12:00  13:00-17:30  --:-----:--", tree.Nodes("TZ03").Nodes(0).Text)
+
+            Assert.Equal(1, CInt(DLL_OpenDatabase(dir)))
+            Dim stored As DeviceTimeZone = DeviceTimeZoneDBConnector.Load(3)
+            Dim second As TimeZoneFromTo = stored.Day0TimeZoneFromTo2
+            Assert.Equal({8, 13, 0, 17, 30}, {CInt(stored.Day0TimeZoneFromTo1.FromHour), second.FromHour, second.FromMinute, second.ToHour, second.ToMinute})
+            Assert.Equal(255, CInt(stored.Day1TimeZoneFromTo1.FromHour))
+        Finally
+            f.Dispose()
+        End Try
+    End Sub
+    ' J15-J17: vacationsF lists the stored periods; the editor opened by a double-click adds a period
+    ' in an empty slot, shows it when opened again and changes it, refuses an end before the start
+    ' with the program's message, and deletes it; the Delete key deletes the selected period.
+    <Fact>
+    Public Sub VacationsAreListedAddedChangedAndDeleted()
+        OpenNewDatabase()
+        VacationDBConnector.Save(New Vacation(0, New DayMonthCenturyYear(1, 7, 20, 25), New DayMonthCenturyYear(31, 8, 20, 25)))
+        Dim v As Object = Activator.CreateInstance(App.GetType("SOLTEDOR.ELS.Mobile.vacationsF"), True)
+        v.Show()
+        Try
+            Dim lst As ListView = v.LST_Vacations
+            Assert.Equal(15, lst.Items.Count)
+            Assert.Equal({"[01]", "01.07.25", "31.08.25"}, (From s As ListViewItem.ListViewSubItem In lst.Items(0).SubItems Select s.Text).ToArray())
+            Assert.Equal(1, lst.Items(4).SubItems.Count)
+
+            ' Opens the editor on slot 4 and hands it to act.
+            Dim edit = Sub(act As Action(Of Form))
+                           lst.Items(4).Selected = True
+                           OnDialog("editvacationsF", act)
+                           Handler(v, "LST_Vacations_Click", EventArgs.Empty)
+                       End Sub
+            Dim setDates = Sub(d As Form, first As Date, last As Date)
+                               DirectCast(Ctl(d, "DateTimePicker1"), DateTimePicker).Value = first
+                               DirectCast(Ctl(d, "DateTimePicker2"), DateTimePicker).Value = last
+                               DirectCast(Ctl(d, "BUT_Set"), Button).PerformClick()
+                           End Sub
+            edit(Sub(d) setDates(d, New Date(2026, 12, 24), New Date(2027, 1, 6)))
+            Assert.Equal("24.12.26", lst.Items(4).SubItems(1).Text)
+            Assert.Equal("06.01.27", lst.Items(4).SubItems(2).Text)
+
+            Dim shown As Date, message As String = Nothing
+            edit(Sub(d)
+                     shown = DirectCast(Ctl(d, "DateTimePicker2"), DateTimePicker).Value.Date
+                     setDates(d, New Date(2026, 12, 24), New Date(2027, 1, 10))
+                 End Sub)
+            Assert.Equal(New Date(2027, 1, 6), shown)
+            edit(Sub(d)
+                     OnMessage(Sub(m) message = m)
+                     setDates(d, New Date(2027, 2, 1), New Date(2027, 1, 31))
+                 End Sub)
+            Assert.Equal(Translation.Translate("txtWrongHolInterval"), message)
+            Dim stored As Vacation = VacationDBConnector.Load(4)
+            Assert.Equal({24, 12, 20, 26, 10, 1, 20, 27}, {CInt(stored.StartDay.Day), stored.StartDay.Month, stored.StartDay.Century, stored.StartDay.Year,
+                                                            stored.EndDay.Day, stored.EndDay.Month, stored.EndDay.Century, stored.EndDay.Year})
+            Assert.Equal("10.01.27", lst.Items(4).SubItems(2).Text)
+
+            edit(Sub(d) DirectCast(Ctl(d, "BUT_Del"), Button).PerformClick())
+            Assert.Null(VacationDBConnector.Load(4))
+            Assert.Equal(1, lst.Items(4).SubItems.Count)
+
+            lst.Items(0).Selected = True
+            Handler(v, "LST_Vacations_KeyDown", New KeyEventArgs(Keys.Delete))
+            Assert.Null(VacationDBConnector.Load(0))
+            Assert.Equal(1, lst.Items(0).SubItems.Count)
+        Finally
+            v.Dispose()
+        End Try
+    End Sub
+    ' J49b: frm_MasterCardManagement, opened for a choice as the device checks open it, lists the
+    ' temporary card, the cards of the multi list and the new card with the device it is linked to;
+    ' a double-click on the second multi card selects that card.
+    <Fact>
+    Public Sub MasterCardListShowsTheStoredCardsAndSelectsOne()
+        OpenNewDatabase()
+        Dim card = Function(uid As String) New MasterCard With {.TransponderType = TransponderType.HITAG1, .TransponderUID = uid, .Valid = True}
+        TempMasterCardDBConnector.Save(card("7E7E7E7E"))
+        MultiMasterCardDBConnector.Save(0, card("0A0A0A0A"))
+        MultiMasterCardDBConnector.Save(1, card("1B1B1B1B"))
+        NewMultiMasterCardDBConnector.Save(0, card("2C2C2C2C"))
+        Device.Create(21, &H100, "Door", NewMultiMasterCardDBConnector.Load(0))
+
+        Dim f As Object = Activator.CreateInstance(App.GetType("SOLTEDOR.ELS.Mobile.frm_MasterCardManagement"), True)
+        f.CanMasterCardSelect = True
+        Try
+            Dim rows = Function(lv As ListView) (From i As ListViewItem In lv.Items Select i.Text & " " & i.SubItems(2).Text).ToArray()
+            Dim temp() As String = Nothing, multi() As String = Nothing, [new]() As String = Nothing, device As String = Nothing
+            OnDialog("frm_MasterCardManagement", Sub(d)
+                                                      temp = rows(Ctl(d, "ListViewTempMasterCards"))
+                                                      multi = rows(Ctl(d, "ListViewMultiMasterCards"))
+                                                      Dim lv As ListView = Ctl(d, "ListViewNewMultiMasterCards")
+                                                      [new] = rows(lv)
+                                                      device = lv.Items(0).SubItems(4).Text.TrimEnd(ChrW(0))
+                                                      lv = Ctl(d, "ListViewMultiMasterCards")
+                                                      lv.Items(1).Selected = True
+                                                      Handler(d, "ListViewMultiMasterCards_DoubleClick", EventArgs.Empty)
+                                                  End Sub)
+            Assert.Equal(DialogResult.OK, f.ShowDialog())
+            Assert.Equal({"[000] 7E7E7E7E"}, temp)
+            Assert.Equal({"[001] 0A0A0A0A", "[002] 1B1B1B1B"}, multi)
+            Assert.Equal({"[001] 2C2C2C2C"}, [new])
+            Assert.Equal("Door", device)
+            Assert.Equal("1B1B1B1B", f.SelectedMasterCard.TransponderUID)
+        Finally
+            f.Dispose()
+        End Try
+    End Sub
+End Class
