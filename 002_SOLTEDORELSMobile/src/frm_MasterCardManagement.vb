@@ -103,8 +103,9 @@ Friend Class frm_MasterCardManagement
     End Sub
     ''' <summary>
     ''' Each list is hidden, cleared and rebuilt, then shown again at the end, so it is safe to call
-    ''' repeatedly. The selection handlers pass a row's Index straight to Load. Because of that, row
-    ''' n has to stand for slot n in the multi and new lists.
+    ''' repeatedly. The multi list's selection handlers pass a row's Index straight to Load, so row n
+    ''' has to stand for slot n there. The new list has a row for every device linked to a card, so
+    ''' its handlers take the slot from the row's number.
     ''' </summary>
     Public Sub show_MulitMasterCards()
         ListViewTempMasterCards.Visible = False
@@ -297,12 +298,12 @@ Friend Class frm_MasterCardManagement
     End Sub
 
     ''' <summary>
-    ''' The row index is used as the slot, which is 0 to 9.
+    ''' The row's number "[001]" to "[010]" gives the slot, 0 to 9.
     ''' </summary>
     Private Sub ListViewNewMultiMasterCards_DoubleClick(ByVal sender As Object, ByVal e As EventArgs) Handles ListViewNewMultiMasterCards.DoubleClick
         If CanMasterCardSelect = False Then Exit Sub
         If ListViewNewMultiMasterCards.SelectedItems.Count <= 0 Then Exit Sub
-        Dim I = CByte(ListViewNewMultiMasterCards.SelectedItems(0).Index)
+        Dim I = CByte(CInt(Mid(ListViewNewMultiMasterCards.SelectedItems(0).Text, 2, 3)) - 1)
         SelectedMasterCard = Connectors.NewMultiMasterCardDBConnector.Load(I)
         Me.DialogResult = Windows.Forms.DialogResult.OK
     End Sub
@@ -311,7 +312,7 @@ Friend Class frm_MasterCardManagement
         If CanMasterCardSelect = False Then Exit Sub
         If e.KeyCode <> Keys.Enter Then Exit Sub
         If ListViewNewMultiMasterCards.SelectedItems.Count <= 0 Then Exit Sub
-        Dim I = CByte(ListViewNewMultiMasterCards.SelectedItems(0).Index)
+        Dim I = CByte(CInt(Mid(ListViewNewMultiMasterCards.SelectedItems(0).Text, 2, 3)) - 1)
         SelectedMasterCard = Connectors.NewMultiMasterCardDBConnector.Load(I)
         Me.DialogResult = Windows.Forms.DialogResult.OK
     End Sub
