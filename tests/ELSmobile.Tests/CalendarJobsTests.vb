@@ -22,12 +22,14 @@ Public Class CalendarJobsTests
         Return dir
     End Function
 
-    ' Acts on the dialog named typeName once it is shown modally by the call that follows.
-    Private Shared Sub OnDialog(ByVal typeName As String, ByVal act As Action(Of Form))
+    ' Acts on the dialog named typeName once it is shown modally by the call that follows; with
+    ' afterShown, only once its Shown handler has run (set FormShown), which fills some forms.
+    Private Shared Sub OnDialog(ByVal typeName As String, ByVal act As Action(Of Form), Optional ByVal afterShown As Boolean = False)
         Dim t As New Timer With {.Interval = 50}
         AddHandler t.Tick, Sub()
                                For Each f As Form In Application.OpenForms
-                                   If f.GetType().Name = typeName AndAlso f.Visible Then t.Stop() : act(f) : Exit For
+                                   If f.GetType().Name = typeName AndAlso f.Visible AndAlso (Not afterShown OrElse
+                                       CBool(f.GetType().GetField("FormShown", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f))) Then t.Stop() : act(f) : Exit For
                                Next
                            End Sub
         t.Start()
@@ -82,7 +84,7 @@ Public Class CalendarJobsTests
                                            grid.CurrentCell = grid.Item(2, 0)
                                            OnDialog("frm_SaveChanges", Sub(s) DirectCast(Ctl(s, "BUT_Yes"), Button).PerformClick())
                                            DirectCast(Ctl(d, "BUT_back"), Button).PerformClick()
-                                       End Sub)
+                                       End Sub, True)
             DirectCast(f.BUT_EditTimezones, Button).PerformClick()
             Assert.Equal("08:00-12:00", shown)
             Assert.Equal(Translation.Translate("txtWrongInterval"), message)
@@ -156,9 +158,10 @@ Public Class CalendarJobsTests
             v.Dispose()
         End Try
     End Sub
+
     ' J49b: frm_MasterCardManagement, opened for a choice as the device checks open it, lists the
-    ' temporary card, the cards of the multi list and the new card with the device it is linked to;
-    ' a double-click on the second multi card selects that card.
+    ' temporary card, the multi list's cards and each new card once for every device linked to it;
+    ' a double-click on a row selects that row's card.
     <Fact>
     Public Sub MasterCardListShowsTheStoredCardsAndSelectsOne()
         OpenNewDatabase()
@@ -168,28 +171,31 @@ Public Class CalendarJobsTests
         MultiMasterCardDBConnector.Save(1, card("1B1B1B1B"))
         NewMultiMasterCardDBConnector.Save(0, card("2C2C2C2C"))
         Device.Create(21, &H100, "Door", NewMultiMasterCardDBConnector.Load(0))
+        Device.Create(21, &H101, "Gate", NewMultiMasterCardDBConnector.Load(0))
+        NewMultiMasterCardDBConnector.Save(1, card("3D3D3D3D"))
 
         Dim f As Object = Activator.CreateInstance(App.GetType("SOLTEDOR.ELS.Mobile.frm_MasterCardManagement"), True)
         f.CanMasterCardSelect = True
         Try
-            Dim rows = Function(lv As ListView) (From i As ListViewItem In lv.Items Select i.Text & " " & i.SubItems(2).Text).ToArray()
-            Dim temp() As String = Nothing, multi() As String = Nothing, [new]() As String = Nothing, device As String = Nothing
+            ' Number, UID and (new list) device of each row; the program pads names with NULs,
+            ' which Windows does not show.
+            Dim rows = Function(lv As ListView) (From i As ListViewItem In lv.Items Select i.Text & " " & i.SubItems(2).Text &
+                                                     If(i.SubItems.Count > 4, " " & i.SubItems(4).Text.TrimEnd(ChrW(0)), "")).ToArray()
+            Dim temp() As String = Nothing, multi() As String = Nothing, [new]() As String = Nothing
             OnDialog("frm_MasterCardManagement", Sub(d)
                                                       temp = rows(Ctl(d, "ListViewTempMasterCards"))
                                                       multi = rows(Ctl(d, "ListViewMultiMasterCards"))
                                                       Dim lv As ListView = Ctl(d, "ListViewNewMultiMasterCards")
                                                       [new] = rows(lv)
-                                                      device = lv.Items(0).SubItems(4).Text.TrimEnd(ChrW(0))
-                                                      lv = Ctl(d, "ListViewMultiMasterCards")
-                                                      lv.Items(1).Selected = True
-                                                      Handler(d, "ListViewMultiMasterCards_DoubleClick", EventArgs.Empty)
-                                                  End Sub)
+                                                      lv.Items(Array.IndexOf([new], "[001] 2C2C2C2C Door")).Selected = True
+                                                      Handler(d, "ListViewNewMultiMasterCards_DoubleClick", EventArgs.Empty)
+                                                  End Sub, True)
             Assert.Equal(DialogResult.OK, f.ShowDialog())
             Assert.Equal({"[000] 7E7E7E7E"}, temp)
             Assert.Equal({"[001] 0A0A0A0A", "[002] 1B1B1B1B"}, multi)
-            Assert.Equal({"[001] 2C2C2C2C"}, [new])
-            Assert.Equal("Door", device)
-            Assert.Equal("1B1B1B1B", f.SelectedMasterCard.TransponderUID)
+            Assert.Equal({"[001] 2C2C2C2C Door", "[001] 2C2C2C2C Gate", "[002] 3D3D3D3D"}, [new].OrderBy(Function(r) r))
+            Dim chosen As MasterCard = f.SelectedMasterCard
+            Assert.Equal("2C2C2C2C", chosen?.TransponderUID)
         Finally
             f.Dispose()
         End Try
