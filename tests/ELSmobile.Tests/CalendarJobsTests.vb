@@ -100,6 +100,7 @@ Public Class CalendarJobsTests
             f.Dispose()
         End Try
     End Sub
+
     ' J15-J17: vacationsF lists the stored periods; the editor opened by a double-click adds a period
     ' in an empty slot, shows it when opened again and changes it, refuses an end before the start
     ' with the program's message, and deletes it; the Delete key deletes the selected period.
