@@ -110,7 +110,7 @@ Public Class TransponderEventJobsTests
                                               Handler(e, "BUT_Add_Click", EventArgs.Empty)
                                               OnDialog("frm_SaveChanges", Sub(q) DirectCast(q.Controls.Find("BUT_Yes", True)(0), Button).PerformClick())
                                               OnMessage(texts)
-                                              DirectCast(e.btnBack, Button).PerformClick()
+                                              Handler(e, "BUT_Back_Click", EventArgs.Empty)
                                           End Sub)
             Handler(f, "lvTransponders_DoubleClick", EventArgs.Empty)
             Assert.Null(failure)
@@ -184,7 +184,7 @@ Public Class TransponderEventJobsTests
                                      Dim tree As TreeView = Friendly(e, "TvDevices")
                                      Handler(e, "DeviceTree_KeyDown", New KeyEventArgs(Keys.Delete))
                                      nodesLeft = tree.Nodes.Count
-                                     DirectCast(e.BtnBack, Button).PerformClick()
+                                     Handler(e, "BtnBack_Click", EventArgs.Empty)
                                  End Sub)
             Handler(f, "cmsDevices_ItemClicked", New ToolStripItemClickedEventArgs(cms.Items(13)))
             Handler(f, "TimerMenuAction_Tick", EventArgs.Empty)
