@@ -24,15 +24,16 @@ Public Class StartJobsTests
     End Function
 
     ' A new working folder as the program is installed in: its native library (the start loads it from
-    ' there) and the terms of use beside the database; WorkingDir and AppTitle as MainInit sets them.
+    ' there) and the terms of use beside the database; WorkingDir and AppTitle as MainInit sets them (the
+    ' folder and a backslash). Returns WorkingDir.
     Private Shared Function NewWorkingDir() As String
-        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "startjobs" & Guid.NewGuid().ToString("N")) & "/"
-        IO.Directory.CreateDirectory(dir & "Lizenz")
-        Assert.Equal(0, symlink(IO.Path.Combine(IO.Path.GetDirectoryName(App.Location), "libsoltedorComDll32.so"), dir & "libsoltedorComDll32.so"))
-        IO.File.WriteAllText(dir & "Lizenz/Nutzungsbedingungen ELS Software 2018-05-20.rtf", "{\rtf1\ansi Terms of the test\par}")
-        App.GetType("SOLTEDOR.ELS.Mobile.ELS_MOBILE").GetField("WorkingDir").SetValue(Nothing, dir)
+        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "startjobs" & Guid.NewGuid().ToString("N"))
+        IO.Directory.CreateDirectory(IO.Path.Combine(dir, "Lizenz"))
+        Assert.Equal(0, symlink(IO.Path.Combine(IO.Path.GetDirectoryName(App.Location), "libsoltedorComDll32.so"), IO.Path.Combine(dir, "libsoltedorComDll32.so")))
+        IO.File.WriteAllText(IO.Path.Combine(dir, "Lizenz", "Nutzungsbedingungen ELS Software 2018-05-20.rtf"), "{\rtf1\ansi Terms of the test\par}")
+        App.GetType("SOLTEDOR.ELS.Mobile.ELS_MOBILE").GetField("WorkingDir").SetValue(Nothing, dir & "\")
         App.GetType("SOLTEDOR.ELS.Mobile.ELS_MOBILE").GetField("AppTitle").SetValue(Nothing, "ELSmobile")
-        Return dir
+        Return dir & "\"
     End Function
 
     ' Acts on the form named typeName once it is shown modally (and ready, when given); the timer is
