@@ -190,7 +190,7 @@ Public Class SetupJobsTests
                 Click(Ctl(f, "chkSingleClick"))
                 Ctl(f, "CMB_IrActisysPort").SelectedIndex = 4
                 Ctl(f, "CMB_IrPcPort").SelectedIndex = 1
-                Ctl(f, "TXT_IrPcPortAddress").Text = "192.168.1.20"
+                Ctl(f, "TXT_IrPcPortAddress").Text = "127.0.0.1"
                 Ctl(f, "CMB_TLPort").SelectedIndex = 2
                 Dim address As TextBox = Ctl(f, "TXT_TLPortAddress")
                 address.Text = "0A.0000FF12"
@@ -199,7 +199,7 @@ Public Class SetupJobsTests
                     address.Text = wrong
                     Assert.Equal(Drawing.Color.Red, address.BackColor)
                 Next
-                Assert.Equal({"TRUE", "TRUE", "COM5:", "NET (TCP/IP)", "192.168.1.20", "COM3:", "0A.0000FF12"},
+                Assert.Equal({"TRUE", "TRUE", "COM5:", "NET (TCP/IP)", "127.0.0.1", "COM3:", "0A.0000FF12"},
                              {reg("SOUND"), reg("SINGLECLICK"), reg("ACTISYS_COMPORT"), reg("PC_COMPORT"), reg("PC_COMPORTADDR"), reg("TLPORT"), reg("TLPORTADDR")})
                 Dim reader As CardReader = Globals.GetField("ActiveCardReader").GetValue(Nothing)
                 Assert.Equal(&HFF12, reader.SerialNumber)
@@ -221,7 +221,7 @@ Public Class SetupJobsTests
                 Assert.True(Ctl(f, "chkSingleClick").Checked)
                 Assert.Equal(4, Ctl(f, "CMB_IrActisysPort").SelectedIndex)
                 Assert.Equal(1, Ctl(f, "CMB_IrPcPort").SelectedIndex)
-                Assert.Equal("192.168.1.20", Ctl(f, "TXT_IrPcPortAddress").Text)
+                Assert.Equal("127.0.0.1", Ctl(f, "TXT_IrPcPortAddress").Text)
                 Assert.Equal(2, Ctl(f, "CMB_TLPort").SelectedIndex)
                 Assert.Equal("0A.0000FF12", Ctl(f, "TXT_TLPortAddress").Text)
 

@@ -90,7 +90,8 @@ Public Class StartJobsTests
         Return main
     End Function
 
-    ' Runs body and puts the program's registry key back as it was (the start writes LANGUAGE and CD-KEY).
+    ' Runs body on an empty program registry key and puts it back as it was (the start writes LANGUAGE
+    ' and CD-KEY).
     Private Shared Sub KeepingRegistry(ByVal body As Action)
         Dim saved As New Dictionary(Of String, Object)
         Using k As RegistryKey = Registry.CurrentUser.OpenSubKey(KeyPath)
@@ -98,6 +99,7 @@ Public Class StartJobsTests
                 For Each n As String In k.GetValueNames() : saved(n) = k.GetValue(n) : Next
             End If
         End Using
+        Registry.CurrentUser.DeleteSubKeyTree(KeyPath, False)
         Try
             body()
         Finally
@@ -188,6 +190,10 @@ Public Class StartJobsTests
                                             m.GetType().GetMethod("LVI_Menu_KeyUp", Inst).Invoke(m, {menuList, New KeyEventArgs(Keys.Enter)})
                                             DirectCast(Ctl(m, "BUT_Back"), Button).PerformClick()
                                         End Sub)
+                ' Under the test's timers Mono doesn't always raise Shown when the device list is shown a second
+                ' time (the running program does), so the second visit gets a new devicesF.
+                Dim forms As Object = App.GetType("SOLTEDOR.ELS.Mobile.My.MyProject").GetProperty("Forms", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
+                forms.devicesF = Nothing
                 main.GetType().GetMethod("Management_Show", Inst).Invoke(main, Nothing)
                 If menuItem = "CMSI06" Then
                     Assert.True(ToDoElementDBConnector.Exist(door, ToDoElementState.PCWROTEDATA))
