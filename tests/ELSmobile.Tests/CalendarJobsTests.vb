@@ -9,31 +9,12 @@ Imports SOLTEDOR.ELS.Mobile.Objects
 ' soltedorComDll32 replacement.
 <Collection("soltedorComDll32 database")>
 Public Class CalendarJobsTests
-    Private Declare Unicode Function DLL_OpenDatabase Lib "soltedorComDll32" (ByRef pathToDB As String) As Byte
     Private Shared ReadOnly App As Assembly = GetType(Device).Assembly
 
-    ' A new database in its own folder, with WorkingDir and AppTitle as the program's start sets them.
-    Private Shared Function OpenNewDatabase() As String
-        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "calendarjobs" & Guid.NewGuid().ToString("N")) & "/"
-        IO.Directory.CreateDirectory(dir)
-        App.GetType("SOLTEDOR.ELS.Mobile.ELS_MOBILE").GetField("WorkingDir").SetValue(Nothing, dir)
-        App.GetType("SOLTEDOR.ELS.Mobile.ELS_MOBILE").GetField("AppTitle").SetValue(Nothing, "ELSmobile")
-        Assert.Equal(1, CInt(DLL_OpenDatabase(dir)))
-        Return dir
+    ' For OnDialog: the form's Shown handler has run (set FormShown), which fills some forms.
+    Private Shared Function HasBeenShown(ByVal f As Form) As Boolean
+        Return CBool(f.GetType().GetField("FormShown", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f))
     End Function
-
-    ' Acts on the dialog named typeName once it is shown modally by the call that follows; with
-    ' afterShown, only once its Shown handler has run (set FormShown), which fills some forms.
-    Private Shared Sub OnDialog(ByVal typeName As String, ByVal act As Action(Of Form), Optional ByVal afterShown As Boolean = False)
-        Dim t As New Timer With {.Interval = 50}
-        AddHandler t.Tick, Sub()
-                               For Each f As Form In Application.OpenForms
-                                   If f.GetType().Name = typeName AndAlso f.Visible AndAlso (Not afterShown OrElse
-                                       CBool(f.GetType().GetField("FormShown", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f))) Then t.Stop() : act(f) : Exit For
-                               Next
-                           End Sub
-        t.Start()
-    End Sub
 
     ' Answers the next MsgBox (Mono's MessageBoxForm) with its first button and hands on its text.
     Private Shared Sub OnMessage(ByVal shown As Action(Of String))
@@ -43,20 +24,12 @@ Public Class CalendarJobsTests
                                    End Sub)
     End Sub
 
-    Private Shared Function Ctl(ByVal f As Form, ByVal name As String) As Control
-        Return f.Controls.Find(name, True)(0)
-    End Function
-
-    Private Shared Sub Handler(ByVal f As Object, ByVal name As String, ByVal e As EventArgs)
-        f.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, New Object() {f, e})
-    End Sub
-
     ' J13/J14: timezonesF lists the stored profile; the editor opened on it refuses an interval that
     ' ends before it starts, takes a second Monday interval, and Back with Save stores it in the
     ' database file; the list shows it.
     <Fact>
     Public Sub TimeZoneIsListedEditedAndKept()
-        Dim dir As String = OpenNewDatabase()
+        Dim dir As String = OpenNewDatabase("calendarjobs")
         Dim tz As New DeviceTimeZone(3)
         tz.Day0TimeZoneFromTo1 = New TimeZoneFromTo(8, 0, 12, 0)
         DeviceTimeZoneDBConnector.Save(tz)
@@ -84,7 +57,7 @@ Public Class CalendarJobsTests
                                            grid.CurrentCell = grid.Item(2, 0)
                                            OnDialog("frm_SaveChanges", Sub(s) DirectCast(Ctl(s, "BUT_Yes"), Button).PerformClick())
                                            DirectCast(Ctl(d, "BUT_back"), Button).PerformClick()
-                                       End Sub, True)
+                                       End Sub, AddressOf HasBeenShown)
             DirectCast(f.BUT_EditTimezones, Button).PerformClick()
             Assert.Equal("08:00-12:00", shown)
             Assert.Equal(Translation.Translate("txtWrongInterval"), message)
@@ -106,7 +79,7 @@ Public Class CalendarJobsTests
     ' with the program's message, and deletes it; the Delete key deletes the selected period.
     <Fact>
     Public Sub VacationsAreListedAddedChangedAndDeleted()
-        OpenNewDatabase()
+        OpenNewDatabase("calendarjobs")
         VacationDBConnector.Save(New Vacation(0, New DayMonthCenturyYear(1, 7, 20, 25), New DayMonthCenturyYear(31, 8, 20, 25)))
         Dim v As Object = Activator.CreateInstance(App.GetType("SOLTEDOR.ELS.Mobile.vacationsF"), True)
         v.Show()
@@ -165,7 +138,7 @@ Public Class CalendarJobsTests
     ' a double-click on a row selects that row's card.
     <Fact>
     Public Sub MasterCardListShowsTheStoredCardsAndSelectsOne()
-        OpenNewDatabase()
+        OpenNewDatabase("calendarjobs")
         Dim card = Function(uid As String) New MasterCard With {.TransponderType = TransponderType.HITAG1, .TransponderUID = uid, .Valid = True}
         TempMasterCardDBConnector.Save(card("7E7E7E7E"))
         MultiMasterCardDBConnector.Save(0, card("0A0A0A0A"))
@@ -190,7 +163,7 @@ Public Class CalendarJobsTests
                                                       [new] = rows(lv)
                                                       lv.Items(Array.IndexOf([new], "[001] 2C2C2C2C Door")).Selected = True
                                                       Handler(d, "ListViewNewMultiMasterCards_DoubleClick", EventArgs.Empty)
-                                                  End Sub, True)
+                                                  End Sub, AddressOf HasBeenShown)
             Assert.Equal(DialogResult.OK, f.ShowDialog())
             Assert.Equal({"[000] 7E7E7E7E"}, temp)
             Assert.Equal({"[001] 0A0A0A0A", "[002] 1B1B1B1B"}, multi)

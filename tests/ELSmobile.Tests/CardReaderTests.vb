@@ -8,13 +8,10 @@ Imports SOLTEDOR.ELS.Mobile.Enums
 ' and written; without a reader, or with one that doesn't answer, the calls fail.
 <Collection("soltedorComDll32 database")>
 Public Class CardReaderTests
-    Private Declare Unicode Function DLL_OpenDatabase Lib "soltedorComDll32" (ByRef pathToDB As String) As Byte
     Private Shared ReadOnly App As Assembly = GetType(HIDCardReader).Assembly
 
     Private Shared Function NewSession(ByVal reader As CardReader) As domcom5e.domcom
-        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "readertests" & Guid.NewGuid().ToString("N")) & "/"
-        IO.Directory.CreateDirectory(dir)
-        Assert.Equal(1, CInt(DLL_OpenDatabase(dir)))
+        OpenNewDatabase("readertests")
         Dim dc As Type = App.GetType("SOLTEDOR.ELS.Mobile.domcom")
         Assert.True(CBool(dc.GetMethod("Create_SoltedorCom").Invoke(Nothing, Nothing)))
         App.GetType("SOLTEDOR.ELS.Mobile.ELS_MOBILE").GetField("ActiveCardReader").SetValue(Nothing, reader)

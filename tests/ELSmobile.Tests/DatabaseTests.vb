@@ -8,16 +8,12 @@ Imports SOLTEDOR.ELS.Mobile.Objects
 ' classes: records saved, found, loaded and deleted, the callers' rules, and what DB_Save keeps.
 <Collection("soltedorComDll32 database")>
 Public Class DatabaseTests
-    Private Declare Unicode Function DLL_OpenDatabase Lib "soltedorComDll32" (ByRef pathToDB As String) As Byte
     Private Shared ReadOnly App As Assembly = GetType(Device).Assembly
     Private ReadOnly dir As String
 
     ' Each test on a new database in its own folder, opened as the program's start opens WorkingDir.
     Public Sub New()
-        dir = IO.Path.Combine(IO.Path.GetTempPath(), "dbtests" & Guid.NewGuid().ToString("N")) & "/"
-        IO.Directory.CreateDirectory(dir)
-        App.GetType("SOLTEDOR.ELS.Mobile.ELS_MOBILE").GetField("WorkingDir").SetValue(Nothing, dir)
-        Assert.Equal(1, CInt(DLL_OpenDatabase(dir)))
+        dir = OpenNewDatabase("dbtests")
     End Sub
 
     ' A device with its base record and extended readers (AreaID sits in the second part) is found by

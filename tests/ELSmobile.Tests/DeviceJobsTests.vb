@@ -9,26 +9,8 @@ Imports SOLTEDOR.ELS.Mobile.Objects
 ' replacement: the devices' context menu, the access list's context menu, the service report by radio.
 <Collection("soltedorComDll32 database")>
 Public Class DeviceJobsTests
-    Private Declare Unicode Function DLL_OpenDatabase Lib "soltedorComDll32" (ByRef pathToDB As String) As Byte
     Private Shared ReadOnly App As Assembly = GetType(Device).Assembly
     Private Const Flags As BindingFlags = BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance
-
-    Private Shared Sub OpenNewDatabase()
-        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "devicejobs" & Guid.NewGuid().ToString("N")) & "/"
-        IO.Directory.CreateDirectory(dir)
-        App.GetType("SOLTEDOR.ELS.Mobile.ELS_MOBILE").GetField("WorkingDir").SetValue(Nothing, dir)
-        App.GetType("SOLTEDOR.ELS.Mobile.ELS_MOBILE").GetField("AppTitle").SetValue(Nothing, "ELSmobile")
-        Assert.Equal(1, CInt(DLL_OpenDatabase(dir)))
-    End Sub
-
-    ' A form's member by name (Friend ones too), and a handler called as its event calls it.
-    Private Shared Function Member(ByVal f As Object, ByVal name As String) As Object
-        Return f.GetType().GetProperty(name, Flags).GetValue(f)
-    End Function
-
-    Private Shared Sub Handler(ByVal f As Object, ByVal name As String, ByVal sender As Object, ByVal e As EventArgs)
-        f.GetType().GetMethod(name, Flags).Invoke(f, New Object() {sender, e})
-    End Sub
 
     ' Answers the modal dialogs that the next call shows, in turn: each act gets the dialog and returns
     ' the text of the button to click (Nothing: the act clicked itself). A message box's text is added
@@ -64,7 +46,7 @@ Public Class DeviceJobsTests
     ' chosen in timezonesDialogF (stored zones and 32) goes to the selected transponders.
     <Fact>
     Public Sub ContextMenusShowDetailsChangeTimeZonesAndDeleteTheDevice()
-        OpenNewDatabase()
+        OpenNewDatabase("devicejobs")
         Dim dev As Device = Device.Create(71, &HD391, "Front door", Nothing)
         dev.Info.BatteryLevel = 2
         DeviceDBConnector.Save(dev)
@@ -92,7 +74,7 @@ Public Class DeviceJobsTests
             Dim access As ListBox = ed.LST_Access
             Dim index = Function(id As Integer) (From j In Enumerable.Range(0, access.Items.Count) Where CInt(CObj(access.Items(j)).ItemData) = id).First()
             access.SetSelected(index(trd(0)), True)
-            Handler(ed, "ContextMenuAccessList_Opening", Member(ed, "ContextMenuAccessList"), New CancelEventArgs())
+            Handler(ed, "ContextMenuAccessList_Opening", New CancelEventArgs(), Member(ed, "ContextMenuAccessList"))
             OnDialogs(shown, Click("OK"))
             DirectCast(Member(ed, "MI_AccessList_ShowDetails"), ToolStripMenuItem).PerformClick()
             Assert.Equal(Translation.Translate("txtTimezone") & ": 5" & vbCrLf & Translation.Translate("subSpecialFunction") & ": " & vbCrLf &
@@ -129,7 +111,7 @@ Public Class DeviceJobsTests
             Dim row As String = "DBID" & dev.ID.ToString("000")
             lv.Items(row).Selected = True
             Dim opening As New CancelEventArgs()
-            Handler(f, "cmsDevices_Opening", cms, opening)
+            Handler(f, "cmsDevices_Opening", opening, cms)
             Assert.False(opening.Cancel)
             Assert.Equal({"47.0000D391", "Front door"}, {cms.Items(0).Text, cut(cms.Items(1).Text)})
             Assert.False(cms.Items(11).Enabled)
@@ -137,7 +119,7 @@ Public Class DeviceJobsTests
             ' Details runs from the menu's timer, as after a click.
             OnDialogs(shown, Click("OK"))
             Dim n As Integer = shown.Count
-            Handler(f, "cmsDevices_ItemClicked", cms, New ToolStripItemClickedEventArgs(cms.Items(3)))
+            Handler(f, "cmsDevices_ItemClicked", New ToolStripItemClickedEventArgs(cms.Items(3)), cms)
             Dim until As Date = Now.AddSeconds(10)
             While shown.Count = n AndAlso Now < until
                 Application.DoEvents()
@@ -154,7 +136,7 @@ Public Class DeviceJobsTests
                 Assert.NotNull(DeviceDBConnector.Load(CByte(dev.ID)))
                 lv.Items(row).Selected = True
                 OnDialogs(shown, Click(answer))
-                Handler(f, "lvDevices_KeyDown", lv, New KeyEventArgs(Keys.Delete))
+                Handler(f, "lvDevices_KeyDown", New KeyEventArgs(Keys.Delete), lv)
                 Assert.Equal("47.0000D391" & vbCrLf & vbCrLf & Translation.Translate("txtDelDevice"), shown.Last())
             Next
             Assert.Null(DeviceDBConnector.Load(CByte(dev.ID)))
@@ -170,7 +152,7 @@ Public Class DeviceJobsTests
     ' lock's firmware version, service data (wake-ups, commands answered) and first 16 memory bytes.
     <Fact>
     Public Sub ServiceReportShowsTheRadioLocksFirmwareServiceDataAndMemory()
-        OpenNewDatabase()
+        OpenNewDatabase("devicejobs")
         Environment.SetEnvironmentVariable("STKCOM2_PORT", "STANDIN")
         Environment.SetEnvironmentVariable("STKCOM2_LOCK", Nothing)
         ' As a DEMO start leaves it: the demo master card in slot 0 (mainF_Load), the communication

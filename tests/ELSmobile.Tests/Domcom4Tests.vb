@@ -10,7 +10,6 @@ Imports SOLTEDOR.ELS.Mobile.Objects
 ' callers parse.
 <Collection("soltedorComDll32 database")>
 Public Class Domcom4Tests
-    Private Declare Unicode Function DLL_OpenDatabase Lib "soltedorComDll32" (ByRef pathToDB As String) As Byte
     Private Const Typ As String = "47" ' an ELS radio lock
     Private Const SNr As String = "0001E240"
     Private Shared ReadOnly App As Assembly = GetType(ELSProtocol).Assembly
@@ -96,9 +95,7 @@ Public Class Domcom4Tests
 
     <Fact>
     Public Sub HolidaysOfTheDatabaseGoToTheLockInOneFrame()
-        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "domcom4tests" & Guid.NewGuid().ToString("N")) & "/"
-        IO.Directory.CreateDirectory(dir)
-        Assert.Equal(1, CInt(DLL_OpenDatabase(dir)))
+        OpenNewDatabase("domcom4tests")
         HolidayDBConnector.Save(New Holiday(0, New DayMonthCenturyYear(25, 12, 20, 24)))
         HolidayDBConnector.Save(New Holiday(7, New DayMonthCenturyYear(1, 5, 20, 25)))
 

@@ -7,18 +7,12 @@ Imports SOLTEDOR.ELS.Mobile.Objects
 ' shows of the stored device, and what its handlers let Save store.
 <Collection("soltedorComDll32 database")>
 Public Class EditDevicesTests
-    Private Declare Unicode Function DLL_OpenDatabase Lib "soltedorComDll32" (ByRef pathToDB As String) As Byte
     Private Shared ReadOnly App As Assembly = GetType(Device).Assembly
 
     ' A new database holding one device of the given type (with info changed by setUp) and four
     ' transponders, the first with access; returns editDevicesF opened on the device.
     Private Shared Function OpenDevice(ByVal type As Byte, ByVal setUp As Action(Of Device), ByRef dev As Device, ByRef trd() As Integer) As Object
-        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "editdevices" & Guid.NewGuid().ToString("N")) & "/"
-        IO.Directory.CreateDirectory(dir)
-        ' As the program's start sets them: the database folder, and the name form settings are kept under.
-        App.GetType("SOLTEDOR.ELS.Mobile.ELS_MOBILE").GetField("WorkingDir").SetValue(Nothing, dir)
-        App.GetType("SOLTEDOR.ELS.Mobile.ELS_MOBILE").GetField("AppTitle").SetValue(Nothing, "ELSmobile")
-        Assert.Equal(1, CInt(DLL_OpenDatabase(dir)))
+        OpenNewDatabase("editdevices")
         dev = Device.Create(type, &H1234, "Door", Nothing)
         setUp(dev)
         DeviceDBConnector.Save(dev)
@@ -34,10 +28,6 @@ Public Class EditDevicesTests
         f.set_devID2edit(dev.ID)
         Return f
     End Function
-
-    Private Shared Sub Handler(ByVal f As Object, ByVal name As String)
-        f.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, New Object() {f, EventArgs.Empty})
-    End Sub
 
     Private Shared Function Saved(ByVal f As Object) As Boolean
         Return CBool(f.GetType().GetField("dataSaved", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f))
@@ -84,13 +74,7 @@ Public Class EditDevicesTests
             Assert.True(f.BUT_Save.Enabled)
 
             ' Back asks about the unsaved changes; Save in that dialog stores them.
-            Dim t As New Timer With {.Interval = 50}
-            AddHandler t.Tick, Sub()
-                                   For Each d As Form In Application.OpenForms
-                                       If d.GetType().Name = "frm_SaveChanges" AndAlso d.Visible Then t.Stop() : DirectCast(d.Controls.Find("BUT_Yes", True)(0), Button).PerformClick() : Exit For
-                                   Next
-                               End Sub
-            t.Start()
+            OnDialog("frm_SaveChanges", Sub(d) DirectCast(Ctl(d, "BUT_Yes"), Button).PerformClick())
             Handler(f, "btnBack_Click")
             Assert.Equal(DialogResult.OK, f.DialogResult)
 

@@ -7,29 +7,7 @@ Imports SOLTEDOR.ELS.Mobile.Connectors
 ' frm_Password, and the holidays kept with holidaysF/editholidaysF on the soltedorComDll32 replacement.
 <Collection("soltedorComDll32 database")>
 Public Class FormsTests
-    Private Declare Unicode Function DLL_OpenDatabase Lib "soltedorComDll32" (ByRef pathToDB As String) As Byte
     Private Shared ReadOnly App As Assembly = GetType(frm_Password).Assembly
-
-    Private Shared Sub OpenNewDatabase()
-        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "formstests" & Guid.NewGuid().ToString("N")) & "/"
-        IO.Directory.CreateDirectory(dir)
-        Assert.Equal(1, CInt(DLL_OpenDatabase(dir)))
-    End Sub
-
-    ' Acts on the dialog named typeName once it is shown modally by the call that follows.
-    Private Shared Sub OnDialog(ByVal typeName As String, ByVal act As Action(Of Form))
-        Dim t As New Timer With {.Interval = 50}
-        AddHandler t.Tick, Sub()
-                               For Each f As Form In Application.OpenForms
-                                   If f.GetType().Name = typeName AndAlso f.Visible Then t.Stop() : act(f) : Exit For
-                               Next
-                           End Sub
-        t.Start()
-    End Sub
-
-    Private Shared Function Ctl(ByVal f As Form, ByVal name As String) As Control
-        Return f.Controls.Find(name, True)(0)
-    End Function
 
     Private Shared Sub Answer(ByVal password As String, ByVal button As String)
         OnDialog("frm_Password", Sub(f)
@@ -40,7 +18,7 @@ Public Class FormsTests
 
     <Fact>
     Public Sub ManagementLoginAcceptsOnlyTheStoredPassword()
-        OpenNewDatabase()
+        OpenNewDatabase("formstests")
         Dim fns As Type = App.GetType("SOLTEDOR.ELS.Mobile.DLL_FUNCTIONS")
         Dim checkPassword As Func(Of Boolean) = Function() CBool(fns.GetMethod("checkPassword").Invoke(Nothing, Nothing))
         fns.GetMethod("setPassword").Invoke(Nothing, New Object() {"geheim"})
@@ -55,9 +33,8 @@ Public Class FormsTests
 
     <Fact>
     Public Sub HolidaysAreListedAddedChangedAndDeleted()
-        OpenNewDatabase()
+        OpenNewDatabase("formstests")
         Dim h As Object = Activator.CreateInstance(App.GetType("SOLTEDOR.ELS.Mobile.holidaysF"), True)
-        Dim handler = Function(name As String) h.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance)
         h.Show()
         Try
             Dim lst As ListView = h.LST_Holidays
@@ -76,7 +53,7 @@ Public Class FormsTests
                                               picker.Value = d
                                               DirectCast(Ctl(f, "BUT_Set"), Button).PerformClick()
                                           End Sub)
-                handler("LST_Holidays_DoubleClick").Invoke(h, New Object() {lst, EventArgs.Empty})
+                Handler(h, "LST_Holidays_DoubleClick", EventArgs.Empty, lst)
             Next
             Assert.Equal(New Date(2024, 12, 25), shown)
             Assert.Equal("06.01.31", lst.Items(2).SubItems(1).Text)
@@ -84,7 +61,7 @@ Public Class FormsTests
             Assert.Equal({6, 1, 20, 31}, {CInt(stored.Day.Day), stored.Day.Month, stored.Day.Century, stored.Day.Year})
 
             lst.Items(2).Selected = True
-            handler("LST_Holidays_KeyDown").Invoke(h, New Object() {lst, New KeyEventArgs(Keys.Delete)})
+            Handler(h, "LST_Holidays_KeyDown", New KeyEventArgs(Keys.Delete), lst)
             Assert.Equal(1, lst.Items(2).SubItems.Count)
             Assert.Null(HolidayDBConnector.Load(2))
         Finally

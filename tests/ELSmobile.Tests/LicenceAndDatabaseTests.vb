@@ -9,21 +9,10 @@ Imports SOLTEDOR.ELS.Mobile.Objects
 ' program's own handlers on the soltedorComDll32 replacement.
 <Collection("soltedorComDll32 database")>
 Public Class LicenceAndDatabaseTests
-    Private Declare Unicode Function DLL_OpenDatabase Lib "soltedorComDll32" (ByRef pathToDB As String) As Byte
     Private Declare Unicode Function DLL_CloseDatabase Lib "soltedorComDll32" () As Byte
     Private Declare Unicode Function PDA_PDAAUTHDONE Lib "soltedorComDll32" () As Int32
     Private Shared ReadOnly App As Assembly = GetType(Device).Assembly
     Private Shared ReadOnly ElsMobile As Type = App.GetType("SOLTEDOR.ELS.Mobile.ELS_MOBILE")
-
-    ' A new database in its own folder, opened as the program's start opens WorkingDir.
-    Private Shared Function OpenNewDatabase() As String
-        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "licencedb" & Guid.NewGuid().ToString("N")) & "/"
-        IO.Directory.CreateDirectory(dir)
-        ElsMobile.GetField("WorkingDir").SetValue(Nothing, dir)
-        ElsMobile.GetField("AppTitle").SetValue(Nothing, "ELSmobile")
-        Assert.Equal(1, CInt(DLL_OpenDatabase(dir)))
-        Return dir
-    End Function
 
     ' Runs a handler of f as its button's click does, answering the forms it shows in turn: each step acts
     ' on the first new visible form of its type (Mono's MessageBoxForm for MsgBox, DialogForm for a file dialog);
@@ -98,7 +87,7 @@ Public Class LicenceAndDatabaseTests
     ' program's own refusal, and neither the database nor the registry changes.
     <Fact>
     Public Sub DemoRefusesEveryLicensedJobAndChangesNothing()
-        Dim dir As String = OpenNewDatabase()
+        Dim dir As String = OpenNewDatabase("licencedb")
         ElsMobile.GetField("DEMO_MODE").SetValue(Nothing, PDA_PDAAUTHDONE() = 0)
         Assert.True(CBool(ElsMobile.GetField("DEMO_MODE").GetValue(Nothing)))
         Device.Create(21, &H1234, "Door", Nothing)
@@ -138,7 +127,7 @@ Public Class LicenceAndDatabaseTests
     ' start finds an empty database of version 83. Each asks for the restart.
     <Fact>
     Public Sub DatabaseIsBackedUpRestoredAndErased()
-        Dim dir As String = OpenNewDatabase()
+        Dim dir As String = OpenNewDatabase("licencedb")
         Dim kept As Transponder = SOLTEDOR.ELS.Mobile.TransponderDBConnector.Create(TransponderType.HITAG1, 11)
         Dim restart As String = Translation.Translate("txtRestart")
         Dim erasing As String = Translation.Translate("txtErasePDA"), sure As String = Translation.Translate("txtSure")

@@ -6,18 +6,13 @@ Imports SOLTEDOR.ELS.Mobile.Objects
 ' Management jobs on the soltedorComDll32 replacement, through the program's own forms.
 <Collection("soltedorComDll32 database")>
 Public Class ManagementJobsTests
-    Private Declare Unicode Function DLL_OpenDatabase Lib "soltedorComDll32" (ByRef pathToDB As String) As Byte
     Private Shared ReadOnly App As Assembly = GetType(Device).Assembly
 
     ' After a device is edited or deleted the list is built anew; the device selected before must be
     ' selected again (Enter edits and Delete deletes the selected row) also when an earlier slot is empty.
     <Fact>
     Public Sub DeviceListKeepsTheSelectedDeviceAfterAnEmptySlot()
-        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "mgmtjobs" & Guid.NewGuid().ToString("N")) & "/"
-        IO.Directory.CreateDirectory(dir)
-        App.GetType("SOLTEDOR.ELS.Mobile.ELS_MOBILE").GetField("WorkingDir").SetValue(Nothing, dir)
-        App.GetType("SOLTEDOR.ELS.Mobile.ELS_MOBILE").GetField("AppTitle").SetValue(Nothing, "ELSmobile")
-        Assert.Equal(1, CInt(DLL_OpenDatabase(dir)))
+        OpenNewDatabase("mgmtjobs")
         Dim devs As New List(Of Device)
         For i As Integer = 0 To 2
             devs.Add(Device.Create(21, &H100 + i, "Door " & i, Nothing))

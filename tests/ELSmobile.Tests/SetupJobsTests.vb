@@ -7,18 +7,9 @@ Imports SOLTEDOR.ELS.Mobile
 ' soltedorComDll32 replacement: what the forms store, and what they show when opened again.
 <Collection("soltedorComDll32 database")>
 Public Class SetupJobsTests
-    Private Declare Unicode Function DLL_OpenDatabase Lib "soltedorComDll32" (ByRef pathToDB As String) As Byte
     Private Shared ReadOnly App As Assembly = GetType(Translation).Assembly
     Private Shared ReadOnly Globals As Type = App.GetType("SOLTEDOR.ELS.Mobile.ELS_MOBILE")
     Private Const KeyPath As String = "Software\SOLTEDOR Sicherheitstechnik\ELSmobile"
-
-    Private Shared Sub OpenNewDatabase()
-        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "setupjobs" & Guid.NewGuid().ToString("N")) & "/"
-        IO.Directory.CreateDirectory(dir)
-        Globals.GetField("WorkingDir").SetValue(Nothing, dir)
-        Globals.GetField("AppTitle").SetValue(Nothing, "ELSmobile")
-        Assert.Equal(1, CInt(DLL_OpenDatabase(dir)))
-    End Sub
 
     ' The form named, shown as the program shows it (Load and Shown have run).
     Private Shared Function Open(ByVal name As String) As Form
@@ -27,15 +18,6 @@ Public Class SetupJobsTests
         Application.DoEvents()
         Return f
     End Function
-
-    Private Shared Function Ctl(ByVal f As Form, ByVal name As String) As Object
-        Return f.Controls.Find(name, True)(0)
-    End Function
-
-    ' A click as the user's (on Mono, setting Checked doesn't raise CheckStateChanged, which a click does).
-    Private Shared Sub Click(ByVal c As Control)
-        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
-    End Sub
 
     ' Runs act, answering the dialogs it shows in turn: each step gets the next newly shown form of its type
     ' (MessageBoxForm for MsgBox); all of them must have been shown.
@@ -89,7 +71,7 @@ Public Class SetupJobsTests
     ' boxes free while no password is set; a box changed in obgconfigF counts for this session only.
     <Fact>
     Public Sub OneButtonGoOffersTheStepsTickedInSetup()
-        OpenNewDatabase()
+        OpenNewDatabase("setupjobs")
         Dim setupNames() As String = {"chkDateTime", "CHK_Timezones", "CHK_Holidays", "CHK_Vacations", "CHK_Events", "CHK_Sps", "CHK_Transponders"}
         Dim obgNames() As String = {"chkTimeDate", "chkTimezones", "CHK_Holidays", "CHK_Vacations", "CHK_Events", "CHK_Sps", "CHK_Transponders"}
         Dim ticked() As Boolean = {True, False, True, False, False, True, True}
@@ -128,7 +110,7 @@ Public Class SetupJobsTests
     ' message and none is stored; "no password" removes it. userF opens on the option stored.
     <Fact>
     Public Sub PasswordIsSetRefusedOnMismatchAndRemoved()
-        OpenNewDatabase()
+        OpenNewDatabase("setupjobs")
         Dim passwordOK As FieldInfo = Globals.GetField("PasswordOK")
         Dim wasOK As Object = passwordOK.GetValue(Nothing)
         Dim said As New List(Of String)
@@ -166,94 +148,84 @@ Public Class SetupJobsTests
     ' the form TT.SSSSSSSS is refused (red) and the stored one kept.
     <Fact>
     Public Sub SetupShowsAgainWhatItStored()
-        OpenNewDatabase()
-        Dim saved As New Dictionary(Of String, Object)
-        Using k As RegistryKey = Registry.CurrentUser.OpenSubKey(KeyPath)
-            If k IsNot Nothing Then
-                For Each n As String In k.GetValueNames() : saved(n) = k.GetValue(n) : Next
-            End If
-        End Using
+        OpenNewDatabase("setupjobs")
         Dim names() As String = {"LANGUAGE", "Unloading", "SOUND", "SINGLECLICK"}
         Dim was() As Object = names.Select(Function(n) Globals.GetField(n).GetValue(Nothing)).ToArray()
         ' As at a start without the USB desk reader (an earlier test may have found the stand-in's).
         Dim hidReader As FieldInfo = GetType(HIDCardReader).GetField("hidELSCardReader", BindingFlags.NonPublic Or BindingFlags.Static)
         Dim hidWas As Object = hidReader.GetValue(Nothing)
         hidReader.SetValue(Nothing, Nothing)
-        Registry.CurrentUser.DeleteSubKeyTree(KeyPath, False)
-        Registry.CurrentUser.CreateSubKey(KeyPath).SetValue("LANGUAGE", "Deutsch")
-        Dim reg = Function(n As String) CStr(Registry.CurrentUser.OpenSubKey(KeyPath).GetValue(n))
-        Dim said As New List(Of String)
-        Try
-            Using f As Form = Open("configF")
-                Assert.Equal("Deutsch", Ctl(f, "BUT_SelLanguage").Text)
-                Click(Ctl(f, "chkSound"))
-                Click(Ctl(f, "chkSingleClick"))
-                Ctl(f, "CMB_IrActisysPort").SelectedIndex = 4
-                Ctl(f, "CMB_IrPcPort").SelectedIndex = 1
-                Ctl(f, "TXT_IrPcPortAddress").Text = "127.0.0.1"
-                Ctl(f, "CMB_TLPort").SelectedIndex = 2
-                Dim address As TextBox = Ctl(f, "TXT_TLPortAddress")
-                address.Text = "0A.0000FF12"
-                Assert.Equal(Drawing.Color.LightYellow, address.BackColor)
-                For Each wrong As String In {"0A-0000FF13", "0A.0000FG13"}
-                    address.Text = wrong
-                    Assert.Equal(Drawing.Color.Red, address.BackColor)
-                Next
-                Assert.Equal({"TRUE", "TRUE", "COM5:", "NET (TCP/IP)", "127.0.0.1", "COM3:", "0A.0000FF12"},
-                             {reg("SOUND"), reg("SINGLECLICK"), reg("ACTISYS_COMPORT"), reg("PC_COMPORT"), reg("PC_COMPORTADDR"), reg("TLPORT"), reg("TLPORTADDR")})
-                Dim reader As CardReader = Globals.GetField("ActiveCardReader").GetValue(Nothing)
-                Assert.Equal(&HFF12, reader.SerialNumber)
+        KeepingRegistry(
+            Sub()
+                Registry.CurrentUser.CreateSubKey(KeyPath).SetValue("LANGUAGE", "Deutsch")
+                Dim reg = Function(n As String) CStr(Registry.CurrentUser.OpenSubKey(KeyPath).GetValue(n))
+                Dim said As New List(Of String)
+                Try
+                    Using f As Form = Open("configF")
+                        Assert.Equal("Deutsch", Ctl(f, "BUT_SelLanguage").Text)
+                        Click(Ctl(f, "chkSound"))
+                        Click(Ctl(f, "chkSingleClick"))
+                        Ctl(f, "CMB_IrActisysPort").SelectedIndex = 4
+                        Ctl(f, "CMB_IrPcPort").SelectedIndex = 1
+                        Ctl(f, "TXT_IrPcPortAddress").Text = "127.0.0.1"
+                        Ctl(f, "CMB_TLPort").SelectedIndex = 2
+                        Dim address As TextBox = Ctl(f, "TXT_TLPortAddress")
+                        address.Text = "0A.0000FF12"
+                        Assert.Equal(Drawing.Color.LightYellow, address.BackColor)
+                        For Each wrong As String In {"0A-0000FF13", "0A.0000FG13"}
+                            address.Text = wrong
+                            Assert.Equal(Drawing.Color.Red, address.BackColor)
+                        Next
+                        Assert.Equal({"TRUE", "TRUE", "COM5:", "NET (TCP/IP)", "127.0.0.1", "COM3:", "0A.0000FF12"},
+                                     {reg("SOUND"), reg("SINGLECLICK"), reg("ACTISYS_COMPORT"), reg("PC_COMPORT"), reg("PC_COMPORTADDR"), reg("TLPORT"), reg("TLPORTADDR")})
+                        Dim reader As CardReader = Globals.GetField("ActiveCardReader").GetValue(Nothing)
+                        Assert.Equal(&HFF12, reader.SerialNumber)
 
-                ' Programmes #1-#4: hour 5+n, weekday n, events on odd, signalling on even ones.
-                Answering(Sub() Ctl(f, "BUT_EditDepassivation").PerformClick(),
-                          ("BatteryDepassivF", Sub(d)
-                                                   For n As Integer = 1 To 4
-                                                       Ctl(d, "cbHour" & n).SelectedIndex = 4 + n
-                                                       Ctl(d, "cbWeekday" & n).SelectedIndex = n
-                                                       Click(Ctl(d, If(n Mod 2 = 1, "chkServiceEvents", "chkSignaling") & n))
-                                                   Next
-                                                   Ctl(d, "btnSave").PerformClick()
-                                               End Sub))
-            End Using
+                        ' Programmes #1-#4: hour 5+n, weekday n, events on odd, signalling on even ones.
+                        Answering(Sub() Ctl(f, "BUT_EditDepassivation").PerformClick(),
+                                  ("BatteryDepassivF", Sub(d)
+                                                           For n As Integer = 1 To 4
+                                                               Ctl(d, "cbHour" & n).SelectedIndex = 4 + n
+                                                               Ctl(d, "cbWeekday" & n).SelectedIndex = n
+                                                               Click(Ctl(d, If(n Mod 2 = 1, "chkServiceEvents", "chkSignaling") & n))
+                                                           Next
+                                                           Ctl(d, "btnSave").PerformClick()
+                                                       End Sub))
+                    End Using
 
-            Using f As Form = Open("configF")
-                Assert.True(Ctl(f, "chkSound").Checked)
-                Assert.True(Ctl(f, "chkSingleClick").Checked)
-                Assert.Equal(4, Ctl(f, "CMB_IrActisysPort").SelectedIndex)
-                Assert.Equal(1, Ctl(f, "CMB_IrPcPort").SelectedIndex)
-                Assert.Equal("127.0.0.1", Ctl(f, "TXT_IrPcPortAddress").Text)
-                Assert.Equal(2, Ctl(f, "CMB_TLPort").SelectedIndex)
-                Assert.Equal("0A.0000FF12", Ctl(f, "TXT_TLPortAddress").Text)
+                    Using f As Form = Open("configF")
+                        Assert.True(Ctl(f, "chkSound").Checked)
+                        Assert.True(Ctl(f, "chkSingleClick").Checked)
+                        Assert.Equal(4, Ctl(f, "CMB_IrActisysPort").SelectedIndex)
+                        Assert.Equal(1, Ctl(f, "CMB_IrPcPort").SelectedIndex)
+                        Assert.Equal("127.0.0.1", Ctl(f, "TXT_IrPcPortAddress").Text)
+                        Assert.Equal(2, Ctl(f, "CMB_TLPort").SelectedIndex)
+                        Assert.Equal("0A.0000FF12", Ctl(f, "TXT_TLPortAddress").Text)
 
-                Dim shown As New List(Of Object)
-                Answering(Sub() Ctl(f, "BUT_EditDepassivation").PerformClick(),
-                          ("BatteryDepassivF", Sub(d)
-                                                   For n As Integer = 1 To 4
-                                                       shown.AddRange({Ctl(d, "cbHour" & n).Text, Ctl(d, "cbWeekday" & n).SelectedIndex,
-                                                                       Ctl(d, "chkServiceEvents" & n).Checked, Ctl(d, "chkSignaling" & n).Checked})
-                                                   Next
-                                                   Ctl(d, "btnBack").PerformClick()
-                                               End Sub))
-                Assert.Equal(New Object() {"06", 1, True, False, "07", 2, False, True, "08", 3, True, False, "09", 4, False, True}, shown.ToArray())
+                        Dim shown As New List(Of Object)
+                        Answering(Sub() Ctl(f, "BUT_EditDepassivation").PerformClick(),
+                                  ("BatteryDepassivF", Sub(d)
+                                                           For n As Integer = 1 To 4
+                                                               shown.AddRange({Ctl(d, "cbHour" & n).Text, Ctl(d, "cbWeekday" & n).SelectedIndex,
+                                                                               Ctl(d, "chkServiceEvents" & n).Checked, Ctl(d, "chkSignaling" & n).Checked})
+                                                           Next
+                                                           Ctl(d, "btnBack").PerformClick()
+                                                       End Sub))
+                        Assert.Equal(New Object() {"06", 1, True, False, "07", 2, False, True, "08", 3, True, False, "09", 4, False, True}, shown.ToArray())
 
-                ' Last: a language change asks for a restart and saves (closes) the database.
-                Answering(Sub() Ctl(f, "BUT_SelLanguage").PerformClick(), ("languageF", Sub(d) Click(Ctl(d, "LAB_English"))), Ok(said))
-                Assert.Equal({Translation.Translate("txtRestart")}, said)
-                Assert.Equal(DialogResult.OK, f.DialogResult)
-            End Using
-            Using f As Form = Open("configF")
-                Assert.Equal("English", Ctl(f, "BUT_SelLanguage").Text)
-            End Using
-        Finally
-            hidReader.SetValue(Nothing, hidWas)
-            For i As Integer = 0 To names.Length - 1 : Globals.GetField(names(i)).SetValue(Nothing, was(i)) : Next
-            Translation.ActiveResourcenManager = Nothing
-            Registry.CurrentUser.DeleteSubKeyTree(KeyPath, False)
-            If saved.Count > 0 Then
-                Using k As RegistryKey = Registry.CurrentUser.CreateSubKey(KeyPath)
-                    For Each p In saved : k.SetValue(p.Key, p.Value) : Next
-                End Using
-            End If
-        End Try
+                        ' Last: a language change asks for a restart and saves (closes) the database.
+                        Answering(Sub() Ctl(f, "BUT_SelLanguage").PerformClick(), ("languageF", Sub(d) Click(Ctl(d, "LAB_English"))), Ok(said))
+                        Assert.Equal({Translation.Translate("txtRestart")}, said)
+                        Assert.Equal(DialogResult.OK, f.DialogResult)
+                    End Using
+                    Using f As Form = Open("configF")
+                        Assert.Equal("English", Ctl(f, "BUT_SelLanguage").Text)
+                    End Using
+                Finally
+                    hidReader.SetValue(Nothing, hidWas)
+                    For i As Integer = 0 To names.Length - 1 : Globals.GetField(names(i)).SetValue(Nothing, was(i)) : Next
+                    Translation.ActiveResourcenManager = Nothing
+                End Try
+            End Sub)
     End Sub
 End Class

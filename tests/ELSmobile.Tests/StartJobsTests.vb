@@ -11,7 +11,6 @@ Imports SOLTEDOR.ELS.Mobile.Objects
 ' start, the to-do list kept from the device menu, and Info with the terms of use.
 <Collection("soltedorComDll32 database")>
 Public Class StartJobsTests
-    Private Declare Unicode Function DLL_OpenDatabase Lib "soltedorComDll32" (ByRef pathToDB As String) As Byte
     <DllImport("libc")>
     Private Shared Function symlink(ByVal target As String, ByVal linkPath As String) As Integer
     End Function
@@ -34,23 +33,6 @@ Public Class StartJobsTests
         App.GetType("SOLTEDOR.ELS.Mobile.ELS_MOBILE").GetField("WorkingDir").SetValue(Nothing, dir & "\")
         App.GetType("SOLTEDOR.ELS.Mobile.ELS_MOBILE").GetField("AppTitle").SetValue(Nothing, "ELSmobile")
         Return dir & "\"
-    End Function
-
-    ' Acts on the form named typeName once it is shown modally (and ready, when given); the timer is
-    ' returned so that a test can stop it when the form may not come.
-    Private Shared Function OnDialog(ByVal typeName As String, ByVal act As Action(Of Form), Optional ByVal ready As Func(Of Form, Boolean) = Nothing) As Timer
-        Dim t As New Timer With {.Interval = 50}
-        AddHandler t.Tick, Sub()
-                               For Each f As Form In Application.OpenForms
-                                   If f.GetType().Name = typeName AndAlso f.Visible AndAlso (ready Is Nothing OrElse ready(f)) Then t.Stop() : act(f) : Exit For
-                               Next
-                           End Sub
-        t.Start()
-        Return t
-    End Function
-
-    Private Shared Function Ctl(ByVal f As Form, ByVal name As String) As Control
-        Return f.Controls.Find(name, True)(0)
     End Function
 
     ' Lets the dialog's own events (Shown, its timers) run until done is true, at most 5 s.
@@ -85,32 +67,10 @@ Public Class StartJobsTests
                              f.Controls.OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick()
                          End Sub)
         Dim main As Form = CType(Activator.CreateInstance(App.GetType("SOLTEDOR.ELS.Mobile.mainF"), True), Form)
-        main.GetType().GetMethod("mainF_Load", Inst).Invoke(main, {main, EventArgs.Empty})
+        Handler(main, "mainF_Load")
         prompt = p : defaultKey = d
         Return main
     End Function
-
-    ' Runs body on an empty program registry key and puts it back as it was (the start writes LANGUAGE
-    ' and CD-KEY).
-    Private Shared Sub KeepingRegistry(ByVal body As Action)
-        Dim saved As New Dictionary(Of String, Object)
-        Using k As RegistryKey = Registry.CurrentUser.OpenSubKey(KeyPath)
-            If k IsNot Nothing Then
-                For Each n As String In k.GetValueNames() : saved(n) = k.GetValue(n) : Next
-            End If
-        End Using
-        Registry.CurrentUser.DeleteSubKeyTree(KeyPath, False)
-        Try
-            body()
-        Finally
-            Registry.CurrentUser.DeleteSubKeyTree(KeyPath, False)
-            If saved.Count > 0 Then
-                Using k As RegistryKey = Registry.CurrentUser.CreateSubKey(KeyPath)
-                    For Each p In saved : k.SetValue(p.Key, p.Value) : Next
-                End Using
-            End If
-        End Try
-    End Sub
 
     ' J02: at the start the CD key prompt offers DEMO; a key that isn't one ends the start with the
     ' program's message and creates nothing; the default DEMO creates the demo locks and cards, the demo
@@ -177,9 +137,9 @@ Public Class StartJobsTests
                                             OnDialog("devicesF", Sub(d)
                                                                      Dim lv As ListView = Ctl(d, "lvDevices")
                                                                      lv.Items("DBID" & door.ID.ToString("000")).Selected = True
-                                                                     Dim menu As ContextMenuStrip = d.GetType().GetProperty("cmsDevices", Inst).GetValue(d)
+                                                                     Dim menu As ContextMenuStrip = Member(d, "cmsDevices")
                                                                      ' Mono's PerformClick on a menu item doesn't raise the menu's ItemClicked.
-                                                                     d.GetType().GetMethod("cmsDevices_ItemClicked", Inst).Invoke(d, {menu, New ToolStripItemClickedEventArgs(menu.Items(menuItem))})
+                                                                     Handler(d, "cmsDevices_ItemClicked", New ToolStripItemClickedEventArgs(menu.Items(menuItem)), menu)
                                                                      Dim t As Timer = CObj(d).TimerMenuAction
                                                                      WaitFor(Function() Not t.Enabled)
                                                                      DirectCast(Ctl(d, "btnBack"), Button).PerformClick()
@@ -187,7 +147,7 @@ Public Class StartJobsTests
                                                      Function(d) d.Cursor Is Cursors.Default AndAlso CType(Ctl(d, "lvDevices"), ListView).Items.Count = 2)
                                             Dim menuList As ListView = Ctl(m, "LVI_Menu")
                                             menuList.Items(3).Focused = True
-                                            m.GetType().GetMethod("LVI_Menu_KeyUp", Inst).Invoke(m, {menuList, New KeyEventArgs(Keys.Enter)})
+                                            Handler(m, "LVI_Menu_KeyUp", New KeyEventArgs(Keys.Enter), menuList)
                                             DirectCast(Ctl(m, "BUT_Back"), Button).PerformClick()
                                         End Sub)
                 ' Under the test's timers Mono doesn't always raise Shown when the device list is shown a second
@@ -238,7 +198,7 @@ Public Class StartJobsTests
                                           DirectCast(Ctl(f, "BTN_TermsofUse"), Button).PerformClick()
                                           DirectCast(Ctl(f, "btnBack"), Button).PerformClick()
                                       End Sub)
-                    main.GetType().GetMethod("btnInfo_Click", Inst).Invoke(main, {main, EventArgs.Empty})
+                    Handler(main, "btnInfo_Click")
                 Finally
                     If msg IsNot Nothing Then msg.Stop()
                     main.Dispose()

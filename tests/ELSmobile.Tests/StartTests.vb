@@ -1,6 +1,5 @@
 Imports System.Reflection
 Imports System.Windows.Forms
-Imports Microsoft.Win32
 Imports SOLTEDOR.ELS.Mobile
 Imports SOLTEDOR.ELS.Mobile.Connectors
 Imports SOLTEDOR.ELS.Mobile.Enums
@@ -9,9 +8,7 @@ Imports SOLTEDOR.ELS.Mobile.Enums
 ' choice, Translate's lookup and fall-back, and the database migrations run at start.
 <Collection("soltedorComDll32 database")>
 Public Class StartTests
-    Private Declare Unicode Function DLL_OpenDatabase Lib "soltedorComDll32" (ByRef pathToDB As String) As Byte
     Private Shared ReadOnly App As Assembly = GetType(Translation).Assembly
-    Private Const KeyPath As String = "Software\SOLTEDOR Sicherheitstechnik\ELSmobile"
 
     Private Shared Function Run(ByVal moduleName As String, ByVal name As String, ParamArray args() As Object) As Object
         Return App.GetType("SOLTEDOR.ELS.Mobile." & moduleName).GetMethod(name).Invoke(Nothing, args)
@@ -21,36 +18,25 @@ Public Class StartTests
     ' with German; the next Translate then reads German.
     <Fact>
     Public Sub FirstStart_KeyIsCreatedAndTheChosenLanguageIsKept()
-        Dim saved As New Dictionary(Of String, Object)
-        Using k As RegistryKey = Registry.CurrentUser.OpenSubKey(KeyPath)
-            If k IsNot Nothing Then
-                For Each n As String In k.GetValueNames() : saved(n) = k.GetValue(n) : Next
-            End If
-        End Using
-        Registry.CurrentUser.DeleteSubKeyTree(KeyPath, False)
-        Try
-            Assert.Equal("", Run("FUNCTIONS1", "readReg", "LANGUAGE"))
-            Assert.False(CBool(Run("FUNCTIONS1", "addReg", "LANGUAGE", "Deutsch")))
-            Assert.True(CBool(Run("REGISTRY1", "CreateNewUserKey", "Software", "SOLTEDOR Sicherheitstechnik")))
-            Assert.True(CBool(Run("REGISTRY1", "CreateNewUserKey", "Software\SOLTEDOR Sicherheitstechnik", "ELSmobile")))
-            Using f As Form = CType(Activator.CreateInstance(App.GetType("SOLTEDOR.ELS.Mobile.languageF"), True), Form)
-                Dim german As Control = f.Controls.Find("LAB_German", True)(0)
-                GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(german, {EventArgs.Empty})
-                Assert.Equal(DialogResult.OK, f.DialogResult)
-            End Using
-            Assert.Equal("Deutsch", Run("FUNCTIONS1", "readReg", "LANGUAGE"))
-            Assert.Equal("GR", App.GetType("SOLTEDOR.ELS.Mobile.ELS_MOBILE").GetField("LANGUAGE").GetValue(Nothing))
-            Translation.ActiveResourcenManager = Nothing
-            Assert.Equal("Programm beenden?", Translation.Translate("txtQuit"))
-        Finally
-            Translation.ActiveResourcenManager = Nothing
-            Registry.CurrentUser.DeleteSubKeyTree(KeyPath, False)
-            If saved.Count > 0 Then
-                Using k As RegistryKey = Registry.CurrentUser.CreateSubKey(KeyPath)
-                    For Each p In saved : k.SetValue(p.Key, p.Value) : Next
-                End Using
-            End If
-        End Try
+        KeepingRegistry(
+            Sub()
+                Try
+                    Assert.Equal("", Run("FUNCTIONS1", "readReg", "LANGUAGE"))
+                    Assert.False(CBool(Run("FUNCTIONS1", "addReg", "LANGUAGE", "Deutsch")))
+                    Assert.True(CBool(Run("REGISTRY1", "CreateNewUserKey", "Software", "SOLTEDOR Sicherheitstechnik")))
+                    Assert.True(CBool(Run("REGISTRY1", "CreateNewUserKey", "Software\SOLTEDOR Sicherheitstechnik", "ELSmobile")))
+                    Using f As Form = CType(Activator.CreateInstance(App.GetType("SOLTEDOR.ELS.Mobile.languageF"), True), Form)
+                        Click(Ctl(f, "LAB_German"))
+                        Assert.Equal(DialogResult.OK, f.DialogResult)
+                    End Using
+                    Assert.Equal("Deutsch", Run("FUNCTIONS1", "readReg", "LANGUAGE"))
+                    Assert.Equal("GR", App.GetType("SOLTEDOR.ELS.Mobile.ELS_MOBILE").GetField("LANGUAGE").GetValue(Nothing))
+                    Translation.ActiveResourcenManager = Nothing
+                    Assert.Equal("Programm beenden?", Translation.Translate("txtQuit"))
+                Finally
+                    Translation.ActiveResourcenManager = Nothing
+                End Try
+            End Sub)
     End Sub
 
     ' A known key gives its text in the language asked for; a sentence, an unknown event number and an
@@ -81,10 +67,7 @@ Public Class StartTests
     <InlineData(1, "12345678")>
     <InlineData(5, Nothing)>
     Public Sub Migrations_From83_ReachVersion86(ByVal cardVersion As Byte, ByVal expectedSlot0 As String)
-        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "starttests" & Guid.NewGuid().ToString("N")) & "/"
-        IO.Directory.CreateDirectory(dir)
-        App.GetType("SOLTEDOR.ELS.Mobile.ELS_MOBILE").GetField("WorkingDir").SetValue(Nothing, dir)
-        Assert.Equal(1, CInt(DLL_OpenDatabase(dir)))
+        OpenNewDatabase("starttests")
         DB_SetVersion(83)
         Dim card As New MasterCard With {.TransponderType = TransponderType.HITAG1, .TransponderUID = "12345678",
             .SpezialTransponderType = SpezialTransponderTypeMifare.MasterCard, .Version = cardVersion, .Valid = True}

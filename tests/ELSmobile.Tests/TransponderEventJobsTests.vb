@@ -10,33 +10,19 @@ Imports SOLTEDOR.ELS.Mobile.Objects
 ' devicesF and Events1F on the soltedorComDll32 replacement, answering the dialogs they show.
 <Collection("soltedorComDll32 database")>
 Public Class TransponderEventJobsTests
-    Private Declare Unicode Function DLL_OpenDatabase Lib "soltedorComDll32" (ByRef pathToDB As String) As Byte
     Private Shared ReadOnly App As Assembly = GetType(Device).Assembly
     ' What went wrong inside a dialog's answer; the dialog is closed and the test fails after it.
     Private failure As Exception
 
     ' A new database with a lock (type 28) and the transponder Peter Pan, as the program's start
     ' sets the folder and the title the form settings are kept under; returns the folder.
-    Private Shared Function OpenNewDatabase(ByRef dev As Device, ByRef pan As Transponder) As String
-        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "trdevtjobs" & Guid.NewGuid().ToString("N")) & "/"
-        IO.Directory.CreateDirectory(dir)
-        App.GetType("SOLTEDOR.ELS.Mobile.ELS_MOBILE").GetField("WorkingDir").SetValue(Nothing, dir)
-        App.GetType("SOLTEDOR.ELS.Mobile.ELS_MOBILE").GetField("AppTitle").SetValue(Nothing, "ELSmobile")
-        Assert.Equal(1, CInt(DLL_OpenDatabase(dir)))
+    Private Shared Function OpenDatabaseWithLockAndPan(ByRef dev As Device, ByRef pan As Transponder) As String
+        Dim dir As String = OpenNewDatabase("trdevtjobs")
         dev = Device.Create(&H28, &H1234, "Front door", Nothing)
         pan = TransponderDBConnector.Create(TransponderType.HITAG1, &H1234ABCD)
         pan.Surname = "Pan" : pan.FirstName = "Peter"
         TransponderDBConnector.Save(pan)
         Return dir
-    End Function
-
-    Private Shared Sub Handler(ByVal f As Object, ByVal name As String, ByVal e As EventArgs)
-        f.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, New Object() {f, e})
-    End Sub
-
-    ' A Friend control or component of a form (late binding sees only Public ones).
-    Private Shared Function Friendly(ByVal f As Object, ByVal name As String) As Object
-        Return f.GetType().GetProperty(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)
     End Function
 
     ' Acts on the dialog named typeName once the call that follows shows it modally.
@@ -74,7 +60,7 @@ Public Class TransponderEventJobsTests
     <Fact>
     Public Sub TranspondersAreListedShownEditedAndDeleted()
         Dim dev As Device = Nothing, pan As Transponder = Nothing
-        OpenNewDatabase(dev, pan)
+        OpenDatabaseWithLockAndPan(dev, pan)
         Dim hook As Transponder = TransponderDBConnector.Create(TransponderType.HITAG2, 7)
         hook.Surname = "Hook" : hook.FirstName = "" : TransponderDBConnector.Save(hook)
 
@@ -83,7 +69,7 @@ Public Class TransponderEventJobsTests
         f.Show()
         Try
             Application.DoEvents()
-            Dim lv As ListView = Friendly(f, "lvTransponders")
+            Dim lv As ListView = Member(f, "lvTransponders")
             Assert.Equal({"01.1234ABCD", "00.00000007"}, (From i As ListViewItem In lv.Items Select i.Text).ToArray())
             Assert.Equal({"Pan, Peter", "Hook"}, (From i As ListViewItem In lv.Items Select i.SubItems(1).Text).ToArray())
             Assert.Equal("(2)", f.txtTrspCnt.Text)
@@ -92,7 +78,7 @@ Public Class TransponderEventJobsTests
             lv.Items(0).Selected = True
             Handler(f, "cmsTransponder_Opening", New CancelEventArgs())
             OnMessage(texts)
-            Handler(f, "cmsTransponder_ItemClicked", New ToolStripItemClickedEventArgs(CType(Friendly(f, "cmsTransponder"), ContextMenuStrip).Items("CMSI03")))
+            Handler(f, "cmsTransponder_ItemClicked", New ToolStripItemClickedEventArgs(CType(Member(f, "cmsTransponder"), ContextMenuStrip).Items("CMSI03")))
             Handler(f, "TIM_MenuAction_Tick", EventArgs.Empty)
             Assert.Contains("01.1234ABCD", texts(0))
             Assert.Contains(Translation.Translate("txtHitag1"), texts(0))
@@ -104,8 +90,8 @@ Public Class TransponderEventJobsTests
                                               lockShown = (From o As Object In CType(e.LST_NoAccess.Items, IEnumerable) Select CStr(o.ToString()).TrimEnd(ChrW(0))).ToArray()
                                               e.TXT_Lastname.Text = "Smith"
                                               e.TXT_Firstname.Text = "Anna"
-                                              CType(Friendly(e, "DTP_from"), DateTimePicker).Value = New Date(2025, 3, 1, 8, 12, 0)
-                                              CType(Friendly(e, "DTP_to"), DateTimePicker).Value = New Date(2026, 2, 28, 17, 0, 0)
+                                              CType(Member(e, "DTP_from"), DateTimePicker).Value = New Date(2025, 3, 1, 8, 12, 0)
+                                              CType(Member(e, "DTP_to"), DateTimePicker).Value = New Date(2026, 2, 28, 17, 0, 0)
                                               e.LST_NoAccess.SetSelected(0, True)
                                               Handler(e, "BUT_Add_Click", EventArgs.Empty)
                                               OnDialog("frm_SaveChanges", Sub(q) DirectCast(q.Controls.Find("BUT_Yes", True)(0), Button).PerformClick())
@@ -145,7 +131,7 @@ Public Class TransponderEventJobsTests
     <Fact>
     Public Sub StoredEventsAreShownExportedAndDeleted()
         Dim dev As Device = Nothing, pan As Transponder = Nothing
-        Dim dir As String = OpenNewDatabase(dev, pan)
+        Dim dir As String = OpenDatabaseWithLockAndPan(dev, pan)
         ' As the lock sends them: code (1 door), info (tax code 1 open, 0 closed), seconds since
         ' 1970 low byte first, transponder type and UID.
         Dim events(2000) As DatasetEvent
@@ -160,16 +146,16 @@ Public Class TransponderEventJobsTests
         Dim evf As Form = Nothing
         f.Show()
         Try
-            Dim cms As ContextMenuStrip = Friendly(f, "cmsDevices")
-            CType(Friendly(f, "lvDevices"), ListView).Items(0).Selected = True
+            Dim cms As ContextMenuStrip = Member(f, "cmsDevices")
+            CType(Member(f, "lvDevices"), ListView).Items(0).Selected = True
             Handler(f, "cmsDevices_Opening", New CancelEventArgs())
             Assert.True(cms.Items(13).Enabled)
 
             Dim rows()() As String = Nothing, title As String = Nothing, texts As New List(Of String), nodesLeft As Integer = -1
             OnDialog("Events1F", Sub(e As Object)
                                      evf = e
-                                     title = CType(Friendly(e, "TXT_DeviceName"), Label).Text
-                                     rows = (From i As ListViewItem In CType(Friendly(e, "LvEventList"), ListView).Items
+                                     title = CType(Member(e, "TXT_DeviceName"), Label).Text
+                                     rows = (From i As ListViewItem In CType(Member(e, "LvEventList"), ListView).Items
                                              Select (From s As ListViewItem.ListViewSubItem In i.SubItems Select s.Text).ToArray()).ToArray()
                                      ' Export from the event list's menu; the save dialog gets a name without extension.
                                      OnDialog("DialogForm", Sub(d)
@@ -177,11 +163,11 @@ Public Class TransponderEventJobsTests
                                                                 name.Text = "events"
                                                                 DirectCast(d.AcceptButton, Button).PerformClick()
                                                             End Sub)
-                                     Handler(e, "CmsEvents_ItemClicked", New ToolStripItemClickedEventArgs(CType(Friendly(e, "cmsEvents"), ContextMenuStrip).Items(0)))
+                                     Handler(e, "CmsEvents_ItemClicked", New ToolStripItemClickedEventArgs(CType(Member(e, "cmsEvents"), ContextMenuStrip).Items(0)))
                                      Handler(e, "TimerMenuAction_Tick", EventArgs.Empty)
                                      ' Delete on the lock's node, selected as the form opened.
                                      OnMessage(texts)
-                                     Dim tree As TreeView = Friendly(e, "TvDevices")
+                                     Dim tree As TreeView = Member(e, "TvDevices")
                                      Handler(e, "DeviceTree_KeyDown", New KeyEventArgs(Keys.Delete))
                                      nodesLeft = tree.Nodes.Count
                                      Handler(e, "BtnBack_Click", EventArgs.Empty)
