@@ -774,6 +774,7 @@ namespace belvara
             // of that wait is ignored.
             if (!DeviceIsConnected)
             {
+                ResponseReceivedCompleteEvent.Reset();
                 SOLTEDORBluetoothLEDevice SOLTEDORDeviceToConnect = null;
                 List<SOLTEDORBluetoothLEDevice> foundDevices = FindDevices();
 
@@ -799,12 +800,11 @@ namespace belvara
 
         private bool WaitForResponseFromDevice(int maxWaitTime = 2050)
         {
-            // Reset first so an earlier completion does not end this wait.
-            ResponseReceivedCompleteEvent.Reset();
-
+            // The event is reset before the exchange starts, so an earlier completion does not end this wait.
             if (!ResponseReceivedCompleteEvent.WaitOne(maxWaitTime + testTimeoutoffset))
             {
                 SOLTEDORBleHelper.LoggerLog("Timeout while waiting for Response.", "ResponseReceivedCompleteEvent");
+                isDeviceRequest = false;
                 // On timeout the collected slots are discarded, so the caller merges an empty
                 // response.
                 receivePacketsData = new byte[0][];
@@ -882,10 +882,8 @@ namespace belvara
 
         private bool WaitForReceiveAcknowledgement()
         {
-            // ManualResetEvent: reset here, otherwise an acknowledgement from an earlier exchange
-            // would satisfy this wait at once.
-            ReceiveAcknowledgementEvent.Reset();
-
+            // ManualResetEvent: reset before the packets are written, so an earlier acknowledgement
+            // does not satisfy this wait and this one is not lost.
             if (!ReceiveAcknowledgementEvent.WaitOne(1000 + testTimeoutoffset))
             {
                 SOLTEDORBleHelper.LoggerLog(string.Format("Timeout: Receive Acknowledgement is missing."));
@@ -899,6 +897,8 @@ namespace belvara
             SOLTEDORBleHelper.LoggerLog("send data = " + BitConverter.ToString(data));
 
             bool successfullWrited;
+            ReceiveAcknowledgementEvent.Reset();
+            ResponseReceivedCompleteEvent.Reset();
             // The data is split into chunks with at most 18 bytes of data each and written without
             // response. One acknowledgement is awaited after the last chunk, not one per chunk.
             foreach (byte[] dataToSend in SOLTEDORBleHelper.SplitByteArrayIntoBlePackets(data, 18))
