@@ -5,7 +5,7 @@ Imports SOLTEDOR.ELS.Mobile.Connectors
 Imports SOLTEDOR.ELS.Mobile.Enums
 Imports SOLTEDOR.ELS.Mobile.Objects
 
-' Time zones, vacations and the master card list (issue 18) through the program's own forms on the
+' Time zones, vacations and the master card list through the program's own forms on the
 ' soltedorComDll32 replacement.
 <Collection("soltedorComDll32 database")>
 Public Class CalendarJobsTests
@@ -24,7 +24,7 @@ Public Class CalendarJobsTests
                                    End Sub)
     End Sub
 
-    ' J13/J14: timezonesF lists the stored profile; the editor opened on it refuses an interval that
+    ' timezonesF lists the stored profile; the editor opened on it refuses an interval that
     ' ends before it starts, takes a second Monday interval, and Back with Save stores it in the
     ' database file; the list shows it.
     <Fact>
@@ -74,7 +74,7 @@ Public Class CalendarJobsTests
         End Try
     End Sub
 
-    ' J15-J17: vacationsF lists the stored periods; the editor opened by a double-click adds a period
+    ' vacationsF lists the stored periods; the editor opened by a double-click adds a period
     ' in an empty slot, shows it when opened again and changes it, refuses an end before the start
     ' with the program's message, and deletes it; the Delete key deletes the selected period.
     <Fact>

@@ -3,7 +3,7 @@ Imports SOLTEDOR.ELS.Mobile
 Imports SOLTEDOR.ELS.Mobile.Connectors
 Imports SOLTEDOR.ELS.Mobile.Enums
 
-' The USB desk reader (issue 12) through 002's own code, HIDCardReader.Init and MifareProtocol, on the reader
+' The USB desk reader through 002's own code, HIDCardReader.Init and MifareProtocol, on the reader
 ' stand-in behind DOMHID (attached with DOMHID_DESK_READER=1): the start sets it up, the master card is read
 ' and written; without a reader, or with one that doesn't answer, the calls fail.
 <Collection("soltedorComDll32 database")>

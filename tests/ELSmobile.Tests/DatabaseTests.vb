@@ -4,7 +4,7 @@ Imports SOLTEDOR.ELS.Mobile.Connectors
 Imports SOLTEDOR.ELS.Mobile.Enums
 Imports SOLTEDOR.ELS.Mobile.Objects
 
-' The program's database on the soltedorComDll32 replacement (issue 9), through 002's own connector
+' The program's database on the soltedorComDll32 replacement, through 002's own connector
 ' classes: records saved, found, loaded and deleted, the callers' rules, and what DB_Save keeps.
 <Collection("soltedorComDll32 database")>
 Public Class DatabaseTests

@@ -5,7 +5,7 @@ Imports SOLTEDOR.ELS.Mobile
 Imports SOLTEDOR.ELS.Mobile.Connectors
 Imports SOLTEDOR.ELS.Mobile.Objects
 
-' Lock device jobs (issue 18) through devicesF, editDevicesF and serviceF on the soltedorComDll32
+' Lock device jobs through devicesF, editDevicesF and serviceF on the soltedorComDll32
 ' replacement: the devices' context menu, the access list's context menu, the service report by radio.
 <Collection("soltedorComDll32 database")>
 Public Class DeviceJobsTests
@@ -40,9 +40,9 @@ Public Class DeviceJobsTests
         Return Function(f) button
     End Function
 
-    ' J24, J28 on devicesF's context menu: the header rows and the details message of the selected
+    ' On devicesF's context menu: the header rows and the details message of the selected
     ' device; Delete asks, No keeps it, Yes deletes it and rebuilds the list.
-    ' J26, J27 on editDevicesF's access list: the details of a transponder's lock plan; the time zone
+    ' On editDevicesF's access list: the details of a transponder's lock plan; the time zone
     ' chosen in timezonesDialogF (stored zones and 32) goes to the selected transponders.
     <Fact>
     Public Sub ContextMenusShowDetailsChangeTimeZonesAndDeleteTheDevice()
@@ -147,7 +147,7 @@ Public Class DeviceJobsTests
         End Try
     End Sub
 
-    ' J23: devicesF's service button opens serviceF, which waits for the radio lock's wake-up (the stick
+    ' devicesF's service button opens serviceF, which waits for the radio lock's wake-up (the stick
     ' stand-in's ELS Pro 47.0000D391 of the demo master card's installation), logs in and shows the
     ' lock's firmware version, service data (wake-ups, commands answered) and first 16 memory bytes.
     <Fact>

@@ -5,7 +5,7 @@ Imports SOLTEDOR.ELS.Mobile
 Imports SOLTEDOR.ELS.Mobile.Connectors
 Imports SOLTEDOR.ELS.Mobile.Objects
 
-' Tests of domcom4.domcom (issue 6) through 002's own ELS code: what the callers put in its buffers goes
+' Tests of domcom4.domcom through 002's own ELS code: what the callers put in its buffers goes
 ' out in the radio frames (to the lock stand-in of STKCom2), and the answers come back as the text the
 ' callers parse.
 <Collection("soltedorComDll32 database")>

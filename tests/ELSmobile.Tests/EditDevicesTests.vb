@@ -3,7 +3,7 @@ Imports System.Windows.Forms
 Imports SOLTEDOR.ELS.Mobile.Connectors
 Imports SOLTEDOR.ELS.Mobile.Objects
 
-' Editing a lock device with editDevicesF (issue 11) on the soltedorComDll32 replacement: what the form
+' Editing a lock device with editDevicesF on the soltedorComDll32 replacement: what the form
 ' shows of the stored device, and what its handlers let Save store.
 <Collection("soltedorComDll32 database")>
 Public Class EditDevicesTests

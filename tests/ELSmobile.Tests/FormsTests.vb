@@ -3,7 +3,7 @@ Imports System.Windows.Forms
 Imports SOLTEDOR.ELS.Mobile
 Imports SOLTEDOR.ELS.Mobile.Connectors
 
-' Tests of the forms 002 opens (issue 7) through the program's own code: the management login with
+' Tests of the forms 002 opens through the program's own code: the management login with
 ' frm_Password, and the holidays kept with holidaysF/editholidaysF on the soltedorComDll32 replacement.
 <Collection("soltedorComDll32 database")>
 Public Class FormsTests

@@ -5,7 +5,7 @@ Imports SOLTEDOR.ELS.Mobile
 Imports SOLTEDOR.ELS.Mobile.Enums
 Imports SOLTEDOR.ELS.Mobile.Objects
 
-' The licence's DEMO refusals and the database's backup, restore and erase (issue 18), through the
+' The licence's DEMO refusals and the database's backup, restore and erase, through the
 ' program's own handlers on the soltedorComDll32 replacement.
 <Collection("soltedorComDll32 database")>
 Public Class LicenceAndDatabaseTests
@@ -15,7 +15,7 @@ Public Class LicenceAndDatabaseTests
     Private Shared ReadOnly ElsMobile As Type = App.GetType("SOLTEDOR.ELS.Mobile.ELS_MOBILE")
 
     ' Runs a handler of f as its button's click does, answering the forms it shows in turn: each step acts
-    ' on the first new visible form of its type (Mono's MessageBoxForm for MsgBox, DialogForm for a file dialog);
+    ' On the first new visible form of its type (Mono's MessageBoxForm for MsgBox, DialogForm for a file dialog);
     ' a modal form beyond the steps is closed. Returns what was shown modally: a MsgBox's text, else the
     ' form's type.
     Private Shared Function Run(ByVal f As Object, ByVal handlerName As String, ByVal ParamArray steps() As Tuple(Of String, Action(Of Form))) As String()
@@ -83,7 +83,7 @@ Public Class LicenceAndDatabaseTests
         Return s.ToString()
     End Function
 
-    ' J10, J11, J20-J22, J33, J38, J42-J45 in DEMO, set as the start sets it: each entry point shows only the
+    ' The licensed jobs in DEMO, set as the start sets it: each entry point shows only the
     ' program's own refusal, and neither the database nor the registry changes.
     <Fact>
     Public Sub DemoRefusesEveryLicensedJobAndChangesNothing()
@@ -122,7 +122,7 @@ Public Class LicenceAndDatabaseTests
         Using k As RegistryKey = Registry.CurrentUser.OpenSubKey("Software") : Assert.Equal(reg, RegistryText(k)) : End Using
     End Sub
 
-    ' J46-J48 on systemF: the backup offered in WorkingDir holds the database; a restore from it brings
+    ' On systemF: the backup offered in WorkingDir holds the database; a restore from it brings
     ' back its data at the next start; erase asks twice, does nothing on No, and after Yes, Yes the next
     ' start finds an empty database of version 83. Each asks for the restart.
     <Fact>

@@ -1,7 +1,7 @@
 Imports System.Reflection
 Imports SOLTEDOR.ELS.Mobile
 
-' The radio lock stand-in of STKCom2 wakes with its broadcast, and 002's decouple path (J30, devicesF
+' The radio lock stand-in of STKCom2 wakes with its broadcast, and 002's decouple path (devicesF
 ' DoMenuAction 8) runs through on it: Handle_DeviceBroadcast4, then the factory reset "N8", which the
 ' lock never answers.
 <Collection("soltedorComDll32 database")>

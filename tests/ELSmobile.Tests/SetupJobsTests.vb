@@ -3,7 +3,7 @@ Imports System.Windows.Forms
 Imports Microsoft.Win32
 Imports SOLTEDOR.ELS.Mobile
 
-' Setup, One-Button-Go options and the password (issue 18) through configF, obgconfigF and userF on the
+' Setup, One-Button-Go options and the password through configF, obgconfigF and userF on the
 ' soltedorComDll32 replacement: what the forms store, and what they show when opened again.
 <Collection("soltedorComDll32 database")>
 Public Class SetupJobsTests
@@ -67,7 +67,7 @@ Public Class SetupJobsTests
         Return CInt(App.GetType("SOLTEDOR.ELS.Mobile.DLL_DECLARES").GetMethod("DB_GetProgParam").Invoke(Nothing, {p}))
     End Function
 
-    ' J52, J09: the steps ticked and unticked in Setup are stored as the defaults obgconfigF opens with, its
+    ' the steps ticked and unticked in Setup are stored as the defaults obgconfigF opens with, its
     ' boxes free while no password is set; a box changed in obgconfigF counts for this session only.
     <Fact>
     Public Sub OneButtonGoOffersTheStepsTickedInSetup()
@@ -106,7 +106,7 @@ Public Class SetupJobsTests
         End Try
     End Sub
 
-    ' J41: the password typed twice in userF is stored; typed differently it is refused with the program's
+    ' the password typed twice in userF is stored; typed differently it is refused with the program's
     ' message and none is stored; "no password" removes it. userF opens on the option stored.
     <Fact>
     Public Sub PasswordIsSetRefusedOnMismatchAndRemoved()
@@ -143,7 +143,7 @@ Public Class SetupJobsTests
         End Try
     End Sub
 
-    ' J50, J51, J53-J56: language, depassivation programmes, sound, single click, IR port, PC link and the
+    ' language, depassivation programmes, sound, single click, IR port, PC link and the
     ' serial reader's port and address are stored and shown again when Setup opens; a reader address not of
     ' the form TT.SSSSSSSS is refused (red) and the stored one kept.
     <Fact>

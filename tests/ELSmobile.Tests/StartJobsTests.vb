@@ -7,7 +7,7 @@ Imports SOLTEDOR.ELS.Mobile.Connectors
 Imports SOLTEDOR.ELS.Mobile.Enums
 Imports SOLTEDOR.ELS.Mobile.Objects
 
-' Jobs of the start and of the main window (issue 18) through mainF's own code: the CD key prompt of the
+' Jobs of the start and of the main window through mainF's own code: the CD key prompt of the
 ' start, the to-do list kept from the device menu, and Info with the terms of use.
 <Collection("soltedorComDll32 database")>
 Public Class StartJobsTests
@@ -52,7 +52,7 @@ Public Class StartJobsTests
     End Function
 
     ' mainF's Load as the program's start runs it, with the language known; the CD key prompt (InputBox,
-    ' on Mono a plain Form) is answered with key, or with its default when key is Nothing. Returns mainF
+    ' On Mono a plain Form) is answered with key, or with its default when key is Nothing. Returns mainF
     ' and the prompt's text and default.
     Private Shared Function Start(ByVal key As String, ByRef prompt As String, ByRef defaultKey As String) As Form
         Using k As RegistryKey = Registry.CurrentUser.CreateSubKey(KeyPath)
@@ -72,7 +72,7 @@ Public Class StartJobsTests
         Return main
     End Function
 
-    ' J02: at the start the CD key prompt offers DEMO; a key that isn't one ends the start with the
+    ' at the start the CD key prompt offers DEMO; a key that isn't one ends the start with the
     ' program's message and creates nothing; the default DEMO creates the demo locks and cards, the demo
     ' master card in slot 0, keeps the key and marks the title.
     <Fact>
@@ -120,7 +120,7 @@ Public Class StartJobsTests
             End Sub)
     End Sub
 
-    ' J04, J29: Management, the device list, a lock's menu "put on the to-do list": back in the main
+    ' Management, the device list, a lock's menu "put on the to-do list": back in the main
     ' window the to-do list shows the lock; "take off the to-do list" the same way empties it again.
     <Fact>
     Public Sub ToDoList_ALockPutOnFromTheDeviceMenuIsShownAndTakenOff()
@@ -169,7 +169,7 @@ Public Class StartJobsTests
         End Try
     End Sub
 
-    ' J06-J08: Info from the main window after a DEMO start shows the assembly's own version, the database
+    ' Info from the main window after a DEMO start shows the assembly's own version, the database
     ' folder, the database mode and the DEMO key as "-"; its button lists what is supported; the terms
     ' button opens licenseF on the terms of use in the working folder.
     <Fact>

@@ -4,7 +4,7 @@ Imports SOLTEDOR.ELS.Mobile
 Imports SOLTEDOR.ELS.Mobile.Connectors
 Imports SOLTEDOR.ELS.Mobile.Enums
 
-' What the program's start rests on (issue 10): the registry key of the first start and the language
+' What the program's start rests on: the registry key of the first start and the language
 ' choice, Translate's lookup and fall-back, and the database migrations run at start.
 <Collection("soltedorComDll32 database")>
 Public Class StartTests

@@ -6,7 +6,7 @@ Imports SOLTEDOR.ELS.Mobile.Connectors
 Imports SOLTEDOR.ELS.Mobile.Enums
 Imports SOLTEDOR.ELS.Mobile.Objects
 
-' The transponder and event jobs of management (issue 18) through transpondersF, edittranspondersF,
+' The transponder and event jobs of management through transpondersF, edittranspondersF,
 ' devicesF and Events1F on the soltedorComDll32 replacement, answering the dialogs they show.
 <Collection("soltedorComDll32 database")>
 Public Class TransponderEventJobsTests
@@ -53,7 +53,7 @@ Public Class TransponderEventJobsTests
                                    End Sub)
     End Sub
 
-    ' J32, J34, J35, J36: the transponders are listed as type.UID with their names; Details shows
+    ' the transponders are listed as type.UID with their names; Details shows
     ' type and validity; Edit (double-click) changes name, validity (minutes rounded, with the
     ' program's note) and the locks it opens, kept through Save in Back's question; Delete with Yes
     ' removes the transponder.
@@ -124,7 +124,7 @@ Public Class TransponderEventJobsTests
         End Try
     End Sub
 
-    ' J31, J37, J39, J40: events a lock's read stored (the Mifare read's SaveEvents) are shown from
+    ' events a lock's read stored (the Mifare read's SaveEvents) are shown from
     ' the device list's "Events" entry with date, transponder name and event text; the export writes
     ' them as CSV under the name typed in the save dialog; Delete with Yes removes them, and the
     ' device list no longer offers them.
