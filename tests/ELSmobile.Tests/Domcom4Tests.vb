@@ -70,7 +70,7 @@ Public Class Domcom4Tests
 
     <Fact>
     Public Sub AuthorisationsGoOutInKitsOfFiveAndComeBackAsCards()
-        ' As OnebuttongoF.3 fills them; slot 3 stays empty (a transponder without lock plan).
+        ' As OnebuttongoF.RFDevicePro fills them; slot 3 stays empty (a transponder without lock plan).
         dc4.DeviceCount = 1
         dc4.KeyCount = 7
         dc4.Set_DevKeyCntBuf(1, 7)
