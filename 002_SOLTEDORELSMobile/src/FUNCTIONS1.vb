@@ -931,10 +931,10 @@ ExitIt:
         ' With a HID card reader present, the serial reader settings are left untouched.
         If Not HIDCardReader.IfCardReaderExist() Then
             For a = 1 To 16 'Maximale Anzahl unterstützter COM-Ports
-                If s = (CStr("COM") & a & ":") Then
+                If s = ("COM" & a & ":") Then
                     ELS_MOBILE.ActisysComPort = a
                 End If
-                If t = (CStr("COM") & a & ":") Then
+                If t = ("COM" & a & ":") Then
                     ELS_MOBILE.ActiveCardReader = New CardReader
                     ELS_MOBILE.ActiveCardReader.ConfiguratedSerialPortNumber = a
                 End If

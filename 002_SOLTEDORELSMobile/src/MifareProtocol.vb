@@ -986,7 +986,7 @@ NEXT_DO:
             Next
             Dim arrOneEvent() As Byte
             Dim o As Integer
-            For o = 0 To CInt(anzEventsGot) - 1
+            For o = 0 To anzEventsGot - 1
                 ReDim arrOneEvent(14 - 1)
                 For i = 0 To 14 - 1
                     arrOneEvent(i) = arrAllEvents(i + o * 14)

@@ -825,7 +825,7 @@ continue_with_Waiting_Commands:
                 iPacketBinaryLen = Len(sPacketBinary)
                 ' The byte count is half the hex length. For example, 20 header characters plus 40
                 ' payload characters give 30 bytes.
-                len1e = CInt(iPacketBinaryLen \ &H2)
+                len1e = iPacketBinaryLen \ &H2
 
                 i = 0
                 ReDim bBroadcastData(len1e - 1)

@@ -379,7 +379,7 @@ Namespace Objects
 
         Public Property AreaID() As Integer
             Get
-                Return CType(Me.areaIDValue, Integer)
+                Return Me.areaIDValue
             End Get
             Set(ByVal Value As Integer)
                 Me.areaIDValue = Value
@@ -388,7 +388,7 @@ Namespace Objects
 
         Public Property BatteryLevel() As Byte
             Get
-                Return CType(Me.batteryLevelValue, Byte)
+                Return Me.batteryLevelValue
             End Get
             Set(ByVal Value As Byte)
                 Me.batteryLevelValue = value
@@ -397,7 +397,7 @@ Namespace Objects
 
         Public Property CouplingTime() As Byte
             Get
-                Return CType(Me.couplingTimeValue, Byte)
+                Return Me.couplingTimeValue
             End Get
             Set(ByVal Value As Byte)
                 Me.couplingTimeValue = Value
@@ -406,7 +406,7 @@ Namespace Objects
 
         Public Property DBMode() As Byte
             Get
-                Return CType(Me.dbModeValue, Byte)
+                Return Me.dbModeValue
             End Get
             Set(ByVal Value As Byte)
                 Me.dbModeValue = Value
@@ -415,7 +415,7 @@ Namespace Objects
 
         Public Property DeviceID() As Integer
             Get
-                Return CType(Me.deviceIDValue, Integer)
+                Return Me.deviceIDValue
             End Get
             Set(ByVal Value As Integer)
                 Me.deviceIDValue = value
@@ -424,7 +424,7 @@ Namespace Objects
 
         Public Property DeviceType() As Byte
             Get
-                Return CType(Me.devcieTypeValue, Byte)
+                Return Me.devcieTypeValue
             End Get
             Set(ByVal Value As Byte)
                 Me.devcieTypeValue = value
@@ -433,7 +433,7 @@ Namespace Objects
 
         Public Property EEPROMType() As Byte
             Get
-                Return CType(Me.eepromTypeValue, Byte)
+                Return Me.eepromTypeValue
             End Get
             Set(ByVal Value As Byte)
                 Me.eepromTypeValue = value
@@ -442,7 +442,7 @@ Namespace Objects
 
         Public Property FreeDoorTZ() As Byte
             Get
-                Return CType(Me.freeDoorTZValue, Byte)
+                Return Me.freeDoorTZValue
             End Get
             Set(ByVal Value As Byte)
                 Me.freeDoorTZValue = value
@@ -451,7 +451,7 @@ Namespace Objects
 
         Public Property LowPowerMode() As Byte
             Get
-                Return CType(Me.lowPowerModeValue, Byte)
+                Return Me.lowPowerModeValue
             End Get
             Set(ByVal Value As Byte)
                 Me.lowPowerModeValue = value
@@ -542,7 +542,7 @@ Namespace Objects
 
         Public Property ObjectID() As Integer
             Get
-                Return CType(Me.objectIDValue, Integer)
+                Return Me.objectIDValue
             End Get
             Set(ByVal Value As Integer)
                 Me.objectIDValue = value
@@ -551,7 +551,7 @@ Namespace Objects
 
         Public Property ObjectPassword() As Integer
             Get
-                Return CType(Me.objectPasswordValue, Integer)
+                Return Me.objectPasswordValue
             End Get
             Set(ByVal Value As Integer)
                 Me.objectPasswordValue = value
@@ -569,7 +569,7 @@ Namespace Objects
 
         Public Property OverrideTZ1() As Byte
             Get
-                Return CType(Me.overrideTZ1Value, Byte)
+                Return Me.overrideTZ1Value
             End Get
             Set(ByVal Value As Byte)
                 Me.overrideTZ1Value = value
@@ -578,7 +578,7 @@ Namespace Objects
 
         Public Property sFctTZ() As Byte
             Get
-                Return CType(Me.sFctTZValue, Byte)
+                Return Me.sFctTZValue
             End Get
             Set(ByVal Value As Byte)
                 Me.sFctTZValue = value
@@ -587,7 +587,7 @@ Namespace Objects
 
         Public Property Reader1DeviceType() As Byte
             Get
-                Return CType(Me.reader1DeviceTypeValue, Byte)
+                Return Me.reader1DeviceTypeValue
             End Get
             Set(ByVal Value As Byte)
                 Me.reader1DeviceTypeValue = value
@@ -596,7 +596,7 @@ Namespace Objects
 
         Public Property Reader1SerialNumber() As Integer
             Get
-                Return CType(Me.reader1SerialNumberValue, Integer)
+                Return Me.reader1SerialNumberValue
             End Get
             Set(ByVal Value As Integer)
                 Me.reader1SerialNumberValue = value
@@ -605,7 +605,7 @@ Namespace Objects
 
         Public Property Reader2DeviceType() As Byte
             Get
-                Return CType(Me.reader2DeviceTypeValue, Byte)
+                Return Me.reader2DeviceTypeValue
             End Get
             Set(ByVal Value As Byte)
                 Me.reader2DeviceTypeValue = value
@@ -614,7 +614,7 @@ Namespace Objects
 
         Public Property Reader2SerialNumber() As Integer
             Get
-                Return CType(Me.reader2SerialNumberValue, Integer)
+                Return Me.reader2SerialNumberValue
             End Get
             Set(ByVal Value As Integer)
                 Me.reader2SerialNumberValue = value
@@ -623,7 +623,7 @@ Namespace Objects
 
         Public Property Reader3DeviceType() As Byte
             Get
-                Return CType(Me.reader3DeviceTypeValue, Byte)
+                Return Me.reader3DeviceTypeValue
             End Get
             Set(ByVal Value As Byte)
                 Me.reader3DeviceTypeValue = value
@@ -632,7 +632,7 @@ Namespace Objects
 
         Public Property Reader3SerialNumber() As Integer
             Get
-                Return CType(Me.reader3SerialNumberValue, Integer)
+                Return Me.reader3SerialNumberValue
             End Get
             Set(ByVal Value As Integer)
                 Me.reader3SerialNumberValue = value
@@ -641,7 +641,7 @@ Namespace Objects
 
         Public Property ReaderCount() As Byte
             Get
-                Return CType(Me.readerCountValue, Byte)
+                Return Me.readerCountValue
             End Get
             Set(ByVal Value As Byte)
                 Me.readerCountValue = value
@@ -650,7 +650,7 @@ Namespace Objects
 
         Public Property SpecialFunction() As Byte
             Get
-                Return CType(Me.specialFunctionValue, Byte)
+                Return Me.specialFunctionValue
             End Get
             Set(ByVal Value As Byte)
                 Me.specialFunctionValue = value

@@ -12,7 +12,7 @@ Namespace Objects
 
         Public Property Device() As Device
             Get
-                Return CType(Me.deviceValue, Device)
+                Return Me.deviceValue
             End Get
             Set(ByVal Value As Device)
                 Me.deviceValue = value
@@ -21,7 +21,7 @@ Namespace Objects
 
         Public Property ToDoElementState() As ToDoElementState
             Get
-                Return CType(Me.toDoElementStateValue, ToDoElementState)
+                Return Me.toDoElementStateValue
             End Get
             Set(ByVal Value As ToDoElementState)
                 Me.toDoElementStateValue = value
