@@ -1491,7 +1491,7 @@ RestartRemove:
 
     Private Function Send_Data_Request(ByVal bCmd As Byte, ByVal cmd2 As String, ByVal xwait As Integer, ByVal DeviceTyp As Byte, ByVal DeviceSNr As Integer, ByRef retcode As DatenpaketFehlercode, ByRef retinfo As String) As Boolean
         Dim Done, NoAnswerData, IsWaitDialog, CRCok As Boolean
-        Dim Pack_Len_Rec, Pack_Len_Max, inpos, i, i1, i7, pause_I As Integer
+        Dim Pack_Len_Rec, Pack_Len_Max, inpos, i, i1, i7, firstUnpackError As Integer
         Dim i6 As Byte
 
         Dim cmd As String
@@ -1751,8 +1751,8 @@ RetryToReadData:
             If RecData <> "" Then
                 retinfo = HexAsciiStr(RecData, True)
                 retcode = DatenpaketFehlercode.Auswertefehler
-            ElseIf pause_I <> 0 Then
-                retinfo = "ErrorCode: " & pause_I
+            ElseIf firstUnpackError <> 0 Then
+                retinfo = "ErrorCode: " & firstUnpackError
                 retcode = DatenpaketFehlercode.Paket_konnte_nicht_entpackt_werden
             Else
                 retinfo = ""
@@ -1931,8 +1931,8 @@ RetryToReadData:
                         If _DebugMode Then
                             RaiseEvent ReceivedDataInfo("UnpackData error: " & i1 & " occurred.!")
                         End If
-                        If pause_I = 0 AndAlso Not (_RF_NoWaitNextPacket) Then
-                            pause_I = i1
+                        If firstUnpackError = 0 AndAlso Not (_RF_NoWaitNextPacket) Then
+                            firstUnpackError = i1
                             If _DebugMode Then
                                 RaiseEvent ReceivedDataInfo("Waiting for next packet ...")
                             End If

@@ -33,19 +33,19 @@ Public Class DeviceEventDBConnector
         Dim actualEvtBlock As Integer
         Dim iBlock As Integer
         Dim iEventString As Integer
-        Dim iEvent As Byte
+        Dim blockNumber As Byte
         ' Highest block index: 0 to 199 gives 200 blocks by default; the listed device types allow
         ' 0 to 222.
-        Dim arrayZero As Integer = 199
+        Dim lastBlockIndex As Integer = 199
 
         Select Case deviceType
             Case 38, 45 To 47, 72
-                arrayZero = 222 'ValueFiller for Protector Events
+                lastBlockIndex = 222 'ValueFiller for Protector Events
         End Select
 
         'Get BlockId and save the events
-        For iBlock = 0 To arrayZero
-            iEvent = CByte(iBlock And 255)
+        For iBlock = 0 To lastBlockIndex
+            blockNumber = CByte(iBlock And 255)
             Dim evtString As String = New String(DLL_DECLARES.dllChr(&H0), 100)
             actualEvtBlock = 0
             iEventString = 0
@@ -64,7 +64,7 @@ Public Class DeviceEventDBConnector
             Loop While iEventString <= 8
             'now the fifth element e.g. the offset or manipulated bytes.....
             Dim evtOffset As Byte = (actualEvtBlock * 11) And 255
-            SaveProtectorEvent(New Objects.DeviceEvents(deviceType, deviveSerialNumber, iEvent, evtString, evtOffset))
+            SaveProtectorEvent(New Objects.DeviceEvents(deviceType, deviveSerialNumber, blockNumber, evtString, evtOffset))
             ' A block with fewer than 9 counted events is the last one written; an empty list
             ' still writes block 0 with length 0.
             If actualEvtBlock < 9 Then Exit For

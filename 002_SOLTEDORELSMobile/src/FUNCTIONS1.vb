@@ -89,13 +89,13 @@ Module FUNCTIONS1
         Dim maj As String = valHexStrI(Mid(retinfo, 1, 2))
         Dim min As String = valHexStrI(Mid(retinfo, 3, 2))
         Dim fix As Integer = valHexStrI(Mid(retinfo, 5, 2))
-        Dim day As String = valH4LoHi(Mid(retinfo, 7, 4))
+        Dim year As String = valH4LoHi(Mid(retinfo, 7, 4))
         Dim jahr As String
         Dim mon As String = str0(valHexStrI(Mid(retinfo, 11, 2)), 2)
-        Dim std As String = str0(valHexStrI(Mid(retinfo, 13, 2)), 2)
-        Dim min2 As String = str0(valHexStrI(Mid(retinfo, 15, 2)), 2)
-        Dim sec As String = str0(valHexStrI(Mid(retinfo, 17, 2)), 2)
-        Dim msec As String = str0(valHexStrI(Mid(retinfo, 19, 2)), 2)
+        Dim day As String = str0(valHexStrI(Mid(retinfo, 13, 2)), 2)
+        Dim hour As String = str0(valHexStrI(Mid(retinfo, 15, 2)), 2)
+        Dim minute As String = str0(valHexStrI(Mid(retinfo, 17, 2)), 2)
+        Dim second As String = str0(valHexStrI(Mid(retinfo, 19, 2)), 2)
         Dim rec As String = valHexStrI(Mid(retinfo, 21, 2))
         Dim chk As String = valH4LoHi(Mid(retinfo, 23, 4))
         iRev = valH8ILoHi(Mid(retinfo, 27, 8))
@@ -124,7 +124,7 @@ Module FUNCTIONS1
 
         ' The full detail goes to the debug output only; the returned text is the short form
         ' below.
-        a = "V" + maj + "." + min + " - " + std + "." + mon + "." + day + " " + min2 + ":" + sec + " / "
+        a = "V" + maj + "." + min + " - " + day + "." + mon + "." + year + " " + hour + ":" + minute + " / "
         a = a + "r" + CStr(iRev) + " - " + flash_tag + "." + flash_mon + "." + flash_jahr + " " + flash_std + ":" + flash_min
         a = a + " / CRC-32=" + hex0(iCRC, 8)
 
@@ -134,9 +134,9 @@ Module FUNCTIONS1
 
         ' Digits 3-4 of the decimal value from chars 7-10: "E807" is 0x07E8 = 2024, giving "24". A
         ' value under 1000 gives fewer digits.
-        jahr = Mid(day, 3, 2)
+        jahr = Mid(year, 3, 2)
 
-        Return "V" + maj + "." + min + " - " + std + "." + mon + "." + jahr
+        Return "V" + maj + "." + min + " - " + day + "." + mon + "." + jahr
 
     End Function
 #End Region

@@ -52,14 +52,13 @@ Public Class MifareProtocol
             iDateTime = Converter.ByteArrayLoHiToInteger(arr, 0, 4)
             Dim dt1 As Date = New Date(1970, 1, 1, 0, 0, 0)
             dt1 = dt1.AddSeconds(iDateTime)
-            ' Despite its name, this holds local time. ToLocalTime treats the Unspecified-kind
-            ' value from the 1970 base as UTC.
-            Dim dateTimeUTC As Date = dt1.ToLocalTime
+            ' ToLocalTime treats the Unspecified-kind value from the 1970 base as UTC.
+            Dim dateTimeLocal As Date = dt1.ToLocalTime
             ' beforeSet only chooses the ">>" or "<<" prefix of the logged line.
             If beforeSet = False Then
-                OnebuttongoF.AppendText(">> " & Translate("txt_DateTime") & ": " & dateTimeUTC & vbNewLine)
+                OnebuttongoF.AppendText(">> " & Translate("txt_DateTime") & ": " & dateTimeLocal & vbNewLine)
             Else
-                OnebuttongoF.AppendText("<< " & Translate("txt_DateTime") & ": " & dateTimeUTC & vbNewLine)
+                OnebuttongoF.AppendText("<< " & Translate("txt_DateTime") & ": " & dateTimeLocal & vbNewLine)
             End If
             ReadDeviceDateTime = True
         End If

@@ -565,7 +565,7 @@ continue_with_Waiting_Commands:
                                      ByVal bProCmd As Byte, ByVal HandleReceivedPackets As Boolean,
                                      ByVal bRecvData1() As Byte, ByVal bRecvData2() As Byte) Handles stkcom4.DataReceived
 
-        Dim DevSnr As Integer
+        Dim hexPos As Integer
         Dim len1e As Integer
 
         Dim myPacketDeviceTyp As Byte
@@ -581,10 +581,10 @@ continue_with_Waiting_Commands:
         Dim iPacketBinaryLen As Integer
         Dim PacketDeviceTyp As Byte
         Dim PacketDeviceSNr As Integer
-        Dim PacketCrypto As Byte
-        Dim PacketSignature As Integer
+        Dim PacketSourceTyp As Byte
+        Dim PacketSourceSNr As Integer
         Dim rc As Integer
-        Dim MessageBox1n As Byte
+        Dim bStatus As Byte
 
 
 
@@ -679,8 +679,8 @@ continue_with_Waiting_Commands:
         ReDim bBroadcastData(length - 1)
         Array.Copy(bRecvData1, pos1, bBroadcastData, 0, length)
 
-        ' This holds two hex characters per byte. Characters 1-20 are type (2), serial (8), crypto
-        ' (2) and signature (8).
+        ' This holds two hex characters per byte. Characters 1-20 are type (2), serial (8), source
+        ' type (2) and source serial (8).
         sPacketData = StringS("-", length * 2)
 
         sPacketBinary = ""
@@ -694,8 +694,8 @@ continue_with_Waiting_Commands:
         '--------- ready sPacketData -------
         PacketDeviceTyp = valHexStrB(Mid$(sPacketData, 1, 2))
         PacketDeviceSNr = valHexStrI(Mid$(sPacketData, 3, 8))
-        PacketCrypto = valHexStrB(Mid$(sPacketData, 11, 2))
-        PacketSignature = valHexStrI(Mid$(sPacketData, 13, 8))
+        PacketSourceTyp = valHexStrB(Mid$(sPacketData, 11, 2))
+        PacketSourceSNr = valHexStrI(Mid$(sPacketData, 13, 8))
 
         ' The current source device and protocol flags are saved here and restored after
         ' Unpack_PacketData, whichever branch is taken.
@@ -767,9 +767,9 @@ continue_with_Waiting_Commands:
         ' Message handler mode stays on only for the decoding call and is switched off again
         ' below.
         domcom.domcom5e.DLL_Mode = 1 'messagehandler mode
-        MessageBox1n = &H80
-        rc = domcom.domcom5e.Unpack_PacketData(PacketCrypto, PacketSignature, sPacketData,
-                                        Command, MessageBox1n, sPacketBinary)
+        bStatus = &H80
+        rc = domcom.domcom5e.Unpack_PacketData(PacketSourceTyp, PacketSourceSNr, sPacketData,
+                                        Command, bStatus, sPacketBinary)
         Call domcom.domcom5e.Set_SourceDevice(myPacketDeviceTyp, myPacketDeviceSNr)
         '
         ' Set-back necessary Protocol-Flags
@@ -829,8 +829,8 @@ continue_with_Waiting_Commands:
 
                 i = 0
                 ReDim bBroadcastData(len1e - 1)
-                For DevSnr = 1 To iPacketBinaryLen - 1 Step 2
-                    bBroadcastData(i) = valHexStrB(Mid$(sPacketBinary, DevSnr, 2))
+                For hexPos = 1 To iPacketBinaryLen - 1 Step 2
+                    bBroadcastData(i) = valHexStrB(Mid$(sPacketBinary, hexPos, 2))
                     i = i + 1
                 Next
             End If

@@ -50,18 +50,18 @@ Public Class TransponderDBConnector
         transponder = New Objects.Transponder(id, TransponderType.HITAG2, 0, "", "", Date.Now, New Date(2099, 12, 31, 23, 50, 0), TransponderValidationMode.None, TransponderEncryptionMode.Any, TransponderAccessMode.Access, HITAG1ValidationMode.None)
 
         ' Fixed-size buffers: 21 characters for each name, 12 for the validity bytes.
-        Dim transponderDesc As New String(dllChr(&H0), 8 * 2 + 5)
+        Dim transponderFirstName As New String(dllChr(&H0), 8 * 2 + 5)
         Dim transponderSurname As New String(dllChr(&H0), 8 * 2 + 5)
         Dim transponderValidity As New String(dllChr(&H0), 12 * 1)
         Dim transponderTypeValue As Byte
         Dim result As Byte
-        result = ELS_DBgetTransponder(transponder.ID, transponderTypeValue, transponder.TransponderUID, transponderSurname, transponderDesc, transponderValidity)
+        result = ELS_DBgetTransponder(transponder.ID, transponderTypeValue, transponder.TransponderUID, transponderSurname, transponderFirstName, transponderValidity)
         ' Any result other than 1 returns Nothing.
         If result = 1 Then
             transponder.TransponderType = CType(transponderTypeValue, TransponderType)
             ' Names get 20 trailing spaces, as Save also does before writing.
             transponder.Surname = transponderSurname & Space(20)
-            transponder.FirstName = transponderDesc & Space(20)
+            transponder.FirstName = transponderFirstName & Space(20)
             ' When all 12 positions hold this filler, the default validity period is kept.
             If transponderValidity <> "ÿÿÿÿÿÿÿÿÿÿÿÿ" Then
                 ' Positions 1-5 are day, month, year minus 2000, hour and minute; positions 6-10
