@@ -787,7 +787,7 @@ Public Class domcom
     End Sub
 
     Private Function HexAsciiStr(ByVal s As String, ByVal InsertLengthAndDots As Boolean) As String
-        Dim a1, a2 As String
+        Dim a2 As String
         Dim c, i As Integer
         If (InsertLengthAndDots) Then
             a2 = "[" & Len(s) & "]"
@@ -805,8 +805,7 @@ Public Class domcom
             End If
             a2 = a2 & hex0(i, 2)
         Next
-        a1 = a2
-        Return a1
+        Return a2
     End Function
 
     Public Sub IncrLoHi(ByRef lo As Byte, ByRef hi As Byte, ByVal x As Integer)
@@ -858,8 +857,7 @@ L1:
             If i > 0 Then
                 If i > TYP_ELS_MOBILE Then
                     i = TYP_ELS_MOBILE
-                    xdata_i = Mid(xdata, 1, i)
-                    xdata = xdata_i
+                    xdata = Mid(xdata, 1, i)
                 End If
                 s0 = Chr(i And TYP_ELS_MOBILE)
                 RaiseEvent BeforeSendData2(s0 & xdata)

@@ -23,7 +23,7 @@ Module API_DECLARES
     End Sub
 
     Public Function Get_ApiErrMsg(ByVal ErrCode As Integer) As String
-        Dim s1, s2, msg As String, l As Integer
+        Dim s1, s2 As String, l As Integer
         s1 = Space(512)
         ' FormatMessage returns the count of characters written into the 512-character buffer, or
         ' 0 on failure, which leaves the text part empty.
@@ -35,8 +35,7 @@ Module API_DECLARES
             s1 = s2
         End If
         s2 = "Fehler: " + CStr(ErrCode)
-        msg = Format2(s2, s1)
-        Return (msg)
+        Return Format2(s2, s1)
     End Function
 
     Public Sub DoEvents()

@@ -40,8 +40,7 @@ Public Class BlacklistDBConnector
 			uid = uid << 8
 			uid = uid + s(i * 5 + 4)
 
-			Dim t As New Transponder(-1, type, uid, "BlackList", "Transponder", DateTime.MinValue, DateTime.MinValue, TransponderValidationMode.UID, TransponderEncryptionMode.Any, TransponderAccessMode.Access, HITAG1ValidationMode.None)
-			rBuffer(i) = t
+			rBuffer(i) = New Transponder(-1, type, uid, "BlackList", "Transponder", DateTime.MinValue, DateTime.MinValue, TransponderValidationMode.UID, TransponderEncryptionMode.Any, TransponderAccessMode.Access, HITAG1ValidationMode.None)
 		Next
 
 		Return rBuffer

@@ -8,8 +8,7 @@ Module COMMUNICATIONS
     ''' Shows error dialogs and allows 5 connection retries.
     ''' </summary>
     Public Function prepare_Communication(ByVal Comport As Byte) As Boolean
-        Dim b As Boolean = prepare_Communication2(Comport, True, 5)
-        Return b
+        Return prepare_Communication2(Comport, True, 5)
     End Function
 
     ''' <summary>

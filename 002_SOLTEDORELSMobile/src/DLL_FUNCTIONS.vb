@@ -16,7 +16,7 @@ Public Sub create_demo_data()
         Exit Sub
     End If
 
-    ScreenMousePointer = 11
+    ScreenMousePointer = MousePtr.Hourglass
     statusF.PowerOn()
     statusF.AddMsg(If(LG_GR, "Demo Daten werden erzeugt ...", "Creating demo data ..."))
     statusF.AddMsg(If(LG_GR, "Demo-Geräte werden erzeugt ...", "Creating dummy devices ..."))
@@ -234,19 +234,17 @@ Public Sub create_demo_data()
     ' Keeps the status window open for 3 seconds before it is switched off.
     Sleep(3000)
     statusF.PowerOff()
-    ScreenMousePointer = 0
+    ScreenMousePointer = MousePtr.Default
 End Sub
 
 Public Sub setPassword(ByVal password As String)
     ' The same 8-character dllChr(0) suffix is appended in checkPassword, so setting and checking
     ' must keep it identical or no password will match.
-    dim pw as string = password & New String(dllChr(0), 8)
-    DB_SetPassword(pw)
+    DB_SetPassword(password & New String(dllChr(0), 8))
 End Sub
 
 
 Public Function checkPassword() As Boolean
-    Dim pwOK As Boolean = False
     If PasswordOK Then Return True
     ' If the database accepts the suffix alone, no dialog is shown.
     If DB_CheckPassword(New String(dllChr(0), 8)) > 0 Then Return True
@@ -256,8 +254,7 @@ Public Function checkPassword() As Boolean
     Dim pw = pwF.getPassword & New String(dllChr(0), 8)
     ' A result above 0 means the password was accepted. PasswordOK is not set here, so the next
     ' call checks again.
-    pwOK = (DB_CheckPassword(pw) > 0)
-    Return pwOK
+    Return (DB_CheckPassword(pw) > 0)
 End Function 
 
 ''' <summary>

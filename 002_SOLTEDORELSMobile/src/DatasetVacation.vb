@@ -62,11 +62,9 @@ Public Class DatasetVacation
 
         ' Century and Year are joined as text, so 20 and 12 give 2012. CDate throws if the text is
         ' not a valid date.
-        Dim startDate As Date = CDate(String.Format("{0}{1}-{2}-{3} 00:00:00", value.StartDay.Century, value.StartDay.Year, value.StartDay.Month, value.StartDay.Day))
-        Me.FromDate = startDate
+        Me.FromDate = CDate(String.Format("{0}{1}-{2}-{3} 00:00:00", value.StartDay.Century, value.StartDay.Year, value.StartDay.Month, value.StartDay.Day))
 
-        Dim endDate As Date = CDate(String.Format("{0}{1}-{2}-{3} 23:59:59", value.EndDay.Century, value.EndDay.Year, value.EndDay.Month, value.EndDay.Day))
-        Me.ToDate = endDate
+        Me.ToDate = CDate(String.Format("{0}{1}-{2}-{3} 23:59:59", value.EndDay.Century, value.EndDay.Year, value.EndDay.Month, value.EndDay.Day))
 
         Level = 1
 
@@ -82,11 +80,9 @@ Public Class DatasetVacation
         VacationNumber = deviceVacationNumber
 
         ' A holiday covers one day, from 00:00:00 to 23:59:59.
-        Dim startDate As Date = CDate(String.Format("{0}{1}-{2}-{3} 00:00:00", value.Day.Century, value.Day.Year, value.Day.Month, value.Day.Day))
-        Me.FromDate = startDate
+        Me.FromDate = CDate(String.Format("{0}{1}-{2}-{3} 00:00:00", value.Day.Century, value.Day.Year, value.Day.Month, value.Day.Day))
 
-        Dim endDate As Date = CDate(String.Format("{0}{1}-{2}-{3} 23:59:59", value.Day.Century, value.Day.Year, value.Day.Month, value.Day.Day))
-        Me.ToDate = endDate
+        Me.ToDate = CDate(String.Format("{0}{1}-{2}-{3} 23:59:59", value.Day.Century, value.Day.Year, value.Day.Month, value.Day.Day))
 
         Level = 1
 

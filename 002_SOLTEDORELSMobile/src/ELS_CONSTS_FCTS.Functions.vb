@@ -244,7 +244,6 @@ L1:
     End Sub
 
     Public Function Hex2AsciiStr(ByVal s1 As String) As String
-        Dim s0 As String
         Dim bName As String
         Dim lg As Integer
         Dim i As Integer
@@ -261,8 +260,7 @@ L1:
                 Mid$(bName, j, 1) = Chr(b)
             Next i
             ' Umsetzung in ASCII-Text
-            s0 = AsciiStr(bName)
-            Hex2AsciiStr = s0
+            Hex2AsciiStr = AsciiStr(bName)
         End If
     End Function
 

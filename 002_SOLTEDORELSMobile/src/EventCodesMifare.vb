@@ -801,8 +801,7 @@ Public Module EventCodesMifare
                     Case 0
                         eventType = Translation.TranslateEventMessageMifare("Default-MID durch SW-MID ersetzt")
                     Case &H1
-                        Dim id As String = "ELS"
-                        eventType = using1S(Translation.TranslateEventMessageMifare("#-Konfiguration von MID übernommen"), id)
+                        eventType = using1S(Translation.TranslateEventMessageMifare("#-Konfiguration von MID übernommen"), "ELS")
                     Case Else
                         eventType = Translation.TranslateEventMessageMifare("SYSTEM über MID programmiert") + dp_2l
                         eventType += using2I(Translation.TranslateEventMessageMifare("<Undef. info value: #.#>"), b1, TaxCode)
@@ -997,8 +996,7 @@ Public Module EventCodesMifare
                         ' In a custom .NET format string the dots are literal, but ':' is replaced
                         ' by the current culture's time separator. The field order day.month.year
                         ' hours:minutes is fixed whatever the culture.
-                        Dim h2d2 As String = tm.ToString("dd.MM.yyyy HH:mm")
-                        eventType = Translation.TranslateEventMessageMifare("Gültigkeit verlängert") + pf_4r + h2d2
+                        eventType = Translation.TranslateEventMessageMifare("Gültigkeit verlängert") + pf_4r + tm.ToString("dd.MM.yyyy HH:mm")
                     Case &H1
                         eventType = Translation.TranslateEventMessageMifare("Fehler bei Verlängerung (Schreibfehler)")
                     Case &H2

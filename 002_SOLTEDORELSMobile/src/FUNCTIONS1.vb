@@ -852,9 +852,7 @@ Error0:
     End Function
 
     Public Function format4HexBytes(ByVal value As Integer) As String
-        Dim s As String
-        s = Right("00000000" & Hex$(value), 8)
-        Return s
+        Return Right("00000000" & Hex$(value), 8)
     End Function
 
     ''' <summary>

@@ -1215,8 +1215,7 @@ NEXT_DO:
     Public Shared Function GET_EEPROMDATA(ByVal DeviceTyp As String, ByVal DeviceSNr As String,
                                           ByVal DeviceDesc As String, ByVal dataLength As Byte,
                                           ByVal dataAddress As Integer) As String
-        Dim returnData As String = ""
-        Return returnData
+        Return ""
     End Function
     '----------------------------------------------------------------------------------------------------
     '- Get_SFDivRead

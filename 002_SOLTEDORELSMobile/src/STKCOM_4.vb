@@ -380,17 +380,15 @@ continue_with_Waiting_Commands:
         ' The same "xx." stepping reads 47 register bytes. Channels 1 and 2 have their own tables,
         ' and every other channel uses the channel 0 table.
         For ix = 0 To UBound(RegistersCC1101)
-            Dim i2 As Integer
-            i2 = RFChannel
-            Select Case (i2)
+            Select Case RFChannel
                 Case 0
-                    bytes = Mid$("06.2E.00.01.D3.91.FF.A4.45.00.00.0A.00.21.65.6A.3C.C6.16.32.F8.56.07.00.18.1D.1C.07.05.B3.87.6B.F8.B6.17.EA.2A.00.1F.41.00.59.7F.3F.88.31.09", occurance, 2)
+                    bytes = Mid$(ELS_CONSTS_FCTS.REGSET_CHANNEL_0, occurance, 2)
                 Case 1
-                    bytes = Mid$("06.2E.00.01.D3.91.FF.A4.45.00.00.0A.00.21.74.AD.3C.C6.16.32.F8.56.07.00.18.1D.1C.07.05.B3.87.6B.F8.B6.17.EA.2A.00.1F.41.00.59.7F.3F.88.31.09", occurance, 2)
+                    bytes = Mid$(ELS_CONSTS_FCTS.REGSET_CHANNEL_1, occurance, 2)
                 Case 2
-                    bytes = Mid$("06.2E.00.01.29.16.FF.A4.45.00.00.06.00.21.65.6A.CA.83.16.33.3B.35.07.30.18.16.6C.43.40.91.87.6B.F8.B6.17.E9.2A.00.1F.41.00.59.7F.3F.88.31.09", occurance, 2)
+                    bytes = Mid$(ELS_CONSTS_FCTS.REGSET_CHANNEL_2, occurance, 2)
                 Case Else
-                    bytes = Mid$("06.2E.00.01.D3.91.FF.A4.45.00.00.0A.00.21.65.6A.3C.C6.16.32.F8.56.07.00.18.1D.1C.07.05.B3.87.6B.F8.B6.17.EA.2A.00.1F.41.00.59.7F.3F.88.31.09", occurance, 2)
+                    bytes = Mid$(ELS_CONSTS_FCTS.REGSET_CHANNEL_0, occurance, 2)
             End Select
             RegistersCC1101(ix) = valHexStrB(bytes)
             occurance = occurance + 3
@@ -660,8 +658,7 @@ continue_with_Waiting_Commands:
             '  is no regular SOLTEDOR_DATA
             '           then hand data to the networkprotocoll
             '
-            Dim length_1pos = length
-            ReDim bBroadcastData(length_1pos - 1)
+            ReDim bBroadcastData(length - 1)
             Array.Copy(bRecvData1, 1, bBroadcastData, 0, length)
             RF_DataReceivedError = "3000FFFF"
             GoTo Data_End

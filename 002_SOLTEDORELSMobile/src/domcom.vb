@@ -353,8 +353,7 @@ L1:
 	Private Function Build_SendDeviceDesc(ByVal DeviceTyp As String, ByVal DeviceSNr As String, ByVal DeviceDesc As String) As String
 		Dim deviceTypSNr As String = USINGX.using2S("#.#", DeviceTyp, DeviceSNr)
 
-		Dim info As String = USINGX.using2S(Translation.Translate("txt_Device"), Trim(DeviceDesc), deviceTypSNr) & vbNewLine & vbNewLine
-		Return info
+		Return USINGX.using2S(Translation.Translate("txt_Device"), Trim(DeviceDesc), deviceTypSNr) & vbNewLine & vbNewLine
 	End Function
 
 	Private Function SendTimer1(ByVal action As Integer) As Integer
