@@ -855,11 +855,11 @@ L1:
             Dim i As Integer = Len(xdata)
             Dim s0 As String
             If i > 0 Then
-                If i > TYP_ELS_MOBILE Then
-                    i = TYP_ELS_MOBILE
+                If i > &HFF Then
+                    i = &HFF
                     xdata = Mid(xdata, 1, i)
                 End If
-                s0 = Chr(i And TYP_ELS_MOBILE)
+                s0 = Chr(i And &HFF)
                 RaiseEvent BeforeSendData2(s0 & xdata)
             End If
         End If
@@ -1117,20 +1117,20 @@ RestartRemove:
         End If
         Dim i As Integer
 
-        Dim bCmd As Byte = Asc(Mid(cmd2, 1, 1)) And TYP_ELS_MOBILE
+        Dim bCmd As Byte = Asc(Mid(cmd2, 1, 1)) And &HFF
         If Mid(cmd2, 2, 1) = "8" Then
             bCmd = bCmd Or &H80
         ElseIf cmd2.Length >= 2 Then
 
             Select Case Mid(cmd2, 2, 1)
                 Case "2"
-                    bCmd = (Asc(Mid(cmd2, 1, 1)) - Asc("A") + &H61) And TYP_ELS_MOBILE
+                    bCmd = (Asc(Mid(cmd2, 1, 1)) - Asc("A") + &H61) And &HFF
                 Case "4"
-                    bCmd = (Asc(Mid(cmd2, 1, 1)) - Asc("A") + &H81) And TYP_ELS_MOBILE
+                    bCmd = (Asc(Mid(cmd2, 1, 1)) - Asc("A") + &H81) And &HFF
                 Case "6"
-                    bCmd = (Asc(Mid(cmd2, 1, 1)) - Asc("A") + &HA1) And TYP_ELS_MOBILE
+                    bCmd = (Asc(Mid(cmd2, 1, 1)) - Asc("A") + &HA1) And &HFF
                 Case "A"
-                    bCmd = (Asc(Mid(cmd2, 1, 1)) - Asc("A") + &HE1) And TYP_ELS_MOBILE
+                    bCmd = (Asc(Mid(cmd2, 1, 1)) - Asc("A") + &HE1) And &HFF
             End Select
         End If
 
@@ -1179,7 +1179,7 @@ RestartRemove:
         Dim pktData_len As Integer = Len(pktData) \ 2
 
         recvbuf(0) = 0
-        recvbufX(0) = pktData_len And TYP_ELS_MOBILE
+        recvbufX(0) = pktData_len And &HFF
 
         Insert_HexAscii(1, pktData_len, pktData, recvbufX)
 
@@ -1523,7 +1523,7 @@ RestartRemove:
             sendStr = _LastSendData
 
             If DestIsRFStick Then
-                sendbufX(3) = (Asc(Mid(sendStr, 3, 1)) Xor TYP_ELS_MOBILE) And TYP_ELS_MOBILE
+                sendbufX(3) = (Asc(Mid(sendStr, 3, 1)) Xor &HFF) And &HFF
                 Mid(sendStr, 3, 1) = Chr(sendbufX(3))
                 _LastSendData = sendStr
             End If
@@ -1667,7 +1667,7 @@ RetryToReadData:
                     retinfo = RecData : retcode = i1 : Exit Function
                 ElseIf i1 > 0 Then
                     Pack_Len_Rec = Len(RecData)
-                    If Pack_Len_Rec > TYP_ELS_MOBILE Then RECD_read = False : Exit Do
+                    If Pack_Len_Rec > &HFF Then RECD_read = False : Exit Do
                     If ProTestModeEnabled Then
                         If Pack_Len_Rec > 2 Then
                             If Pack_Len_Max = -1 Then Pack_Len_Max = Asc(Mid(RecData, 3, 1)) : Pack_Len_Max = Pack_Len_Max + SendLen
@@ -1943,10 +1943,10 @@ RetryToReadData:
                             retcode = DatenpaketFehlercode.Paket_konnte_nicht_entpackt_werden
                         End If
                     Else
-                        recvbuf(0) = i1 And TYP_ELS_MOBILE
-                        If recvbuf(1) = TYP_ACM_60 OrElse recvbuf(1) = &H61 Then
+                        recvbuf(0) = i1 And &HFF
+                        If recvbuf(1) = &H60 OrElse recvbuf(1) = &H61 Then
                             If _DebugMode Then
-                                If recvbuf(1) = TYP_ACM_60 Then
+                                If recvbuf(1) = &H60 Then
                                     RaiseEvent ReceivedDataInfo("Event(s) dialog: 0x60 received ...")
                                 Else
                                     RaiseEvent ReceivedDataInfo("Alive dialog: 0x61 received ...")
@@ -1963,7 +1963,7 @@ RetryToReadData:
                         End If
                         If Done Then
                             i1 = i1 - 2
-                            Done = recvbuf(2) = CByte(i1 And TYP_ELS_MOBILE)
+                            Done = recvbuf(2) = CByte(i1 And &HFF)
                         End If
                         If Done Then
                             Select Case recvbuf(3)
@@ -2051,8 +2051,8 @@ RetryToReadData:
                         Exit Function
                     End If
                 End If
-                recvbuf(0) = (2 + i7 + 1) And TYP_ELS_MOBILE
-                recvbuf(2) = i7 And TYP_ELS_MOBILE
+                recvbuf(0) = (2 + i7 + 1) And &HFF
+                recvbuf(2) = i7 And &HFF
 
                 i = 2 + i7 + 1
                 recvbuf(i) = 13
@@ -2062,7 +2062,7 @@ RetryToReadData:
                 End If
                 If Done Then
                     i7 = i7 - 2
-                    Done = recvbuf(4) = CByte(i7 And TYP_ELS_MOBILE)
+                    Done = recvbuf(4) = CByte(i7 And &HFF)
                 End If
                 If Done Then
                     Select Case recvbuf(5)
@@ -2171,7 +2171,7 @@ RetryToReadData:
         If Length = 0 Then Return Buf
         ReDim Buf(Length - 1)
         For pos = 1 To Length
-            Buf(pos - 1) = Asc(Mid(s, pos, 1)) And TYP_ELS_MOBILE
+            Buf(pos - 1) = Asc(Mid(s, pos, 1)) And &HFF
         Next
         Return Buf
     End Function
@@ -2362,7 +2362,7 @@ L1:
         Do While value Mod 16
             value = value + 1
         Loop
-        MOD16 = value And TYP_ELS_MOBILE
+        MOD16 = value And &HFF
     End Function
 
     Public Property PRO_PruefModus() As Boolean
@@ -2782,9 +2782,9 @@ L0:
 
         len2 = len1
 
-        x1(0) = (2 + len2 + 4 + 1) And TYP_ELS_MOBILE
+        x1(0) = (2 + len2 + 4 + 1) And &HFF
         x1(1) = &H61
-        x1(2) = len2 And TYP_ELS_MOBILE
+        x1(2) = len2 And &HFF
         System.Array.Copy(x2, 0, x1, 3, len2)
         len3 = CRC32_SOLTEDOR_Block_BV(-1, x1(2), len2 + 1)
         crc = hex0(len3, 8)
@@ -2810,7 +2810,7 @@ L0:
     Private Function GenTestData_3X(ByVal bCmd As Byte, ByVal cmd2 As String, ByVal TagLo As Byte, ByVal TagHi As Byte) As String
         Dim cmd As String = Chr(bCmd)
         If cmd = ":" OrElse cmd = ";" OrElse cmd = "=" Then
-            GenTestData_3X = Build_PRO_TestCmd_Answer(bCmd, cmd2, &H0, 5, {84, 69, 83, 84, CByte(TagLo + 48 And TYP_ELS_MOBILE)})
+            GenTestData_3X = Build_PRO_TestCmd_Answer(bCmd, cmd2, &H0, 5, {84, 69, 83, 84, CByte(TagLo + 48 And &HFF)})
         ElseIf cmd = "<" OrElse cmd = ">" OrElse cmd = "?" Then
             GenTestData_3X = Build_PRO_TestCmd_Answer(bCmd, cmd2, &H0, 0, Nothing)
         Else
@@ -3205,7 +3205,7 @@ L1:
         If DestIsRFStick Then
             Dim sendbuf2(sendbuf.Length - 1) As Byte
             Dim headlen As Integer = 7
-            sendbuf2(0) = (headlen + j) And TYP_ELS_MOBILE
+            sendbuf2(0) = (headlen + j) And &HFF
             sendbuf2(1) = &H30
             If _RF_WaitSendPhyAck Then sendbuf2(2) = &H0 Else sendbuf2(2) = &H4
             sendbuf2(3) = RF_SequenceNo()
@@ -3221,11 +3221,11 @@ L1:
 
     Private Sub Insert_UInt16(ByVal wValue As Integer, ByVal idx As Integer, ByRef Buffer() As Byte, Optional ByVal InLoHiOrder As Boolean = False)
         If InLoHiOrder Then
-            Buffer(idx + 0) = wValue And TYP_ELS_MOBILE
-            Buffer(idx + 1) = (wValue \ 256) And TYP_ELS_MOBILE
+            Buffer(idx + 0) = wValue And &HFF
+            Buffer(idx + 1) = (wValue \ 256) And &HFF
         Else
-            Buffer(idx + 0) = (wValue \ 256) And TYP_ELS_MOBILE
-            Buffer(idx + 1) = wValue And TYP_ELS_MOBILE
+            Buffer(idx + 0) = (wValue \ 256) And &HFF
+            Buffer(idx + 1) = wValue And &HFF
         End If
     End Sub
 
@@ -3331,7 +3331,7 @@ L1:
     Private Function WaitToPktTimeout(ByVal xwait As Integer) As Byte
         Dim i As Integer = xwait \ 50
         If (xwait Mod 50) Then i = i + 1
-        Return i And TYP_ELS_MOBILE
+        Return i And &HFF
     End Function
 
     Private Sub Build_PRO_Command(ByVal bCmd As Byte, ByVal DeviceTyp As Byte, ByVal DeviceSNr As Integer, ByVal pkt_timeout As Byte)
@@ -3396,7 +3396,7 @@ L1:
             packetDataLen = packResult
 
             If _DLL_Mode = 1 Then
-                sendbuf(0) = packetDataLen And TYP_ELS_MOBILE
+                sendbuf(0) = packetDataLen And &HFF
                 System.Array.Copy(bProData, 0, sendbuf, 1, packetDataLen)
                 Exit Sub
             End If
@@ -3404,13 +3404,13 @@ L1:
 
         If Not DestIsRFStick Then
             If DestIsIP OrElse DestIsBLE OrElse DestIsBLEDongle Then
-                sendbuf(0) = packetDataLen And TYP_ELS_MOBILE
+                sendbuf(0) = packetDataLen And &HFF
                 System.Array.Copy(bProData, 0, sendbuf, 1, packetDataLen)
                 packetDataLen = packetDataLen + 1
             Else
-                sendbuf(0) = (2 + packetDataLen + 4 + 1) And TYP_ELS_MOBILE
+                sendbuf(0) = (2 + packetDataLen + 4 + 1) And &HFF
                 sendbuf(1) = &H41
-                sendbuf(2) = packetDataLen And TYP_ELS_MOBILE
+                sendbuf(2) = packetDataLen And &HFF
                 System.Array.Copy(bProData, 0, sendbuf, 3, packetDataLen)
                 Dim crcValue As Integer = CRC32_SOLTEDOR_Block_BV(-1, sendbuf(2), packetDataLen + 1)
                 data_crc = hex0(crcValue, 8)
@@ -3429,7 +3429,7 @@ L1:
         Else
             Dim sendbuf2(sendbuf.Length - 1) As Byte
             Dim headlen As Integer = 7
-            sendbuf2(0) = (headlen + packetDataLen) And TYP_ELS_MOBILE
+            sendbuf2(0) = (headlen + packetDataLen) And &HFF
             sendbuf2(1) = &H30
             If _RF_WaitSendPhyAck Then sendbuf2(2) = &H0 Else sendbuf2(2) = &H4
             sendbuf2(3) = RF_SequenceNo()
