@@ -463,7 +463,7 @@ namespace belvara
             {
                 // Undirected advertisements count only if the two bytes at offsets 11..12, read
                 // little-endian, equal 1231. The device fields start at offset 13.
-                if (arg.data.Length > 12 && (BitConverter.ToUInt16(SOLTEDORBleHelper.GetPartOfArray(arg.data, 11, 2), 0) == 1231))
+                if (arg.data.Length > 12 && (BitConverter.ToUInt16(SOLTEDORBleHelper.GetPartOfArray(arg.data, 11, 2), 0) == SOLTEDORBluetoothLEManufacturerInformations.SOLTEDOR_ManufactorDataCompanyID))
                 {
                     SOLTEDORBluetoothLEManufacturerDataConnectableUndirected connectableUndirected = new SOLTEDORBluetoothLEManufacturerDataConnectableUndirected();
                     connectableUndirected.FillFrom(SOLTEDORBleHelper.GetPartOfArray(arg.data, 13));
@@ -481,7 +481,7 @@ namespace belvara
             {
                 // Scan responses use the same identifier check, but at offsets 7..8, with the
                 // device fields starting at offset 9.
-                if (arg.data.Length > 8 && (BitConverter.ToUInt16(SOLTEDORBleHelper.GetPartOfArray(arg.data, 7, 2), 0) == 1231))
+                if (arg.data.Length > 8 && (BitConverter.ToUInt16(SOLTEDORBleHelper.GetPartOfArray(arg.data, 7, 2), 0) == SOLTEDORBluetoothLEManufacturerInformations.SOLTEDOR_ManufactorDataCompanyID))
                 {
                     SOLTEDORBluetoothLEManufacturerDataScanResponse scanResponse = new SOLTEDORBluetoothLEManufacturerDataScanResponse();
                     scanResponse.FillFrom(SOLTEDORBleHelper.GetPartOfArray(arg.data, 9));

@@ -280,7 +280,7 @@ namespace STKCom4
                         bSendLength = (ushort)(bSendBuf1[0] + 1);
 
                         //ganzen Paketspeicher kopieren
-                        Array.Copy(bSendBuf1, bSendBuf2, (int)(12));
+                        Array.Copy(bSendBuf1, bSendBuf2, 12);
                         //ab 0x3E den Rest des Buffers ersetzen
                         Array.Copy(bSendBuf1, 62, bSendBuf2, 12, SplitLength);
                         //im 2. Paket neuen Inhalt für LÄNGE und Datenlänge ersetzen
@@ -325,7 +325,7 @@ namespace STKCom4
                         bSendLength = (ushort)(bSendBuf1[0] + 1);
 
                         //ganzen Paketspeicher kopieren
-                        Array.Copy(bSendBuf1, bSendBuf2, (int)(12));
+                        Array.Copy(bSendBuf1, bSendBuf2, 12);
                         //ab 0x3E den Rest des Buffers ersetzen
                         Array.Copy(bSendBuf1, 62, bSendBuf2, 12, 50);
                         //im 2. Paket neuen Inhalt für LÄNGE und Datenlänge ersetzen
@@ -336,7 +336,7 @@ namespace STKCom4
                         bSendBuf2[8] = (byte)CF.CF_DATA_AFTERTHEQUERY_PAGE2;
 
                         //ganzen Paketspeicher kopieren
-                        Array.Copy(bSendBuf1, bSendBuf3, (int)(12));
+                        Array.Copy(bSendBuf1, bSendBuf3, 12);
                         //ab 0x70 den Rest des Buffers ersetzen
                         Array.Copy(bSendBuf1, 112, bSendBuf3, 12, SplitLength);
                         //im 3. Paket neuen Inhalt für LÄNGE und Datenlänge ersetzen

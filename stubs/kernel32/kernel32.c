@@ -21,7 +21,7 @@ int32_t GetTickCount(void)
     return (int32_t)(uint32_t)((uint64_t)ts.tv_sec * 1000u + (uint64_t)ts.tv_nsec / 1000000u);
 }
 
-/* Loads dir\x.dll as dir/libx.so or dir/x.so (the path arrives as UTF-8, see CONVENTIONS). Non-zero = loaded. */
+/* Loads dir\x.dll as dir/libx.so or dir/x.so (Mono hands the path on as UTF-8). Non-zero = loaded. */
 int32_t LoadLibraryW(const char *name)
 {
     char path[4096], base[4096];

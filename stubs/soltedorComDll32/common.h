@@ -1,5 +1,5 @@
 /* soltedorComDll32 replacement (stubs/soltedorComDll32): shared helpers of database.c and link.c.
- * Strings arrive in two forms (native-spec.md §2/§3):
+ * Strings arrive in two forms:
  *   ByRef String = BSTR: uint16_t **, byte length in the 4 bytes before the text;
  *   ByVal String with <MarshalAs(LPWStr)> = uint16_t * into the managed string itself, whose
  *   character count the runtime keeps in the int32 just before the text.

@@ -1,7 +1,7 @@
 /* soltedorComDll32 replacement (stubs/soltedorComDll32): the program's database and licence store.
- * The Windows DLL can't be had; this is own code written from its callers (native-spec.md §4.1,
- * §4.3, §5). The whole database lives in memory from DLL_OpenDatabase(WorkingDir) and is written
- * to WorkingDir & "ELSmobile.db" by DLL_CloseDatabase only, in this library's own binary format.
+ * The Windows DLL can't be had; this is own code written from its callers. The whole database
+ * lives in memory from DLL_OpenDatabase(WorkingDir) and is written to WorkingDir & "ELSmobile.db"
+ * by DLL_CloseDatabase only, in this library's own binary format.
  * The licence functions store the PDA serial but never authorise: PDA_PDAAUTHDONE is always 0. */
 #include <stdlib.h>
 #include <string.h>

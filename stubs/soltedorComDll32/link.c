@@ -1,8 +1,7 @@
 /* soltedorComDll32 replacement (stubs/soltedorComDll32): string helpers, event decoder, log and
- * clock (own code written from the callers, native-spec.md §4.2, §4.6), and plain stand-ins for the
- * devices the Windows DLL talks to (§4.4, §4.5): the infrared/PC link, the locks and the desktop
- * card reader. No lock or reader is in range here: every query of one fails the way an absent
- * device does, and IsObexActive is 0. */
+ * clock (own code written from the callers), and plain stand-ins for the devices the Windows DLL
+ * talks to: the infrared/PC link, the locks and the desktop card reader. No lock or reader is in
+ * range here: every query of one fails the way an absent device does, and IsObexActive is 0. */
 #include <string.h>
 #include <time.h>
 #include "common.h"

@@ -133,7 +133,7 @@ Public Class CalendarJobsTests
         End Try
     End Sub
 
-    ' J49b: frm_MasterCardManagement, opened for a choice as the device checks open it, lists the
+    ' frm_MasterCardManagement, opened for a choice as the device checks open it, lists the
     ' temporary card, the multi list's cards and each new card once for every device linked to it;
     ' a double-click on a row selects that row's card.
     <Fact>

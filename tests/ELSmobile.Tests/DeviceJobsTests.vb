@@ -72,7 +72,7 @@ Public Class DeviceJobsTests
         Try
             ed.set_devID2edit(dev.ID)
             Dim access As ListBox = ed.LST_Access
-            Dim index = Function(id As Integer) (From j In Enumerable.Range(0, access.Items.Count) Where CInt(CObj(access.Items(j)).ItemData) = id).First()
+            Dim index = Function(id As Integer) (From j In Enumerable.Range(0, access.Items.Count) Where CInt(access.Items(j).ItemData) = id).First()
             access.SetSelected(index(trd(0)), True)
             Handler(ed, "ContextMenuAccessList_Opening", New CancelEventArgs(), Member(ed, "ContextMenuAccessList"))
             OnDialogs(shown, Click("OK"))
@@ -133,13 +133,13 @@ Public Class DeviceJobsTests
             Dim mobile As Type = App.GetType("SOLTEDOR.ELS.Mobile.ELS_MOBILE")
             mobile.GetField("ReloadToDoList").SetValue(Nothing, False)
             For Each answer As String In {"No", "Yes"}
-                Assert.NotNull(DeviceDBConnector.Load(CByte(dev.ID)))
+                Assert.NotNull(DeviceDBConnector.Load(dev.ID))
                 lv.Items(row).Selected = True
                 OnDialogs(shown, Click(answer))
                 Handler(f, "lvDevices_KeyDown", New KeyEventArgs(Keys.Delete), lv)
                 Assert.Equal("47.0000D391" & vbCrLf & vbCrLf & Translation.Translate("txtDelDevice"), shown.Last())
             Next
-            Assert.Null(DeviceDBConnector.Load(CByte(dev.ID)))
+            Assert.Null(DeviceDBConnector.Load(dev.ID))
             Assert.True(CBool(mobile.GetField("ReloadToDoList").GetValue(Nothing)))
             Assert.Equal({"Back door"}, lv.Items.Cast(Of ListViewItem)().Select(Function(r) cut(r.Text)).ToArray())
         Finally

@@ -35,12 +35,12 @@ Public Class EditDevicesTests
 
     ' The code (ItemData) of the selected entry, and the entry of a code selected.
     Private Shared Function Code(ByVal cb As ComboBox) As Integer
-        Return CObj(cb.SelectedItem).ItemData
+        Return cb.SelectedItem.ItemData
     End Function
 
     Private Shared Sub Pick(ByVal cb As ComboBox, ByVal value As Integer)
         For i As Integer = 0 To cb.Items.Count - 1
-            If CObj(cb.Items(i)).ItemData = value Then cb.SelectedIndex = i : Exit Sub
+            If cb.Items(i).ItemData = value Then cb.SelectedIndex = i : Exit Sub
         Next
         Throw New ArgumentException("no entry " & value)
     End Sub

@@ -87,7 +87,7 @@ Public Class TransponderEventJobsTests
             Dim lockShown() As String = Nothing
             OnDialog("edittranspondersF", Sub(e As Object)
                                               edit = e
-                                              lockShown = (From o As Object In CType(e.LST_NoAccess.Items, IEnumerable) Select CStr(o.ToString()).TrimEnd(ChrW(0))).ToArray()
+                                              lockShown = (From o As Object In CType(e.LST_NoAccess.Items, IEnumerable) Select o.ToString().TrimEnd(ChrW(0))).ToArray()
                                               e.TXT_Lastname.Text = "Smith"
                                               e.TXT_Firstname.Text = "Anna"
                                               CType(Member(e, "DTP_from"), DateTimePicker).Value = New Date(2025, 3, 1, 8, 12, 0)
