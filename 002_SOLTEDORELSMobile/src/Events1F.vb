@@ -830,13 +830,13 @@ fertig_read_ELSPro_Events:
         Dim lb As Byte
         Dim lwo2 As Integer
         Dim dev_type_str As String
-        Dim tr_day, tr_num, tr_strng As String
+        Dim tr_surname, tr_num, tr_strng As String
         Dim lwhi As Byte
         Dim transponder As Objects.Transponder
         Dim mhi As Integer
         Dim ix2 As Byte
         Dim xm As String
-        Dim evt_code, mm1, day1, hour1, year1, f6, minute1, second1, num_transp_hi As Byte
+        Dim evt_code, evtInfo, day1, month1, year1, hour1, minute1, second1, num_transp_hi As Byte
         Dim num_transp_lo As Integer
         Dim dpt As CommunicationProtocol
 
@@ -892,12 +892,12 @@ fertig_read_ELSPro_Events:
                         xm = ""
                         '###################################################
                         ' decode to:
-                        Call ELS_P_decodeEvent(tr_strng, evt_code, mm1, day1, hour1, year1, f6, minute1, second1, num_transp_hi, num_transp_lo)
+                        Call ELS_P_decodeEvent(tr_strng, evt_code, evtInfo, day1, month1, year1, hour1, minute1, second1, num_transp_hi, num_transp_lo)
                         'Index
                         lwo2 += 1
                         ' lwo2 numbers the records across all blocks, not within a block.
                         item = New System.Windows.Forms.ListViewItem(str0(lwo2, 4, False))
-                        item.SubItems.Add(str0(day1, 2, False) & "." & str0(hour1, 2, False) & "." & "20" & str0(year1, 2, False) & "   " & str0(f6, 2, False) & ":" & str0(minute1, 2, False) & ":" & str0(second1, 2, False))
+                        item.SubItems.Add(str0(day1, 2, False) & "." & str0(month1, 2, False) & "." & "20" & str0(year1, 2, False) & "   " & str0(hour1, 2, False) & ":" & str0(minute1, 2, False) & ":" & str0(second1, 2, False))
                         If evt_code = &HD4 Then 'system24(mod1page2Byte4)
                             tr_num = hex0(num_transp_hi, 2) & hex0(num_transp_lo, 8)
                             tr_strng = ""
@@ -933,15 +933,15 @@ fertig_read_ELSPro_Events:
 
                                         item.SubItems.Add(CStr(lwhi))
                                         If transponder IsNot Nothing Then
-                                            tr_day = RTrim(Mid(transponder.Surname, 1, 20))
+                                            tr_surname = RTrim(Mid(transponder.Surname, 1, 20))
                                             tr_num = RTrim(Mid(transponder.FirstName, 1, 20))
                                             ' An empty first name shows the surname alone.
                                             ' Otherwise the text is "surname, first name", each
                                             ' cut to 20 characters.
                                             If tr_num = vbNullString Then
-                                                xdt = tr_day
+                                                xdt = tr_surname
                                             Else
-                                                xdt = tr_day & ", " & tr_num
+                                                xdt = tr_surname & ", " & tr_num
                                             End If
                                             item.SubItems.Add(xdt)
                                         Else
@@ -952,12 +952,12 @@ fertig_read_ELSPro_Events:
                                         item.SubItems.Add("")
                                         transponder = TransponderDBConnector.Find(num_transp_hi, num_transp_lo)
                                         If transponder IsNot Nothing Then
-                                            tr_day = RTrim(Mid(transponder.Surname, 1, 20))
+                                            tr_surname = RTrim(Mid(transponder.Surname, 1, 20))
                                             tr_num = RTrim(Mid(transponder.FirstName, 1, 20))
                                             If tr_num = vbNullString Then
-                                                xdt = tr_day
+                                                xdt = tr_surname
                                             Else
-                                                xdt = tr_day & ", " & tr_num
+                                                xdt = tr_surname & ", " & tr_num
                                             End If
                                             item.SubItems.Add(xdt)
                                         Else
@@ -977,12 +977,12 @@ fertig_read_ELSPro_Events:
                             Case CommunicationProtocol.ELS
                                 dev_type_str = EventCodesELS.GetEventText(evt_code)
                             Case CommunicationProtocol.Mifare
-                                ' This is a 15-byte buffer: the event code at 0, mm1 at 1, the
+                                ' This is a 15-byte buffer: the event code at 0, evtInfo at 1, the
                                 ' high byte at 7, and seven UID bytes at 8 to 14. The UID array
                                 ' must hold at least seven bytes.
                                 Dim data_evt As Byte() = New Byte(14) {}
                                 data_evt(0) = evt_code
-                                data_evt(1) = mm1
+                                data_evt(1) = evtInfo
                                 data_evt(7) = num_transp_hi
                                 Dim dataUID As Byte() = Converter.GetELSMobileTransponderUIDAsByteArray(num_transp_lo)
                                 For i = 8 To 14
@@ -1022,11 +1022,11 @@ fertig_read_ELSPro_Events:
                         xm = ""
                         '###################################################
                         ' decode to:
-                        Call ELS_P_decodeEvent(tr_strng, evt_code, mm1, day1, hour1, year1, f6, minute1, second1, num_transp_hi, num_transp_lo)
+                        Call ELS_P_decodeEvent(tr_strng, evt_code, evtInfo, day1, month1, year1, hour1, minute1, second1, num_transp_hi, num_transp_lo)
                         'Index
                         lwo2 += 1
                         item = New System.Windows.Forms.ListViewItem(str0(lwo2, 4, False))
-                        item.SubItems.Add(str0(day1, 2, False) & "." & str0(hour1, 2, False) & "." & "20" & str0(year1, 2, False) & "   " & str0(f6, 2, False) & ":" & str0(minute1, 2, False) & ":" & str0(second1, 2, False))
+                        item.SubItems.Add(str0(day1, 2, False) & "." & str0(month1, 2, False) & "." & "20" & str0(year1, 2, False) & "   " & str0(hour1, 2, False) & ":" & str0(minute1, 2, False) & ":" & str0(second1, 2, False))
 
                         Select Case evt_code
                             Case 100 ', "Leser-firmware-update"
@@ -1076,12 +1076,12 @@ fertig_read_ELSPro_Events:
 
                                     item.SubItems.Add("")
                                     If transponder IsNot Nothing Then 'gefunden in Personenliste
-                                        tr_day = RTrim(Mid(transponder.Surname, 1, 20))
+                                        tr_surname = RTrim(Mid(transponder.Surname, 1, 20))
                                         tr_num = RTrim(Mid(transponder.FirstName, 1, 20))
                                         If tr_num = vbNullString Then
-                                            xdt = tr_day
+                                            xdt = tr_surname
                                         Else
-                                            xdt = tr_day & ", " & tr_num
+                                            xdt = tr_surname & ", " & tr_num
                                         End If
                                         item.SubItems.Add(xdt)
                                     Else
@@ -1102,7 +1102,7 @@ fertig_read_ELSPro_Events:
                             Case CommunicationProtocol.Mifare
                                 Dim data_evt As Byte() = New Byte(14) {}
                                 data_evt(0) = evt_code
-                                data_evt(1) = mm1
+                                data_evt(1) = evtInfo
                                 data_evt(7) = num_transp_hi
                                 Dim dataUID As Byte() = Converter.GetELSMobileTransponderUIDAsByteArray(num_transp_lo)
                                 For i = 8 To 14
@@ -1186,15 +1186,13 @@ nextlin:
                         xm = ""
                         '###################################################
                         ' decode to:
-                        Call ELS_P_decodeEvent(tr_strng, evt_code, mm1, day1, hour1, year1, f6, minute1, second1, num_transp_hi, num_transp_lo)
+                        Call ELS_P_decodeEvent(tr_strng, evt_code, evtInfo, day1, month1, year1, hour1, minute1, second1, num_transp_hi, num_transp_lo)
                         '----------------------------------------
                         'read out this data
                         year = year1 + 2000
-                        ' The decoder's outputs are used by position. hour1 holds the month and f6
-                        ' holds the hour, as in the other two branches.
-                        month = hour1
+                        month = month1
                         day = day1
-                        hour = f6
+                        hour = hour1
                         minute = minute1
                         second = second1
                         'new handling with transponder index timezone
@@ -1297,12 +1295,12 @@ nextlin:
                                         End Select
 
                                         If transponder IsNot Nothing Then 'gefunden in Personenliste
-                                            tr_day = RTrim(Mid(transponder.Surname, 1, 20))
+                                            tr_surname = RTrim(Mid(transponder.Surname, 1, 20))
                                             tr_num = RTrim(Mid(transponder.FirstName, 1, 20))
                                             If tr_num = vbNullString Then
-                                                xdt = tr_day
+                                                xdt = tr_surname
                                             Else
-                                                xdt = tr_day & ", " & tr_num
+                                                xdt = tr_surname & ", " & tr_num
                                             End If
                                             item.SubItems.Add(xdt)
                                         Else
@@ -1320,12 +1318,12 @@ nextlin:
 
                                         item.SubItems.Add(tr_num)
                                         If transponder IsNot Nothing Then 'gefunden in Personenliste
-                                            tr_day = RTrim(Mid(transponder.Surname, 1, 20))
+                                            tr_surname = RTrim(Mid(transponder.Surname, 1, 20))
                                             tr_num = RTrim(Mid(transponder.FirstName, 1, 20))
                                             If tr_num = vbNullString Then
-                                                xdt = tr_day
+                                                xdt = tr_surname
                                             Else
-                                                xdt = tr_day & ", " & tr_num
+                                                xdt = tr_surname & ", " & tr_num
                                             End If
                                             item.SubItems.Add(xdt)
                                         Else
@@ -1334,12 +1332,12 @@ nextlin:
                                     Else
                                         item.SubItems.Add("")
                                         If transponder IsNot Nothing Then 'gefunden in Personenliste
-                                            tr_day = RTrim(Mid(transponder.Surname, 1, 20))
+                                            tr_surname = RTrim(Mid(transponder.Surname, 1, 20))
                                             tr_num = RTrim(Mid(transponder.FirstName, 1, 20))
                                             If tr_num = vbNullString Then
-                                                xdt = tr_day
+                                                xdt = tr_surname
                                             Else
-                                                xdt = tr_day & ", " & tr_num
+                                                xdt = tr_surname & ", " & tr_num
                                             End If
                                             item.SubItems.Add(xdt)
                                         ElseIf num_transp_hi = 0 AndAlso num_transp_lo = 0 Then
@@ -1364,7 +1362,7 @@ nextlin:
                             Case CommunicationProtocol.Mifare
                                 Dim data_evt As Byte() = New Byte(14) {}
                                 data_evt(0) = evt_code
-                                data_evt(1) = mm1
+                                data_evt(1) = evtInfo
                                 data_evt(7) = num_transp_hi
                                 Dim dataUID As Byte() = Converter.GetELSMobileTransponderUIDAsByteArray(num_transp_lo)
                                 For i = 8 To 14

@@ -483,7 +483,7 @@ Partial Public Class OnebuttongoF
         Dim m2Signed As Integer
         Dim RF As Byte
         Dim retinfo As String = ""
-        Dim ToSmall As Boolean
+        Dim lengthOk As Boolean
         Dim res(0) As Byte
 
         Dim protocol As CommunicationProtocol = FUNCTIONS1.GetProtocolForDeviceType(DeviceTyp)
@@ -508,8 +508,8 @@ Partial Public Class OnebuttongoF
 
         ' Only replies of 10 or 42 characters are parsed. The first 10 characters carry five
         ' bytes: status, capacity percent, battery voltage, m1, m2.
-        ToSmall = (retinfo.Length = 10) OrElse (retinfo.Length = 42)
-        If (ToSmall = True) Then
+        lengthOk = (retinfo.Length = 10) OrElse (retinfo.Length = 42)
+        If (lengthOk = True) Then
 
             MS = valHexStrB(Mid(retinfo, 1, 2))
             kapActUnitWo2nd = valHexStrB(Mid(retinfo, 3, 2))

@@ -218,14 +218,14 @@ END_SUB:
         If FormShown = False Then
             FormShown = True
             MousePointer = MouseCursors.Wait 'Den Mauszeiger ändern -> weist auf Beschäftigt hin - Nicht unterbrechen
-            Dim halt As Boolean = OneButtonGo()
+            Dim succeeded As Boolean = OneButtonGo()
             MousePointer = MouseCursors.Default
 
             mainF.show_ToDo()
 
             ' OneButtonGo also returns False on cancel and on the early exits. Setting
             ' DialogResult closes the form when it was opened with ShowDialog.
-            If halt = False Then DialogResult = DialogResult.Abort
+            If succeeded = False Then DialogResult = DialogResult.Abort
         End If
     End Sub
 

@@ -19,9 +19,9 @@ Partial Public Class OnebuttongoF
         Dim BATTERY_LEVEL As Byte
         Dim WARNING_LEVEL As Byte
         Dim FW_VERSION As Byte
-        Dim FW_TIME As Byte
-        Dim FW_MONTH As Byte
         Dim FW_YEAR As Byte
+        Dim FW_MONTH As Byte
+        Dim FW_DAY As Byte
         Dim LOW_POWER_MODE As Byte
         Dim EVENTLEVEL As Byte
         Dim DBCandidate As Integer
@@ -205,10 +205,10 @@ Partial Public Class OnebuttongoF
 
         ' A failed firmware read skips every later step and falls through to FILEERROR, so the
         ' function returns False with only the IDs and DB mode written.
-        If PROTECTOR_getDeviceFirmware(FW_YEAR, FW_MONTH, FW_TIME, FW_VERSION) = 0 Then
+        If PROTECTOR_getDeviceFirmware(FW_DAY, FW_MONTH, FW_YEAR, FW_VERSION) = 0 Then
             AppendText(Translate("txtBadConnection") & vbNewLine)
         Else
-            A = Mid(Hex(FW_VERSION), 1, 1) & "." & hex0(FW_VERSION, 1) & " - " & hex0(FW_YEAR, 2) & "." & hex0(FW_MONTH, 2) & ".20" & hex0(FW_TIME, 2)
+            A = Mid(Hex(FW_VERSION), 1, 1) & "." & hex0(FW_VERSION, 1) & " - " & hex0(FW_DAY, 2) & "." & hex0(FW_MONTH, 2) & ".20" & hex0(FW_YEAR, 2)
             AppendText(Translate("txtFirmware") & ": " & AddChr34(A) & vbNewLine)
 
             ' DUE is declared inside this branch and is used later by the lock parameters and the
@@ -224,22 +224,22 @@ Partial Public Class OnebuttongoF
                 GoTo FILEERROR
             End If
 
-            Dim YEAR_STRING As Byte
-            Dim DAY_STRING As Byte
+            Dim CENTURY_STRING As Byte
+            Dim WEEKDAY_STRING As Byte
             Dim HOUR_STRING As Byte
             Dim MINUTE_STRING As Byte
             Dim SECOND_STRING As Byte
 
             If PROGRAM_TIMEANDDATE = True Then
-                ' From here FW_YEAR, FW_MONTH and FW_TIME carry the handheld's date, not the
+                ' From here FW_DAY, FW_MONTH and FW_YEAR carry the handheld's date, not the
                 ' firmware date. FW_VERSION is not touched, so the version checks further down
                 ' still see the firmware version.
-                PDA_getSystemDateTime(DAY_STRING, FW_YEAR, FW_MONTH, YEAR_STRING, FW_TIME, _
+                PDA_getSystemDateTime(WEEKDAY_STRING, FW_DAY, FW_MONTH, CENTURY_STRING, FW_YEAR, _
                                       HOUR_STRING, MINUTE_STRING, SECOND_STRING)
-                If PROTECTOR_setDateAndTime(FW_YEAR, FW_MONTH, YEAR_STRING, FW_TIME, _
-                                            DAY_STRING, HOUR_STRING, MINUTE_STRING, SECOND_STRING) = 1 Then
-                    AppendText(Translate("obgSetDate") & ": " & str0(FW_YEAR, 2, False) & "." & str0(FW_MONTH, 2, False) _
-                               & ".20" & str0(FW_TIME, 2, False) & vbNewLine)
+                If PROTECTOR_setDateAndTime(FW_DAY, FW_MONTH, CENTURY_STRING, FW_YEAR, _
+                                            WEEKDAY_STRING, HOUR_STRING, MINUTE_STRING, SECOND_STRING) = 1 Then
+                    AppendText(Translate("obgSetDate") & ": " & str0(FW_DAY, 2, False) & "." & str0(FW_MONTH, 2, False) _
+                               & ".20" & str0(FW_YEAR, 2, False) & vbNewLine)
                     A = Translate("obgSetTime") & ": " & str0(HOUR_STRING, 2, False) & ":" & str0(MINUTE_STRING, 2, False) _
                         & ":" & str0(SECOND_STRING, 2, False) & vbNewLine
                     AppendText(A)
@@ -534,7 +534,7 @@ Partial Public Class OnebuttongoF
                     ' A failed firmware query during the scan aborts the run. Each query also
                     ' overwrites FW_VERSION and the FW_ date bytes.
                     If TIME_PASSED(800) > 0 Then
-                        If PROTECTOR_getDeviceFirmware(FW_YEAR, FW_MONTH, FW_TIME, FW_VERSION) = 0 Then
+                        If PROTECTOR_getDeviceFirmware(FW_DAY, FW_MONTH, FW_YEAR, FW_VERSION) = 0 Then
                             AppendText(Translate("txtBadConnection") & vbNewLine)
                             GoTo FILEERROR
                         End If
@@ -561,7 +561,7 @@ Partial Public Class OnebuttongoF
                     GoTo FILEERROR
                 End If
 
-                If PROTECTOR_getDeviceFirmware(FW_YEAR, FW_MONTH, FW_TIME, FW_VERSION) = 0 Then
+                If PROTECTOR_getDeviceFirmware(FW_DAY, FW_MONTH, FW_YEAR, FW_VERSION) = 0 Then
                     AppendText(Translate("txtBadConnection") & vbNewLine)
                     GoTo FILEERROR
                 End If

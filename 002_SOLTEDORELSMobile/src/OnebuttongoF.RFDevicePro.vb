@@ -32,7 +32,7 @@ Partial Public Class OnebuttongoF
 		Dim DAT_bereit As Boolean
 		Dim rspMode As Byte
 		Dim deviceDBMode As Byte
-		Dim USEZONE As Boolean
+		Dim softResetRequired As Boolean
 		Dim TIMESOK As Boolean
 		Dim DBSysAccess As Integer
 		Dim DBSysDevice As Integer
@@ -282,18 +282,18 @@ Partial Public Class OnebuttongoF
 				strVersionsnummer = Build_Version(RPL_Command, VoqOverrideActive, VoqNewOverrideActive)
 
 				Dim versionsnummer As Integer
-				Dim VolLine As Byte
+				Dim firmwareVersion As Byte
 
 				versionsnummer = valI(Mid(strVersionsnummer, 2, 1) & Mid(strVersionsnummer, 4, 1))
-				VolLine = valI("&H" & Hex(versionsnummer)) And &HFF
+				firmwareVersion = valI("&H" & Hex(versionsnummer)) And &HFF
 
 				AppendText(Translate("txtFirmware") & ": " & AddChr34(strVersionsnummer) & vbNewLine)
 
 				Dim devExtendedData As DeviceExtendedData = DeviceExtendedDataDBConnector.Load(dataDevice)
 
 				' Saved only when the version changed.
-				If devExtendedData.FirmwareVersion <> VolLine Then
-					devExtendedData.FirmwareVersion = VolLine
+				If devExtendedData.FirmwareVersion <> firmwareVersion Then
+					devExtendedData.FirmwareVersion = firmwareVersion
 					SOLTEDOR.ELS.Mobile.Connectors.DeviceExtendedDataDBConnector.Save(devExtendedData, dataDevice.DeviceType)
 				End If
 
@@ -535,11 +535,11 @@ Partial Public Class OnebuttongoF
 											Case CommunicationProtocol.None
 												Exit Function
 											Case CommunicationProtocol.ELS
-												If Not ProgrammSPSParameters_ELS(dataDevice, devExtendedData, USEZONE, DeviceTyp, DeviceSNr, DeviceDesc, RPL_Command) Then
+												If Not ProgrammSPSParameters_ELS(dataDevice, devExtendedData, softResetRequired, DeviceTyp, DeviceSNr, DeviceDesc, RPL_Command) Then
 													Exit Function
 												End If
 											Case CommunicationProtocol.Mifare
-												If Not ProgrammSPSParameters_Mifare(dataDevice, devExtendedData, USEZONE, DeviceTyp, DeviceSNr, DeviceDesc, RPL_Command) Then
+												If Not ProgrammSPSParameters_Mifare(dataDevice, devExtendedData, softResetRequired, DeviceTyp, DeviceSNr, DeviceDesc, RPL_Command) Then
 													Exit Function
 												End If
 										End Select
@@ -1007,10 +1007,10 @@ Partial Public Class OnebuttongoF
 														End If
 
 														DoEvents()
-														' USEZONE can change only through the SPS parameter
+														' softResetRequired can change only through the SPS parameter
 														' calls. When PROGRAM_SPS is off it stays False and
 														' no soft reset is sent.
-														If (USEZONE = True) Then
+														If (softResetRequired = True) Then
 
 															Select Case FUNCTIONS1.GetProtocolForDeviceType(DeviceTyp)
 																Case CommunicationProtocol.None

@@ -450,20 +450,20 @@ Partial Public Class OnebuttongoF
     ''' </summary>
     Private Function Prog_RFDevice_Data() As Boolean
         Dim Result As Boolean                                     'Funktionsrückgabe
-        Dim bRetryAuth As Boolean
+        Dim GotNoAnswer As Boolean
         Dim ScanCardRetries As Byte
         Dim szDevTyp As String
         Dim szDevSnr As String
         Dim szDeviceTypeName As String
-        Dim TOut As String
+        Dim CpuID As String
 
         szDeviceTypeName = "ELS Pro"
 
-        TOut = StringS("0", 24)                                   'Timeout setzen
+        CpuID = StringS("0", 24)                                   'CPU-ID aus Nullen: kein Filter
 
         MousePointer = 11                                         'Mauszeiger nach "BUSY"
 
-        If STKCOM_4.Handle_DeviceBroadcast4("", "FFFFFFFF", TOut, True) Then
+        If STKCOM_4.Handle_DeviceBroadcast4("", "FFFFFFFF", CpuID, True) Then
 
             'RF-Karte suchen
             With xBroadcastData
@@ -475,9 +475,9 @@ Partial Public Class OnebuttongoF
                 szDeviceTypeName = GetTypeNameForDeviceType(szDevTyp)
                 ' Only device types that use the ELS protocol log in first; other protocols skip
                 ' the login. A failed login returns False, and the timeout message appears only
-                ' when the login set bRetryAuth.
-                If GetProtocolForDeviceType(szDevTyp) = CommunicationProtocol.ELS AndAlso Not ELSPro_Login(szDevTyp, szDevSnr, szDeviceTypeName, bRetryAuth) Then
-                    If bRetryAuth Then
+                ' when the login set GotNoAnswer.
+                If GetProtocolForDeviceType(szDevTyp) = CommunicationProtocol.ELS AndAlso Not ELSPro_Login(szDevTyp, szDevSnr, szDeviceTypeName, GotNoAnswer) Then
+                    If GotNoAnswer Then
                         TimeoutMessage(szDevTyp, szDevSnr, szDeviceTypeName)
                     End If
                 Else
@@ -487,10 +487,10 @@ Partial Public Class OnebuttongoF
                     ' A device still addressed at 01FFFFFFFF with a nonce other than 1 is reported
                     ' as not authenticated and is never programmed.
                     If xBroadcastData._00_DEST_TYP_SNR = "01FFFFFFFF" AndAlso (ScanCardRetries <> 0 OrElse xBroadcastData._10_NONCE <> 1) Then
-                        Dim StartNewGroup As String
-                        StartNewGroup = using2S("#.#", szDevTyp, szDevSnr)
+                        Dim devTypeSNr As String
+                        devTypeSNr = using2S("#.#", szDevTyp, szDevSnr)
 
-                        MsgBox1(using2S(Translation.Translate("txt_Device"), Trim(szDeviceTypeName), StartNewGroup) & vbNewLine & Translation.Translate("txt_AuthenticationNotDone"), MsgBoxStyle.Exclamation, "")
+                        MsgBox1(using2S(Translation.Translate("txt_Device"), Trim(szDeviceTypeName), devTypeSNr) & vbNewLine & Translation.Translate("txt_AuthenticationNotDone"), MsgBoxStyle.Exclamation, "")
                     Else
                         ' LoopActive is set only for the duration of the programming call.
                         LoopActive = True

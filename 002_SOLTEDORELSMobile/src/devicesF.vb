@@ -806,7 +806,7 @@ PROCE1:
         Dim dv As Objects.Device = Connectors.DeviceDBConnector.Load(CByte(curIdx))
 
         Dim msgText As String
-        Dim AccessDaysX As Byte
+        Dim ModulX As Byte
         ' The case numbers are the CMSI item numbers from InitPopupMenu. Enter and double-click
         ' send 4, and the Delete key sends 5.
         Select Case intMenuResult
@@ -840,20 +840,20 @@ PROCE1:
                         If dv.DeviceType = 21 Then
                             For I As Byte = 1 To 4
                                 If I = 1 Then
-                                    AccessDaysX = dv.Info.Modul1
+                                    ModulX = dv.Info.Modul1
                                 ElseIf I = 2 Then
-                                    AccessDaysX = dv.Info.Modul2
+                                    ModulX = dv.Info.Modul2
                                 ElseIf I = 3 Then
-                                    AccessDaysX = dv.Info.Modul3
+                                    ModulX = dv.Info.Modul3
                                 ElseIf I = 4 Then
-                                    AccessDaysX = dv.Info.Modul4
+                                    ModulX = dv.Info.Modul4
                                 End If
 
                                 msgText = msgText & vbCrLf & Translation.Translate("txtModule") & " [" & (I - 1) & "]: "
                                 ' Module bytes: 0 is none, 1 and 3 are named types, and anything
                                 ' else is shown as two hex digits. Modules are numbered 0 to 3 in
                                 ' the text.
-                                Select Case AccessDaysX
+                                Select Case ModulX
                                     Case 0
                                         msgText = msgText & Translation.Translate("txtModuleNone")
                                     Case 1
@@ -861,7 +861,7 @@ PROCE1:
                                     Case 3
                                         msgText = msgText & Translation.Translate("txtModuleS")
                                     Case Else
-                                        msgText = msgText & hex0(AccessDaysX, 2)
+                                        msgText = msgText & hex0(ModulX, 2)
                                 End Select
                             Next I
                         End If
@@ -1152,7 +1152,7 @@ PROCE1:
     Private Function GO_FOR_ELSP_AND_AM() As Boolean
 
         Dim EEPROMtyp As Byte
-        Dim cntTransponders As Integer
+        Dim msgAnswer As Integer
 
         Dim tmpTXPData As String = New String(DLL_DECLARES.dllChr(0), 5 + 1)
         Dim CurrentLocksReaders As String = ""
@@ -1174,7 +1174,7 @@ PROCE1:
 
         Dim SNr_TypeB As Byte
         Dim CardNrI As Integer
-        Dim Events_Auswahl As Byte
+        Dim TranspMode As Byte
         Dim curTransp As Objects.Transponder
         Dim FromY As Byte
         Dim FromD As Byte
@@ -1288,7 +1288,7 @@ PROCE1:
 
             'NOTIFY USER
             PlaySoundFile(ELS_MOBILE.WorkingDir & "notify.wav", False, True)
-            cntTransponders = CInt(MsgBox1(Translation.Translate("txtShallReadInTransponders"), MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.Critical, ""))
+            msgAnswer = CInt(MsgBox1(Translation.Translate("txtShallReadInTransponders"), MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.Critical, ""))
         Else
             If CURRENT_DEVICE_TYPE <> 54 Then
                 EEPROMtyp = DLL_DECLARES.ELS_P_PDAgetEEPROMtype()
@@ -1361,10 +1361,10 @@ PROCE1:
             Connectors.DeviceDBConnector.Save(curLock)
             LvSelectDevice(CURRENT_DEVICE_TYPE, CURRENT_DEVICE_NUMBER)
             'NOTIFY USER
-            cntTransponders = CInt(MsgBox1(Translation.Translate("txtShallReadInTranspondersOld"), MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.Critical, ""))
+            msgAnswer = CInt(MsgBox1(Translation.Translate("txtShallReadInTranspondersOld"), MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.Critical, ""))
         End If
 
-        If cntTransponders = vbYes Then
+        If msgAnswer = vbYes Then
 
             'delete old lockplan entrys...
             If Not NewDatasets Then
@@ -1392,7 +1392,7 @@ PROCE1:
                         For I = 1 To md
                             DLL_DECLARES.ELS_P_PDApopAuthorisation(SNr_TypeB,
                                                                CardNrI,
-                                                               Events_Auswahl,
+                                                               TranspMode,
                                                                FromD,
                                                                FromM,
                                                                FromY,
@@ -1443,7 +1443,7 @@ PROCE1:
                                     curTransp.HITAG1ValidationMode = Enums.HITAG1ValidationMode.None
                                 End If
 
-                                curTransp.TransponderEncryptionMode = CType(Events_Auswahl, Enums.TransponderEncryptionMode)
+                                curTransp.TransponderEncryptionMode = CType(TranspMode, Enums.TransponderEncryptionMode)
                                 TransponderDBConnector.Save(curTransp)
                             End If
 
@@ -1483,7 +1483,7 @@ PROCE1:
         Me.MousePointer = 11
 
         Dim curLock As Objects.Device
-        Dim cntTransponders As Integer
+        Dim msgAnswer As Integer
 
         Dim cs As Short
 
@@ -1601,7 +1601,7 @@ PROCE1:
                     DLL_DECLARES.PROTECTOR_disconnect()
                 End If
             End If
-            cntTransponders = MsgBox1(Translation.Translate("txtShallReadInTransponders"), MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.Question, "[?]")
+            msgAnswer = MsgBox1(Translation.Translate("txtShallReadInTransponders"), MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.Question, "[?]")
 
         Else
             curLock.Info.DBMode = DBMode
@@ -1626,11 +1626,11 @@ PROCE1:
             End If
             LvSelectDevice(CURRENT_DEVICE_TYPE, CURRENT_DEVICE_NUMBER)
             'NOTIFY USER
-            cntTransponders = MsgBox1(Translation.Translate("txtShallReadInTranspondersOld"), MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.Question, "[?]")
+            msgAnswer = MsgBox1(Translation.Translate("txtShallReadInTranspondersOld"), MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.Question, "[?]")
 
         End If
 
-        If cntTransponders = vbYes Then
+        If msgAnswer = vbYes Then
 
             'delete old lockplan entrys...
             If Not NewDatasets Then
@@ -1741,8 +1741,8 @@ PROCE1:
             Call MsgBox1(Translation.Translate("obgOK") & vbCrLf & Translation.Translate("txtDevice") & ": " & hex0(CURRENT_DEVICE_TYPE, 2) & "." & hex0(CURRENT_DEVICE_NUMBER, 8) & vbCrLf & CShort(LpIdx) & " " & Translation.Translate("txtTransponders"), MsgBoxStyle.OkOnly + MsgBoxStyle.Information, "")
         End If
 
-        cntTransponders = MsgBox1(Translation.Translate("txtShallNewDeviceBeEdited"), MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.Question, "[?]")
-        If cntTransponders = vbYes Then
+        msgAnswer = MsgBox1(Translation.Translate("txtShallNewDeviceBeEdited"), MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.Question, "[?]")
+        If msgAnswer = vbYes Then
 
             Me.MousePointer = 11
             editDevicesF.LoadForm()
@@ -1767,7 +1767,7 @@ PROCE1:
         Me.MousePointer = 11
 
         Dim curLock As Objects.Device
-        Dim cntTransponders As Integer
+        Dim msgAnswer As Integer
 
         Dim cs As Short
 
@@ -1874,7 +1874,7 @@ PROCE1:
                     DLL_DECLARES.PROTECTOR_disconnect()
                 End If
             End If
-            cntTransponders = MsgBox1(Translation.Translate("txtShallReadInTransponders"), MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.Question, "[?]")
+            msgAnswer = MsgBox1(Translation.Translate("txtShallReadInTransponders"), MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.Question, "[?]")
 
         Else
             curLock.Info.DBMode = DBMode
@@ -1899,11 +1899,11 @@ PROCE1:
             End If
             LvSelectDevice(CURRENT_DEVICE_TYPE, CURRENT_DEVICE_NUMBER)
             'NOTIFY USER
-            cntTransponders = MsgBox1(Translation.Translate("txtShallReadInTranspondersOld"), MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.Question, "[?]")
+            msgAnswer = MsgBox1(Translation.Translate("txtShallReadInTranspondersOld"), MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.Question, "[?]")
 
         End If
 
-        If cntTransponders = vbYes Then
+        If msgAnswer = vbYes Then
 
             'delete old lockplan entrys...
             If Not NewDatasets Then
@@ -2007,8 +2007,8 @@ PROCE1:
             Call MsgBox1(Translation.Translate("obgOK") & vbCrLf & Translation.Translate("txtDevice") & ": " & hex0(CURRENT_DEVICE_TYPE, 2) & "." & hex0(CURRENT_DEVICE_NUMBER, 8) & vbCrLf & CShort(LpIdx) & " " & Translation.Translate("txtTransponders"), MsgBoxStyle.OkOnly + MsgBoxStyle.Information, "")
         End If
 
-        cntTransponders = MsgBox1(Translation.Translate("txtShallNewDeviceBeEdited"), MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.Question, "[?]")
-        If cntTransponders = vbYes Then
+        msgAnswer = MsgBox1(Translation.Translate("txtShallNewDeviceBeEdited"), MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.Question, "[?]")
+        If msgAnswer = vbYes Then
 
             Me.MousePointer = 11
             editDevicesF.LoadForm()
@@ -2035,7 +2035,7 @@ PROCE1:
                                         ByVal DeviceCpuId As String, _
                                         ByVal DevicePublicKey As String)
 
-        Dim cntTransponders As Integer
+        Dim msgAnswer As Integer
 
         Dim LpIdx As Integer
 
@@ -2347,7 +2347,7 @@ PROCE1:
 
             'NOTIFY USER
             PlaySoundFile(ELS_MOBILE.WorkingDir & "notify.wav", False, True)
-            cntTransponders = MsgBox1(Translation.Translate("txtShallReadInTransponders"), MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.Question, "[?]")
+            msgAnswer = MsgBox1(Translation.Translate("txtShallReadInTransponders"), MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.Question, "[?]")
         Else
             ' An existing device gets fresh parameters, battery and firmware, but its IDs and
             ' reader list are not rewritten.
@@ -2373,11 +2373,11 @@ PROCE1:
             LvSelectDevice(CURRENT_DEVICE_TYPE, CURRENT_DEVICE_NUMBER)
 
             'NOTIFY USER
-            cntTransponders = MsgBox1(Translation.Translate("txtShallReadInTranspondersOld"), MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.Question, "[?]")
+            msgAnswer = MsgBox1(Translation.Translate("txtShallReadInTranspondersOld"), MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.Question, "[?]")
 
         End If
 
-        If cntTransponders = vbYes Then
+        If msgAnswer = vbYes Then
 
             ' A fresh broadcast to the device comes before the authorisation read.
             If Not STKCOM_4.Handle_DeviceBroadcast4(DeviceTyp, DeviceSNr, "", False) Then

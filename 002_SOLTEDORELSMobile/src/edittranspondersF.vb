@@ -233,16 +233,16 @@ Friend Class edittranspondersF
         ' is disabled when nothing is selected.
         Dim oLockPlan As Objects.LockPlan = Connectors.LockPlanDBConnector.Load(GetItemData(LST_Access, LST_Access.SelectedIndex), ID2edit2)
         If oLockPlan IsNot Nothing Then
-            Dim lst_dev_err As String = ""
+            Dim lst_sps As String = ""
             Dim lp As String = Bin8(oLockPlan.SPS1) & Bin8(oLockPlan.SPS2) & Bin8(oLockPlan.SPS3)
             ' lp holds 24 characters from SPS1, SPS2 and SPS3. The last character is function 1
             ' and the first is function 24, so a lone "1" at position 24 lists "<1>".
             For j As Integer = 24 To 1 Step -1
                 If Mid(lp, j, 1) = "1" Then
-                    lst_dev_err &= "<" & 25 - j & "> "
+                    lst_sps &= "<" & 25 - j & "> "
                 End If
             Next j
-            If lst_dev_err = "" Then lst_dev_err = Translate("txtNone")
+            If lst_sps = "" Then lst_sps = Translate("txtNone")
             Dim tmpstr As String
             Dim oTransponder As Objects.Transponder = TransponderDBConnector.Load(ID2edit2)
             If oTransponder IsNot Nothing Then
@@ -260,7 +260,7 @@ Friend Class edittranspondersF
                 tmpstr = Translate("txtNone")
             End If
             MsgBox1(Translate("txtTimezone") & ": " & oLockPlan.TimeZone & vbNewLine & Translate("subSpecialFunction") & ": " & vbNewLine & _
-                    lst_dev_err & " [" & Microsoft.VisualBasic.Right("00" & Hex(oLockPlan.SPS1), 2) & _
+                    lst_sps & " [" & Microsoft.VisualBasic.Right("00" & Hex(oLockPlan.SPS1), 2) & _
                      Microsoft.VisualBasic.Right("00" & Hex(oLockPlan.SPS2), 2) & _
                      Microsoft.VisualBasic.Right("00" & Hex(oLockPlan.SPS3), 2) & "]" & vbNewLine & _
                     Translate("txtTransponderFunction") & ": " & tmpstr, MsgBoxStyle.Information, "[!]")
@@ -380,9 +380,7 @@ Friend Class edittranspondersF
         saving = True
         savedinthissession = True
 
-        ' edited: #0112a, #1705a
-
-        Dim dev_cnt As Byte
+        Dim toMinute As Byte
 
         dataSaved2 = True
         BUT_Save.Enabled = False
@@ -392,11 +390,11 @@ Friend Class edittranspondersF
         Dim add_cnt3 As Integer = 0
         MousePointer = 11
 
-        ' #1707i: set minutes on 0, 10, 20, 30, 40, 50
+        ' set minutes on 0, 10, 20, 30, 40, 50
         Dim dtFrom As Date = DTP_from.Value
         Dim dtTo As Date = DTP_to.Value
         Dim accuracy() As Byte = {0, 10, 15, 20, 30, 40, 45, 50, 0}
-        Dim divider As Byte
+        Dim fromMinute As Byte
         Dim I As Byte
         ' The start minute is rounded up to the next step in accuracy, so 12 becomes 15 and 33
         ' becomes 40. Minutes 51 to 59 find no step, leave the loop with I = 8 and drop to 50, so
@@ -404,24 +402,24 @@ Friend Class edittranspondersF
         If dtFrom.Minute > 0 Then
             For I = 1 To 7
                 If dtFrom.Minute <= accuracy(I) Then
-                    divider = accuracy(I)
+                    fromMinute = accuracy(I)
                     Exit For
                 End If
             Next
             If I = 8 Then
-                divider = 50
+                fromMinute = 50
             End If
         Else
-            divider = 0
+            fromMinute = 0
         End If
         ' The end minute is rounded down to the last step it reaches: 12 becomes 10, 44 becomes
         ' 40, 55 becomes 50, and 0 stays 0.
         For I = 0 To 6
             If dtTo.Minute < accuracy(I + 1) Then
-                dev_cnt = accuracy(I)
+                toMinute = accuracy(I)
                 Exit For
             End If
-            dev_cnt = accuracy(I + 1)
+            toMinute = accuracy(I + 1)
         Next
 
         ' get date/time values
@@ -436,7 +434,7 @@ Friend Class edittranspondersF
             vdf_YY = dtFrom.Year
         End If
         Dim vdf_hh As Byte = dtFrom.Hour
-        Dim vdf_min As Byte = divider
+        Dim vdf_min As Byte = fromMinute
 
         Dim vdt_DD As Byte
         Dim vdt_MM As Byte
@@ -455,21 +453,20 @@ Friend Class edittranspondersF
                 vdt_YY = dtTo.Year
             End If
             vdt_hh = dtTo.Hour
-            vdt_min = dev_cnt
+            vdt_min = toMinute
             If vdt_YY > 99 Then
                 MsgBox1(Translate("txtBadInput") & vbNewLine & vdt_YY & " != 2000...2099", MsgBoxStyle.Critical, "[!]")
                 vdt_YY = 99
             End If
-            ' #1707i
-            If dtFrom.Minute <> divider Or dtTo.Minute <> dev_cnt Then
+            If dtFrom.Minute <> fromMinute Or dtTo.Minute <> toMinute Then
                 MsgBox1(Translate("txtUpdateValidity") & vbNewLine & _
                         Translate("txtFrom") & " " & Microsoft.VisualBasic.Right("00" & vdf_DD, 2) & "." & Microsoft.VisualBasic.Right("00" & vdf_MM, 2) & ".20" & Microsoft.VisualBasic.Right("00" & vdf_YY, 2) & " " & Microsoft.VisualBasic.Right("00" & vdf_hh, 2) & ":" & Microsoft.VisualBasic.Right("00" & vdf_min, 2) & vbNewLine & _
                         Translate("txtTo") & " " & Microsoft.VisualBasic.Right("00" & vdt_DD, 2) & "." & Microsoft.VisualBasic.Right("00" & vdt_MM, 2) & ".20" & Microsoft.VisualBasic.Right("00" & vdt_YY, 2) & " " & Microsoft.VisualBasic.Right("00" & vdt_hh, 2) & ":" & Microsoft.VisualBasic.Right("00" & vdt_min, 2), MsgBoxStyle.Exclamation, "[!]")
             End If
             ' These writes run while saving is set, so the ValueChanged handlers leave dataSaved2
             ' True and the Save button disabled.
-            DTP_from.Value = New Date(dtFrom.Year, dtFrom.Month, dtFrom.Day, dtFrom.Hour, divider, 0)
-            DTP_to.Value = New Date(dtTo.Year, dtTo.Month, dtTo.Day, dtTo.Hour, dev_cnt, 0)
+            DTP_from.Value = New Date(dtFrom.Year, dtFrom.Month, dtFrom.Day, dtFrom.Hour, fromMinute, 0)
+            DTP_to.Value = New Date(dtTo.Year, dtTo.Month, dtTo.Day, dtTo.Hour, toMinute, 0)
             dtFrom = DTP_from.Value
             dtTo = DTP_to.Value
         End If

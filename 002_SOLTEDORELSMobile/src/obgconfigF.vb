@@ -38,12 +38,12 @@ Friend Class obgconfigF
     End Property
 
     Private Sub obgConfigF_Shown(ByVal Sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Shown
-        Dim ActLptPort$
+        Dim TestPW$
         ' A fixed 8-character buffer is passed to the password check.
-        ActLptPort$ = New String(DLL_DECLARES.dllChr(0), 8)
+        TestPW$ = New String(DLL_DECLARES.dllChr(0), 8)
         ' The check boxes unlock if the database password check returns above 0, or if PasswordOK
         ' was already set this session. Otherwise they stay locked until the key image is clicked.
-        If DLL_DECLARES.DB_CheckPassword(ActLptPort$) > 0 Then
+        If DLL_DECLARES.DB_CheckPassword(TestPW$) > 0 Then
             Enable_Buttons(True)
             PIC_Key.Visible = False
         Else

@@ -894,24 +894,24 @@ Friend Class transpondersF
             If myUnit Is Nothing Then
                 e.Cancel = True
             Else
-                Dim c8_ As String
+                Dim firstName As String
 
                 ' Items 0 and 1 are the disabled header rows added first in InitPopupMenu.
                 Me.cmsTransponder.Items(0).Text = hex0(CType(myUnit.TransponderType, Byte), 2) + "." + hex0(myUnit.TransponderUID, 8)
 
                 TMP = RTrim(myUnit.Surname)
-                c8_ = RTrim(myUnit.FirstName)
+                firstName = RTrim(myUnit.FirstName)
                 ' The header line is capped at 20 characters. When surname and first name together
                 ' pass 18 characters, not counting ", ", the text is cut to 17 and "..." is added.
-                If Len(TMP + c8_) > 18 Then
-                    If Len(c8_) > 0 Then
-                        cmsTransponder.Items(1).Text = Mid(TMP & ", " & c8_, 1, 17) + "..."
+                If Len(TMP + firstName) > 18 Then
+                    If Len(firstName) > 0 Then
+                        cmsTransponder.Items(1).Text = Mid(TMP & ", " & firstName, 1, 17) + "..."
                     Else
                         Me.cmsTransponder.Items(1).Text = Mid(TMP, 1, 17) + "..."
                     End If
                 Else
-                    If Len(c8_) > 0 Then
-                        cmsTransponder.Items(1).Text = Mid(TMP & ", " & c8_, 1, 20)
+                    If Len(firstName) > 0 Then
+                        cmsTransponder.Items(1).Text = Mid(TMP & ", " & firstName, 1, 20)
                     Else
                         Me.cmsTransponder.Items(1).Text = Mid(TMP, 1, 20)
                     End If
