@@ -91,13 +91,13 @@ Friend Class configF
 	Private Sub CHK_Timezones_CheckStateChanged(ByVal Sender As System.Object, ByVal e As System.EventArgs) Handles CHK_Timezones.CheckStateChanged
 		Dim s As String
 		' 1 is Checked. Indeterminate falls into the else branch and counts as off.
-		If CHK_Timezones.CheckState = 1 Then
+		If CHK_Timezones.CheckState = CheckState.Checked Then
 			If Not PROGRAM_TIMEZONES Then
 				PROGRAM_TIMEZONES = True
 				s = "user: set PROGRAM TIMZONES to TRUE [0008]"
 				PDA_log(s)
 				' Writes the same parameter number that configF_Shown reads for timezones.
-				DB_SetProgParam(3, 1)
+				DB_SetProgParam(PROG_TIMEZONES, 1)
 			Else
 				'nop
 			End If
@@ -105,18 +105,18 @@ Friend Class configF
 			PROGRAM_TIMEZONES = False
 			s = "user: set PROGRAM TIMZONES to FALSE [0009]"
 			PDA_log(s)
-			DB_SetProgParam(3, 0)
+			DB_SetProgParam(PROG_TIMEZONES, 0)
 		End If
 	End Sub
 	
 	Private Sub CHK_Holidays_CheckStateChanged(ByVal Sender As System.Object, ByVal e As System.EventArgs) Handles CHK_Holidays.CheckStateChanged
 		Dim s As String
-		If CHK_Holidays.CheckState = 1 Then
+		If CHK_Holidays.CheckState = CheckState.Checked Then
 			If Not PROGRAM_HOLIDAYS Then
 				PROGRAM_HOLIDAYS = True
 				s = "user: set PROGRAM HOLIDAYS to TRUE [0010]"
 				PDA_log(s)
-				DB_SetProgParam(0, 1)
+				DB_SetProgParam(PROG_HOLIDAYS, 1)
 			Else
 				'nop
 			End If
@@ -124,18 +124,18 @@ Friend Class configF
 			PROGRAM_HOLIDAYS = False
 			s = "user: set PROGRAM HOLIDAYS to FALSE [0011]"
 			PDA_log(s)
-			DB_SetProgParam(0, 0)
+			DB_SetProgParam(PROG_HOLIDAYS, 0)
 		End If
 	End Sub
 	
 	Private Sub CHK_Vacations_CheckStateChanged(ByVal Sender As System.Object, ByVal e As System.EventArgs) Handles CHK_Vacations.CheckStateChanged
 		Dim s As String
-		If CHK_Vacations.CheckState = 1 Then
+		If CHK_Vacations.CheckState = CheckState.Checked Then
 			If Not PROGRAM_VACATIONS Then
 				PROGRAM_VACATIONS = True
 				s = "user: set PROGRAM VACATIONS to TRUE [0012]"
 				PDA_log(s)
-				DB_SetProgParam(5, 1)
+				DB_SetProgParam(PROG_VACATIONS, 1)
 			Else
 				'nop
 			End If
@@ -143,18 +143,18 @@ Friend Class configF
 			PROGRAM_VACATIONS = False
 			s = "user: set PROGRAM VACATIONS to FALSE [0013]"
 			PDA_log(s)
-			DB_SetProgParam(5, 0)
+			DB_SetProgParam(PROG_VACATIONS, 0)
 		End If
 	End Sub
 	
 	Private Sub CHK_Events_CheckStateChanged(ByVal Sender As System.Object, ByVal e As System.EventArgs) Handles CHK_Events.CheckStateChanged
 		Dim s As String
-		If CHK_Events.CheckState = 1 Then
+		If CHK_Events.CheckState = CheckState.Checked Then
 			If Not READ_EVENTS Then
 				READ_EVENTS = True
 				s = "user: set READ EVENTS to TRUE [0013]"
 				PDA_log(s)
-				DB_SetProgParam(6, 1)
+				DB_SetProgParam(PROG_EVENTS, 1)
 			Else
 				'nop
 			End If
@@ -162,18 +162,18 @@ Friend Class configF
 			READ_EVENTS = False
 			s = "user: set READ EVENTS to FALSE [0014]"
 			PDA_log(s)
-			DB_SetProgParam(6, 0)
+			DB_SetProgParam(PROG_EVENTS, 0)
 		End If
 	End Sub
 	
 	Private Sub chkDateTime_CheckStateChanged(ByVal Sender As System.Object, ByVal e As System.EventArgs) Handles chkDateTime.CheckStateChanged
 		Dim s As String
-		If chkDateTime.CheckState = 1 Then
+		If chkDateTime.CheckState = CheckState.Checked Then
 			If Not PROGRAM_TIMEANDDATE Then
 				PROGRAM_TIMEANDDATE = True
 				s = "user: set PROGRAM TIMEANDDATE to TRUE [0015]"
 				PDA_log(s)
-				DB_SetProgParam(2, 1)
+				DB_SetProgParam(PROG_TIMEANDDATE, 1)
 			Else
 				'nop
 			End If
@@ -181,18 +181,18 @@ Friend Class configF
 			PROGRAM_TIMEANDDATE = False
 			s = "user: set PROGRAM TIMEANDDATE to FALSE [0016]"
 			PDA_log(s)
-			DB_SetProgParam(2, 0)
+			DB_SetProgParam(PROG_TIMEANDDATE, 0)
 		End If
 	End Sub
 	
 	Private Sub CHK_Transponders_CheckStateChanged(ByVal Sender As System.Object, ByVal e As System.EventArgs) Handles CHK_Transponders.CheckStateChanged
 		Dim s As String
-		If CHK_Transponders.CheckState = 1 Then
+		If CHK_Transponders.CheckState = CheckState.Checked Then
 			If Not PROGRAM_TRANSPONDERS Then
 				PROGRAM_TRANSPONDERS = True
 				s = "user: set PROGRAM TRANSPONDERS to TRUE [0017]"
 				PDA_log(s)
-				DB_SetProgParam(4, 1)
+				DB_SetProgParam(PROG_TRANSPONDERS, 1)
 			Else
 				'nop
 			End If
@@ -200,18 +200,18 @@ Friend Class configF
 			PROGRAM_TRANSPONDERS = False
 			s = "user: set PROGRAM TRANSPONDERS to FALSE [0018]"
 			PDA_log(s)
-			DB_SetProgParam(4, 0)
+			DB_SetProgParam(PROG_TRANSPONDERS, 0)
 		End If
 	End Sub
 	
 	Private Sub CHK_Sps_CheckStateChanged(ByVal Sender As System.Object, ByVal e As System.EventArgs) Handles CHK_Sps.CheckStateChanged
 		Dim s As String
-		If CHK_Sps.CheckState = 1 Then
+		If CHK_Sps.CheckState = CheckState.Checked Then
 			If Not PROGRAM_SPS Then
 				PROGRAM_SPS = True
 				s = "user: set PROGRAM SPS to TRUE [0019]"
 				PDA_log(s)
-				DB_SetProgParam(1, 1)
+				DB_SetProgParam(PROG_SPS, 1)
 			Else
 				'nop
 			End If
@@ -219,12 +219,12 @@ Friend Class configF
 			PROGRAM_SPS = False
 			s = "user: set PROGRAM SPS to FALSE [0020]"
 			PDA_log(s)
-			DB_SetProgParam(1, 0)
+			DB_SetProgParam(PROG_SPS, 0)
 		End If
 	End Sub
     Private Sub CHK_Sound_CheckStateChanged(ByVal Sender As System.Object, ByVal e As System.EventArgs) Handles chkSound.CheckStateChanged
 		Dim s1,  s2 As String
-		If chkSound.CheckState = 1 Then
+		If chkSound.CheckState = CheckState.Checked Then
 			If Not SOUND Then
 				SOUND = True
 				s1 = "user: set SOUND to TRUE [0021]"
@@ -243,7 +243,7 @@ Friend Class configF
 	
 	Private Sub chkSingleClick_CheckStateChanged(ByVal Sender As System.Object, ByVal e As System.EventArgs) Handles chkSingleClick.CheckStateChanged
 		Dim s1,  s2 As String
-		If chkSingleClick.CheckState = 1 Then
+		If chkSingleClick.CheckState = CheckState.Checked Then
 			If Not SINGLECLICK Then
 				SINGLECLICK = True
 				s1 = "user: set SINGLECLICK to TRUE [0023]"
@@ -454,25 +454,25 @@ Friend Class configF
         SOUND = False
         ' Parameter numbers must match the checkbox handlers: 0 holidays, 1 SPS, 2 time and date,
         ' 3 timezones, 4 transponders, 5 vacations, 6 events.
-        If DB_GetProgParam(2) > 0 Then
+        If DB_GetProgParam(PROG_TIMEANDDATE) > 0 Then
             PROGRAM_TIMEANDDATE = True
         End If
-        If DB_GetProgParam(3) > 0 Then
+        If DB_GetProgParam(PROG_TIMEZONES) > 0 Then
             PROGRAM_TIMEZONES = True
         End If
-        If DB_GetProgParam(0) > 0 Then
+        If DB_GetProgParam(PROG_HOLIDAYS) > 0 Then
             PROGRAM_HOLIDAYS = True
         End If
-        If DB_GetProgParam(5) > 0 Then
+        If DB_GetProgParam(PROG_VACATIONS) > 0 Then
             PROGRAM_VACATIONS = True
         End If
-        If DB_GetProgParam(6) > 0 Then
+        If DB_GetProgParam(PROG_EVENTS) > 0 Then
             READ_EVENTS = True
         End If
-        If DB_GetProgParam(1) > 0 Then
+        If DB_GetProgParam(PROG_SPS) > 0 Then
             PROGRAM_SPS = True
         End If
-        If DB_GetProgParam(4) > 0 Then
+        If DB_GetProgParam(PROG_TRANSPONDERS) > 0 Then
             PROGRAM_TRANSPONDERS = True
         End If
         If readReg("SOUND") = "TRUE" Then

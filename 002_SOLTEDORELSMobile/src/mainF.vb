@@ -451,19 +451,19 @@ Partial Public Class mainF
     ' Parameter indices are not in flag order: 0 holidays, 1 SPS, 2 time and date, 3 time zones, 4
     ' transponders, 5 vacations, 6 events. The flags are cleared first, so a zero leaves them
     ' False.
-    If DB_GetProgParam(2) > 0 Then _
+    If DB_GetProgParam(PROG_TIMEANDDATE) > 0 Then _
        PROGRAM_TIMEANDDATE = True 'program status date, time And daylight saving time
-    If DB_GetProgParam(3) > 0 Then _
+    If DB_GetProgParam(PROG_TIMEZONES) > 0 Then _
        PROGRAM_TIMEZONES = True 'program status time zones
-    If DB_GetProgParam(0) > 0 Then _
+    If DB_GetProgParam(PROG_HOLIDAYS) > 0 Then _
        PROGRAM_HOLIDAYS = True 'program status holidays
-    If DB_GetProgParam(5) > 0 Then _
+    If DB_GetProgParam(PROG_VACATIONS) > 0 Then _
        PROGRAM_VACATIONS = True 'program status vacations
-    If DB_GetProgParam(6) > 0 Then _
+    If DB_GetProgParam(PROG_EVENTS) > 0 Then _
        READ_EVENTS = True 'program status read event memory of SPS
-    If DB_GetProgParam(1) > 0 Then _
+    If DB_GetProgParam(PROG_SPS) > 0 Then _
        PROGRAM_SPS = True 'program status SPS
-    If DB_GetProgParam(4) > 0 Then _
+    If DB_GetProgParam(PROG_TRANSPONDERS) > 0 Then _
        PROGRAM_TRANSPONDERS = True 'program status transponder
 
     tmpStr = "SOUND"
@@ -799,8 +799,8 @@ unloadProg:
       Me.PIC_PcConnection.Visible = True
       Me.PIC_Management.Visible = True
 
-      Me.LST_ToDo.Top = 103
-      Me.LST_ToDo.Height = 43
+      Me.LST_ToDo.Top = ToDoMin_TOP
+      Me.LST_ToDo.Height = ToDoMin_HGH
     Else
       'Maximize listbox
       Me.isToDoListMaximized = True
@@ -814,8 +814,8 @@ unloadProg:
       Me.PIC_PcConnection.Visible = False
       Me.PIC_Management.Visible = False
 
-      Me.LST_ToDo.Top = 6
-      Me.LST_ToDo.Height = 265
+      Me.LST_ToDo.Top = ToDoMax_TOP
+      Me.LST_ToDo.Height = ToDoMax_HGH
     End If
   End Sub
 

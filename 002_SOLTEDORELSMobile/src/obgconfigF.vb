@@ -64,22 +64,22 @@ Friend Class obgconfigF
         PROGRAM_SPS = False
         PROGRAM_TRANSPONDERS = False
         ' Programmier-Parameter der DB einlesen / 1: Programmieren, 0: nicht programmieren
-        If DLL_DECLARES.DB_GetProgParam(2) > 0 Then PROGRAM_TIMEANDDATE = True
-        If DLL_DECLARES.DB_GetProgParam(3) > 0 Then PROGRAM_TIMEZONES = True
-        If DLL_DECLARES.DB_GetProgParam(0) > 0 Then PROGRAM_HOLIDAYS = True
-        If DLL_DECLARES.DB_GetProgParam(5) > 0 Then PROGRAM_VACATIONS = True
-        If DLL_DECLARES.DB_GetProgParam(6) > 0 Then READ_EVENTS = True
-        If DLL_DECLARES.DB_GetProgParam(1) > 0 Then PROGRAM_SPS = True
-        If DLL_DECLARES.DB_GetProgParam(4) > 0 Then PROGRAM_TRANSPONDERS = True
+        If DLL_DECLARES.DB_GetProgParam(PROG_TIMEANDDATE) > 0 Then PROGRAM_TIMEANDDATE = True
+        If DLL_DECLARES.DB_GetProgParam(PROG_TIMEZONES) > 0 Then PROGRAM_TIMEZONES = True
+        If DLL_DECLARES.DB_GetProgParam(PROG_HOLIDAYS) > 0 Then PROGRAM_HOLIDAYS = True
+        If DLL_DECLARES.DB_GetProgParam(PROG_VACATIONS) > 0 Then PROGRAM_VACATIONS = True
+        If DLL_DECLARES.DB_GetProgParam(PROG_EVENTS) > 0 Then READ_EVENTS = True
+        If DLL_DECLARES.DB_GetProgParam(PROG_SPS) > 0 Then PROGRAM_SPS = True
+        If DLL_DECLARES.DB_GetProgParam(PROG_TRANSPONDERS) > 0 Then PROGRAM_TRANSPONDERS = True
         ' Setting CheckState fires the CheckStateChanged handlers, which write the same flags
         ' back. A CheckState of 1 is Checked.
-        If ELS_MOBILE.PROGRAM_TIMEANDDATE = True Then chkTimeDate.CheckState = 1 Else chkTimeDate.CheckState = 0
-        If ELS_MOBILE.PROGRAM_TIMEZONES = True Then chkTimezones.CheckState = 1 Else chkTimezones.CheckState = 0
-        If ELS_MOBILE.PROGRAM_HOLIDAYS = True Then CHK_Holidays.CheckState = 1 Else CHK_Holidays.CheckState = 0
-        If ELS_MOBILE.PROGRAM_VACATIONS = True Then CHK_Vacations.CheckState = 1 Else CHK_Vacations.CheckState = 0
-        If ELS_MOBILE.READ_EVENTS = True Then CHK_Events.CheckState = 1 Else CHK_Events.CheckState = 0
-        If ELS_MOBILE.PROGRAM_SPS = True Then CHK_Sps.CheckState = 1 Else CHK_Sps.CheckState = 0
-        If ELS_MOBILE.PROGRAM_TRANSPONDERS = True Then CHK_Transponders.CheckState = 1 Else CHK_Transponders.CheckState = 0
+        If ELS_MOBILE.PROGRAM_TIMEANDDATE = True Then chkTimeDate.CheckState = CheckState.Checked Else chkTimeDate.CheckState = CheckState.Unchecked
+        If ELS_MOBILE.PROGRAM_TIMEZONES = True Then chkTimezones.CheckState = CheckState.Checked Else chkTimezones.CheckState = CheckState.Unchecked
+        If ELS_MOBILE.PROGRAM_HOLIDAYS = True Then CHK_Holidays.CheckState = CheckState.Checked Else CHK_Holidays.CheckState = CheckState.Unchecked
+        If ELS_MOBILE.PROGRAM_VACATIONS = True Then CHK_Vacations.CheckState = CheckState.Checked Else CHK_Vacations.CheckState = CheckState.Unchecked
+        If ELS_MOBILE.READ_EVENTS = True Then CHK_Events.CheckState = CheckState.Checked Else CHK_Events.CheckState = CheckState.Unchecked
+        If ELS_MOBILE.PROGRAM_SPS = True Then CHK_Sps.CheckState = CheckState.Checked Else CHK_Sps.CheckState = CheckState.Unchecked
+        If ELS_MOBILE.PROGRAM_TRANSPONDERS = True Then CHK_Transponders.CheckState = CheckState.Checked Else CHK_Transponders.CheckState = CheckState.Unchecked
     End Sub
 
     Public Sub LoadForm()
@@ -111,7 +111,7 @@ Friend Class obgconfigF
 
     Private Sub chkTimezones_CheckStateChanged(ByVal Sender As Object, ByVal e As System.EventArgs) Handles chkTimezones.CheckStateChanged
         ' An Indeterminate state (2) counts as not selected.
-        If chkTimezones.CheckState = 1 Then
+        If chkTimezones.CheckState = CheckState.Checked Then
             PROGRAM_TIMEZONES = True
         Else
             PROGRAM_TIMEZONES = False
@@ -119,7 +119,7 @@ Friend Class obgconfigF
     End Sub
 
     Private Sub CHK_Holidays_CheckStateChanged(ByVal Sender As Object, ByVal e As System.EventArgs) Handles CHK_Holidays.CheckStateChanged
-        If CHK_Holidays.CheckState = 1 Then
+        If CHK_Holidays.CheckState = CheckState.Checked Then
             PROGRAM_HOLIDAYS = True
         Else
             PROGRAM_HOLIDAYS = False
@@ -127,7 +127,7 @@ Friend Class obgconfigF
     End Sub
 
     Private Sub CHK_Vacations_CheckStateChanged(ByVal Sender As Object, ByVal e As System.EventArgs) Handles CHK_Vacations.CheckStateChanged
-        If CHK_Vacations.CheckState = 1 Then
+        If CHK_Vacations.CheckState = CheckState.Checked Then
             PROGRAM_VACATIONS = True
         Else
             PROGRAM_VACATIONS = False
@@ -135,7 +135,7 @@ Friend Class obgconfigF
     End Sub
 
     Private Sub CHK_Events_CheckStateChanged(ByVal Sender As Object, ByVal e As System.EventArgs) Handles CHK_Events.CheckStateChanged
-        If CHK_Events.CheckState = 1 Then
+        If CHK_Events.CheckState = CheckState.Checked Then
             READ_EVENTS = True
         Else
             READ_EVENTS = False
@@ -143,7 +143,7 @@ Friend Class obgconfigF
     End Sub
 
     Private Sub chkTimeDate_CheckStateChanged(ByVal Sender As Object, ByVal e As System.EventArgs) Handles chkTimeDate.CheckStateChanged
-        If chkTimeDate.CheckState = 1 Then
+        If chkTimeDate.CheckState = CheckState.Checked Then
             PROGRAM_TIMEANDDATE = True
         Else
             PROGRAM_TIMEANDDATE = False
@@ -151,7 +151,7 @@ Friend Class obgconfigF
     End Sub
 
     Private Sub CHK_Transponders_CheckStateChanged(ByVal Sender As Object, ByVal e As System.EventArgs) Handles CHK_Transponders.CheckStateChanged
-        If CHK_Transponders.CheckState = 1 Then
+        If CHK_Transponders.CheckState = CheckState.Checked Then
             PROGRAM_TRANSPONDERS = True
         Else
             PROGRAM_TRANSPONDERS = False
@@ -159,7 +159,7 @@ Friend Class obgconfigF
     End Sub
 
     Private Sub CHK_Sps_CheckStateChanged(ByVal Sender As Object, ByVal e As System.EventArgs) Handles CHK_Sps.CheckStateChanged
-        If CHK_Sps.CheckState = 1 Then
+        If CHK_Sps.CheckState = CheckState.Checked Then
             PROGRAM_SPS = True
         Else
             PROGRAM_SPS = False

@@ -329,25 +329,25 @@ Friend Class transpondersF
                     Dim Item As System.Windows.Forms.ListViewItem = Nothing
                     Select Case myUnit.TransponderType
                         Case Mobile.Enums.TransponderType.HITAG2
-                            iconIDX = 0
+                            iconIDX = ICON_IDX._HITAG2
                         Case Mobile.Enums.TransponderType.HITAG1
                             If (myUnit.HITAG1ValidationMode = Mobile.Enums.HITAG1ValidationMode.PO) Then
-                                iconIDX = 2
+                                iconIDX = ICON_IDX._HITAG1PO
                             ElseIf (myUnit.HITAG1ValidationMode = Mobile.Enums.HITAG1ValidationMode.PC) Then
-                                iconIDX = 1
+                                iconIDX = ICON_IDX._HITAG1PC
                             Else
-                                iconIDX = 3
+                                iconIDX = ICON_IDX._HITAG1
                             End If
                         Case Mobile.Enums.TransponderType.HITAGS
-                            iconIDX = 4
+                            iconIDX = ICON_IDX._HITAGS
                         Case Mobile.Enums.TransponderType.EM1
-                            iconIDX = 5
+                            iconIDX = ICON_IDX._EM1
                         Case Mobile.Enums.TransponderType.EM2
-                            iconIDX = 6
+                            iconIDX = ICON_IDX._EM2
                         Case Mobile.Enums.TransponderType.DEISTER2
-                            iconIDX = 7
+                            iconIDX = ICON_IDX._DEISTER2
                         Case Mobile.Enums.TransponderType.DEISTER3
-                            iconIDX = 8
+                            iconIDX = ICON_IDX._DEISTER3
                         Case Else
                             iconIDX = -1
                     End Select
