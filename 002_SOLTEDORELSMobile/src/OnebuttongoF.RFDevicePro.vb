@@ -835,9 +835,9 @@ Partial Public Class OnebuttongoF
 																	' access mode there.
 																	Select Case trs.TransponderType
 																		Case TransponderType.HITAG1
-																			trs.SpecialFunction = CByte(CInt(currentTransponder.HITAG1ValidationMode))
+																			trs.SpecialFunction = CByte(currentTransponder.HITAG1ValidationMode)
 																		Case Else
-																			trs.SpecialFunction = CByte(CInt(currentTransponder.TransponderAccessMode))
+																			trs.SpecialFunction = CByte(currentTransponder.TransponderAccessMode)
 																	End Select
 
 																	trs.SPSBits = currentLockPlan.SPS3
@@ -848,9 +848,9 @@ Partial Public Class OnebuttongoF
 																	' types keep the default.
 																	Select Case currentTransponder.TransponderType
 																		Case TransponderType.HITAG2
-																			trs.TransponderMode = CByte(CInt(currentTransponder.TransponderEncryptionMode))
+																			trs.TransponderMode = CByte(currentTransponder.TransponderEncryptionMode)
 																		Case TransponderType.HITAGS
-																			trs.TransponderMode = CByte(CInt(currentTransponder.TransponderEncryptionMode))
+																			trs.TransponderMode = CByte(currentTransponder.TransponderEncryptionMode)
 																	End Select
 
 																	transponderList(count) = trs

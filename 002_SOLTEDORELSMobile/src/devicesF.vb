@@ -1384,7 +1384,7 @@ PROCE1:
                 cs = CShort(cs + 1)
                 Select Case md
                     Case Is > 5
-                        Call MsgBox1(Translation.Translate("txtReaAuthErr") & " " & CShort(cs) & "!", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "")
+                        Call MsgBox1(Translation.Translate("txtReaAuthErr") & " " & cs & "!", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "")
                         Me.show_Devices()
                         Exit Function
                     Case Is > 0
@@ -1671,7 +1671,7 @@ PROCE1:
                 cs = CShort(cs + 1)
                 Select Case md
                     Case Is > 5
-                        Call MsgBox1(Translation.Translate("txtReaAuthErr") & " " & CShort(cs) & "!", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "")
+                        Call MsgBox1(Translation.Translate("txtReaAuthErr") & " " & cs & "!", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "")
                         Me.show_Devices()
                         Exit Sub
                     Case Is > 0
@@ -1939,7 +1939,7 @@ PROCE1:
                 cs = CShort(cs + 1)
                 Select Case md
                     Case Is > 5
-                        Call MsgBox1(Translation.Translate("txtReaAuthErr") & " " & CShort(cs) & "!", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "")
+                        Call MsgBox1(Translation.Translate("txtReaAuthErr") & " " & cs & "!", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "")
                         Me.show_Devices()
                         Exit Sub
                     Case Is > 0

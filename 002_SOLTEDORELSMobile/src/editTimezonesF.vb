@@ -331,12 +331,12 @@ Friend Class editTimezonesF
 
     Private Sub BUT_TzGoRight_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BUT_TzGoRight.Click
         ' 31 + 1 = 32 is clamped back to 31 by TXT_TzNr_TextChanged.
-        TXT_TzNr.Text = CStr(CInt(TZnum + 1))
+        TXT_TzNr.Text = CStr(TZnum + 1)
     End Sub
 
     Private Sub BUT_TzGoLeft_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BUT_TzGoLeft.Click
         ' A step below 1 is clamped back to 1 by TXT_TzNr_TextChanged.
-        TXT_TzNr.Text = CStr(CInt(TZnum - 1))
+        TXT_TzNr.Text = CStr(TZnum - 1)
     End Sub
 #End Region
 

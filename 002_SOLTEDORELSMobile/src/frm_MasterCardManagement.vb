@@ -16,7 +16,7 @@ Friend Class frm_MasterCardManagement
     ''' </summary>
     Private Property MousePointer() As Integer
         Get
-            MousePointer = CInt(FrmMousePtr)
+            MousePointer = FrmMousePtr
         End Get
         Set(ByVal Value As Integer)
             FrmMousePtr = Value
