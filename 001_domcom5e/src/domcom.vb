@@ -1667,7 +1667,7 @@ RetryToReadData:
                     retinfo = RecData : retcode = i1 : Exit Function
                 ElseIf i1 > 0 Then
                     Pack_Len_Rec = Len(RecData)
-                    If Pack_Len_Rec > &HFF Then RECD_read = False : Exit Do
+                    If Pack_Len_Rec > &HFF Then Exit Do
                     If ProTestModeEnabled Then
                         If Pack_Len_Rec > 2 Then
                             If Pack_Len_Max = -1 Then Pack_Len_Max = Asc(Mid(RecData, 3, 1)) : Pack_Len_Max = Pack_Len_Max + SendLen
@@ -2055,7 +2055,7 @@ RetryToReadData:
                 recvbuf(2) = i7 And &HFF
 
                 i = 2 + i7 + 1
-                recvbuf(i) = 13
+                If i < recvbuf.Length Then recvbuf(i) = 13
 
                 If Done Then
                     Done = recvbuf(3) = bCmd
@@ -2434,6 +2434,7 @@ L1:
             Case 36 To 39 : Mid(s, 9, 2) = "35"
             Case 41 To 44 : Mid(s, 9, 2) = "40"
             Case 46 To 49 : Mid(s, 9, 2) = "45"
+            Case 56 To 59 : Mid(s, 9, 2) = "55"
             Case Else : Mid(s, 9, 2) = "50"
         End Select
 
