@@ -59,8 +59,10 @@ Module API_DECLARES
 
             If PlayLoop Then
                 Player.PlayLooping()
-            Else
+            ElseIf Async Then
                 Player.Play()
+            Else
+                Player.PlaySync()
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error playing sound")
@@ -69,7 +71,7 @@ Module API_DECLARES
 
     Public Sub StopPlayingSound()
         If Not SOUND Then Exit Sub
-        Player.Stop()
+        If Player IsNot Nothing Then Player.Stop()
         Pause(200)
     End Sub
 
