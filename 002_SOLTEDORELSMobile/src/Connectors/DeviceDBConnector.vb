@@ -118,6 +118,7 @@ Namespace Connectors
                         Dim deviceExtendedData As DeviceExtendedData = DeviceExtendedDataDBConnector.Load(device)
                         If deviceExtendedData Is Nothing Then
                             deviceExtendedData = New DeviceExtendedData(device.ID)
+                        End If
                             deviceExtendedData.Depassivation = device.Info.FreeDoorTZ
                             deviceExtendedData.SpecialFunction = device.Info.SpecialFunction
                             ' Time zones above 32 are not stored.
@@ -132,7 +133,6 @@ Namespace Connectors
                             deviceExtendedData.OvrWriteTZ0 = device.Info.OverrideTZ0
                             deviceExtendedData.CoupleTimeDeviceType26 = device.Info.CouplingTime
                             s2 = DeviceExtendedDataDBConnector.Save(deviceExtendedData, device.DeviceType)
-                        End If
                     End If
                 Else
 					' Other types store Info characters 20 to 35 as the reader string, terminated
