@@ -46,7 +46,7 @@ Public Module Converter
         ' The byte at startIndex has weight 2^0. Example: {02, 01} gives 2 + 1 * 256 = 258.
         For I = length - 1 To 0 Step -1
             bit = I * 8
-            Retorno = Retorno + CInt(value(startIndex + I) * (2 ^ bit))
+            Retorno = Retorno Or (CInt(value(startIndex + I)) << bit)
         Next
 
         Return Retorno
@@ -187,7 +187,7 @@ Public Module Converter
     ''' Get a array of bytes from a string of values (Encode to ASCII)
     ''' </summary>
     Public Function GetBytesFromASCIISting(ByVal asciiString As String) As Byte()
-        Dim bytesArr(CByte(asciiString.Length - 1)) As Byte
+        Dim bytesArr(asciiString.Length - 1) As Byte
 
         For I As Integer = 0 To bytesArr.Length - 1
             ' Each character becomes one byte, so its code must be 0 to 255 or CByte throws.
@@ -203,7 +203,7 @@ Public Module Converter
     ''' <param name="hexString">String of Hex numbers. e.g. "06FF220A0D3E"</param>
     Public Function GetBytesFromHexSting(ByVal hexString As String) As Byte()
         ' Two characters make one byte. "06FF220A0D3E" gives six bytes, {06, FF, 22, 0A, 0D, 3E}.
-        Dim bytesArr(CByte(hexString.Length / 2 - 1)) As Byte
+        Dim bytesArr(hexString.Length \ 2 - 1) As Byte
 
         For I As Integer = 0 To bytesArr.Length - 1
             bytesArr(I) = CByte("&H" & hexString.Substring(I * 2, 2))
