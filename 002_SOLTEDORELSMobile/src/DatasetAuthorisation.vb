@@ -320,6 +320,8 @@ Public Class DatasetAuthorisation
             WeeklySchedule = 32
         ElseIf WeeklySchedule = 1 And ValidFrom = #1/1/2000# And ValidTo = #12/31/2099 11:50:00 PM# Then
             WeeklySchedule = 32
+        ElseIf WeeklySchedule >= 2 And WeeklySchedule <= 32 Then
+            WeeklySchedule = CByte(WeeklySchedule - 1) 'Week 1-31
         End If
 
 

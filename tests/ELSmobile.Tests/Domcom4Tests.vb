@@ -93,6 +93,16 @@ Public Class Domcom4Tests
         Assert.Single(ELSProtocol.GET_CARDS(Typ, SNr, "", 2))
     End Sub
 
+    ' A Mifare lock's card record, as MifareProtocol writes it and GET_CARDS reads it back, keeps its time zone.
+    <Fact>
+    Public Sub MifareCardRecordKeepsItsTimeZone()
+        Dim card As New DatasetAuthorisation With {.TransponderType = Enums.TransponderType.HITAG2, .TransponderSerialNumber = New Byte(6) {},
+            .ValidFrom = #1/1/2000#, .ValidTo = #12/31/2099 11:50:00 PM#, .WeeklySchedule = 5}
+        Dim back As New DatasetAuthorisation
+        back.FillFromBytes_Mifare(card.GetAsByteArray())
+        Assert.Equal(CByte(5), back.WeeklySchedule)
+    End Sub
+
     <Fact>
     Public Sub HolidaysOfTheDatabaseGoToTheLockInOneFrame()
         OpenNewDatabase("domcom4tests")
