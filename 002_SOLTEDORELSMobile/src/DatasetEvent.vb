@@ -33,7 +33,7 @@ Public Class DatasetEvent
             Return _DateTime
         End Get
         Set(ByVal value As Date)
-            ' ToLocalTime treats a Date of unspecified kind, like those built in the Fill methods,
+            ' ToLocalTime treats a Date of unspecified kind, like the one built in FillFromBytes_Mifare,
             ' as UTC and shifts it.
             _DateTime = value.ToLocalTime
         End Set
@@ -134,7 +134,7 @@ Public Class DatasetEvent
         b6 = buffer(4) Or &HC0 Xor &HC0
 
         ' Throws if the decoded fields form no valid date.
-        DateTime = New Date(2000 + b1, b3, b2, b4, b5, b6)
+        DateTime = New Date(2000 + b1, b3, b2, b4, b5, b6, DateTimeKind.Local)
         EventType = buffer(5)
 
         ' Only four serial bytes come in; bytes 4 to 6 stay zero so the 7-byte length rule holds.
