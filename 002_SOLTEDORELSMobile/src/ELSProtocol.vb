@@ -15,7 +15,7 @@ Public Class ELSProtocol
         domcom.domcom4.Set_EpromAddr(0, -1)
 
 #Disable Warning BC42016 ' Umwandlung von "String" in "Integer".
-        domcom.Send_SoltedorCom(deviceTyp, deviceSNr, deviceDesc, "X", -1, retinfo)
+        SoftReset = domcom.Send_SoltedorCom(deviceTyp, deviceSNr, deviceDesc, "X", -1, retinfo)
 #Enable Warning BC42016 ' Umwandlung von "String" in "Integer".
     End Function
 

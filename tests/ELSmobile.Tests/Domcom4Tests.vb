@@ -66,6 +66,9 @@ Public Class Domcom4Tests
         Assert.Matches("^[0-6] ", text)
         Dim clock As Date = Date.ParseExact(Mid(text, 3, 19), "dd.MM.yyyy HH:mm:ss", CultureInfo.InvariantCulture)
         Assert.InRange((Now - clock).TotalSeconds, 0, 60)
+
+        ' The soft reset "X" that ends a programming reports the lock's answer.
+        Assert.True(ELSProtocol.SoftReset(Typ, SNr, "", ""))
     End Sub
 
     <Fact>
