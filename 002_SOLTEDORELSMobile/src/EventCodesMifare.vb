@@ -142,7 +142,7 @@ Public Module EventCodesMifare
 
         EreignisNrELS = 256
         ' EreignisNrELS was set to 256 just above. A caller sees that value whenever a branch
-        ' leaves it unassigned, such as an unlisted b1, TaxCode 1 under &H76 or TaxCode 4 to 7
+        ' leaves it unassigned, such as an unlisted b1 or TaxCode 4 to 7
         ' under &HC2.
         eventType = ""
 
@@ -281,8 +281,8 @@ Public Module EventCodesMifare
                     eventTypeExt = Translation.TranslateEventMessageMifare("Watchdog ausgelöst")
                 End If
 
-                ' Only the exact codes listed get a description. Other codes, including the rest
-                ' of each range, end with an empty eventTypeExt.
+                ' Only the exact codes listed get a description. Other codes below 10 keep the
+                ' watchdog text, and the rest, from 10 upward, end with an empty eventTypeExt.
                 Select Case code
                     'code:  0x00-0x0F -> watchdog casedetection
                     'code:  0x10-0x1F -> battery (residual power management)
@@ -361,7 +361,7 @@ Public Module EventCodesMifare
 
 
                     Case Else
-                        eventTypeExt = ""
+                        If (valHexStrI(code) >= 16) Then eventTypeExt = ""
                 End Select
 
                 ' Only in debug mode is the description appended. The combined text is then capped
@@ -461,13 +461,14 @@ Public Module EventCodesMifare
                         eventType += using2I(Translation.TranslateEventMessageMifare("<Undef. info value: #.#>"), b1, TaxCode)
                 End Select
 
-            ' Same pairing as &H75, with 177 for even and 184 for odd. TaxCode 1 is not listed: it
-            ' reaches Case Else, which assigns no number, so it reports 256 with the heading and
-            ' the undefined-value text.
+            ' Same pairing as &H75, with 177 for even and 184 for odd.
             Case &H76% 'reset period (permanent) mode
                 Select Case TaxCode
                     Case 0
                         EreignisNrELS = 177
+                        eventType = "(" + Translation.TranslateEventMessageMifare("Neustart") + ")"
+                    Case 1
+                        EreignisNrELS = 184
                         eventType = "(" + Translation.TranslateEventMessageMifare("Neustart") + ")"
                     Case 2
                         EreignisNrELS = 177
@@ -1519,11 +1520,11 @@ Public Module EventCodesMifare
                     Case &H4
                         eventType += a3
                     Case &H5
-                        eventType += a1 + dp_2l + a3
+                        eventType += a1 + ", " + a3
                     Case &H6
-                        eventType += a2 + dp_2l + a3
+                        eventType += a2 + ", " + a3
                     Case &H7
-                        eventType += a1 + dp_2l + a2 + dp_2l + a3
+                        eventType += a1 + ", " + a2 + ", " + a3
                     Case Else
                         eventType = using2I(Translation.TranslateEventMessageMifare("<Undef. info value: #.#>"), b1, TaxCode)
                 End Select
@@ -1577,7 +1578,7 @@ Public Module EventCodesMifare
                     eventType = Format2(Translation.TranslateEventMessageMifare("Signalisierung"), Translation.TranslateEventMessageMifare("Deaktiviert"))
                 Else
                     eventType = Translation.TranslateEventMessageMifare("Signaling deactivated") + dp_2l
-                    eventType = eventType + dp_2l + using2I(Translation.TranslateEventMessageMifare("<Undef. info value: #.#>"), b1, TaxCode)
+                    eventType = eventType + using2I(Translation.TranslateEventMessageMifare("<Undef. info value: #.#>"), b1, TaxCode)
                 End If
 
             Case &HE5%
