@@ -510,6 +510,7 @@ fertig_read_ELSPro_Events:
                 'now update battery information
                 currentDevice = DeviceDBConnector.Find(EVT_CURRENT_DEVICE_TYPE, EVT_CURRENT_DEVICE_NUMBER)
                 If currentDevice IsNot Nothing Then
+                    If PROTECTOR_getBattery(bat1, bat2, bat3, batsen, 0) > 0 Then
                     Select Case bat1
                         Case 1
                             batLev_ = 5
@@ -528,6 +529,7 @@ fertig_read_ELSPro_Events:
                                 batLev_ = 4
                             End If
                     End Select
+                    End If
                     currentDevice.Info.BatteryLevel = batLev_
                     DeviceDBConnector.Save(currentDevice)
                 End If
@@ -1720,9 +1722,9 @@ nextlin:
                 dev_ = DeviceDBConnector.Find(lwa, HStr2Int(dev_type_str1))
 
                 ix_str = "TYP_" & dev_type_str
-                ' ik counts devices across all twenty lists, not within one list. Show_Evts and
+                ' The key holds list number * 10 + entry number within that list. Show_Evts and
                 ' Del_Evts decode it with \ 10 and Mod 10.
-                idx_str = "IDX_" & str0(ik, 3, False)
+                idx_str = "IDX_" & str0(retc * 10 + n, 3, False)
 
                 ' Each type node is added once, so the Find calls below return exactly one node.
                 If Not TvDevices.Nodes.ContainsKey(ix_str) Then
