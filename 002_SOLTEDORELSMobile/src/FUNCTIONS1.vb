@@ -329,6 +329,8 @@ Module FUNCTIONS1
 
             Case &H48
                 Return ENUMs.CommunicationProtocol.Mifare
+            Case &H24
+                Return ENUMs.CommunicationProtocol.Mifare
             Case &H25
                 Return ENUMs.CommunicationProtocol.Mifare
             Case &H26
@@ -950,7 +952,7 @@ ExitIt:
                     ELS_MOBILE.ActiveCardReader.SerialNumber = -1
                 End Try
             Else
-                ELS_MOBILE.ActiveCardReader = New CardReader
+                If ELS_MOBILE.ActiveCardReader Is Nothing Then ELS_MOBILE.ActiveCardReader = New CardReader
                 ELS_MOBILE.ActiveCardReader.Type = &H35
                 ELS_MOBILE.ActiveCardReader.SerialNumber = -1
             End If
