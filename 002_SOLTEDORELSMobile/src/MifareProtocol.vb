@@ -35,7 +35,7 @@ Public Class MifareProtocol
     '	Befehl: X (SoftReset)
     Public Shared Function SoftReset(ByVal deviceTyp As String, ByVal deviceSNr As String, ByVal deviceDesc As String, ByVal retinfo As String) As Boolean
         domcom5e.Set_DataAddr(&H0)
-        Send_SoltedorCom(deviceTyp, deviceSNr, deviceDesc, "X", -1, retinfo)
+        SoftReset = Send_SoltedorCom(deviceTyp, deviceSNr, deviceDesc, "X", ConstMifareBlockNr, retinfo)
     End Function
     Public Shared Function ReadDeviceDateTime(ByVal beforeSet As Boolean, ByVal deviceTyp As String, ByVal deviceSNr As String, ByVal deviceDesc As String, ByVal retinfo As String) As Boolean
         domcom5e.Set_DataAddr(&H0)
@@ -380,9 +380,9 @@ Public Class MifareProtocol
         ' The data address is 1 for the single byte sent.
         domcom5e.Set_DataAddr(&H1)
         If reset Then
-            domcom5e.Set_DataHexBuf("00")
-        Else
             domcom5e.Set_DataHexBuf("01")
+        Else
+            domcom5e.Set_DataHexBuf("00")
         End If
 
         retinfo = ""
@@ -606,7 +606,7 @@ NEXT_DO:
         End If
         ' A reply shorter than 4 chars yields no records.
         If retinfo.Length >= 4 Then
-            anz = CInt(Mid(retinfo, 1, 2))
+            anz = valHexStrB(Mid(retinfo, 1, 2))
         End If
         For cnt = 0 To anz - 1
             Dim st As New SpezialTransponder
@@ -633,6 +633,7 @@ NEXT_DO:
 
         ' Weekly and daily schedules are cleared with N4 and then S4 before anything is
         ' written. A failure in either returns False before any schedule is sent.
+        domcom5e.Set_DataAddr(&H0)
         If Send_SoltedorCom(deviceTyp, deviceSNr, deviceDesc, "N4", ConstMifareBlockNr, retinfo) = False Then
             Call DisplayDebug("Command: K4 (ClearWeeklyShedules) failed.!", True)
             OnebuttongoF.AppendText(vbNewLine & Translate("obgFailed") & " " & Translate("txtTimezone") & " " & -2 & vbNewLine)
@@ -640,6 +641,7 @@ NEXT_DO:
         End If
         ' A 20 ms pause separates the two clear commands.
         Call Sleep(20)
+        domcom5e.Set_DataAddr(&H0)
         If Send_SoltedorCom(deviceTyp, deviceSNr, deviceDesc, "S4", ConstMifareBlockNr, retinfo) = False Then
             Call DisplayDebug("Command: K4 (ClearDailyShedules) failed.!", True)
             OnebuttongoF.AppendText(vbNewLine & Translate("obgFailed") & " " & Translate("txtTimezone") & " " & -2 & vbNewLine)
@@ -649,7 +651,7 @@ NEXT_DO:
         '--- alle Zeitzonen übertragen
         '--- Wochenpläne
         Dim dailySchedule = New DatasetDailySchedule()
-        For i = 1 To 32
+        For i = 1 To 31
             Dim weeklyScheduleData As DatasetWeeklySchedule = Nothing
             Dim dailyScheduleMo As DatasetDailySchedule = New DatasetDailySchedule()
             Dim dailyScheduleDi As DatasetDailySchedule = New DatasetDailySchedule()
