@@ -231,6 +231,7 @@ Namespace Objects
                             Return Nothing 'stopp here
                         Else
                             ' Any other card type returns Nothing without writing extended data.
+                            DeviceDBConnector.Delete(output) 'Deletes the new device from database to free the ID
                             Return Nothing
                         End If
                     End If
@@ -293,15 +294,17 @@ Namespace Objects
                                     MsgBox1(Translation.Translate("No master card selected!"), MsgBoxStyle.Critical, "")
                                     ' Cleared so that no card from an earlier call stays selected.
                                     MasterCard.SelectedMasterCard = Nothing
+                                    frmMasterCardManagement.Unload()
                                     Return False
                                 End If
 
                                 MasterCard.SelectedMasterCard = frmMasterCardManagement.SelectedMasterCard
-                                ' Unload runs only after a successful selection.
+                                ' Unload runs on every path out of the dialog.
                                 frmMasterCardManagement.Unload()
                             Else
                                 MsgBox1(Translation.Translate("No master card selected!"), MsgBoxStyle.Critical, "")
                                 MasterCard.SelectedMasterCard = Nothing
+                                frmMasterCardManagement.Unload()
                                 Return False
                             End If
                         End If
@@ -327,6 +330,7 @@ Namespace Objects
                                 If frmMasterCardManagement.SelectedMasterCard Is Nothing Then
                                     MsgBox1(Translation.Translate("No master card selected!"), MsgBoxStyle.Critical, "")
                                     MasterCard.SelectedMasterCard = Nothing
+                                    frmMasterCardManagement.Unload()
                                     Return False
                                 End If
                                 MasterCard.SelectedMasterCard = frmMasterCardManagement.SelectedMasterCard
@@ -334,6 +338,7 @@ Namespace Objects
                             Else
                                 MsgBox1(Translation.Translate("No master card selected!"), MsgBoxStyle.Critical, "")
                                 MasterCard.SelectedMasterCard = Nothing
+                                frmMasterCardManagement.Unload()
                                 Return False
                             End If
                         End If
@@ -361,6 +366,7 @@ Namespace Objects
                                 If frmMasterCardManagement.SelectedMasterCard Is Nothing Then
                                     MsgBox1(Translation.Translate("No master card selected!"), MsgBoxStyle.Critical, "")
                                     MasterCard.SelectedMasterCard = Nothing
+                                    frmMasterCardManagement.Unload()
                                     Return False
                                 End If
 
@@ -369,6 +375,7 @@ Namespace Objects
                             Else
                                 MsgBox1(Translation.Translate("No master card selected!"), MsgBoxStyle.Critical, "")
                                 MasterCard.SelectedMasterCard = Nothing
+                                frmMasterCardManagement.Unload()
                                 Return False
                             End If
 
@@ -392,6 +399,7 @@ Namespace Objects
                                 If frmMasterCardManagement.SelectedMasterCard Is Nothing Then
                                     MsgBox1(Translation.Translate("No master card selected!"), MsgBoxStyle.Critical, "")
                                     MasterCard.SelectedMasterCard = Nothing
+                                    frmMasterCardManagement.Unload()
                                     Return False
                                 End If
                                 MasterCard.SelectedMasterCard = frmMasterCardManagement.SelectedMasterCard
@@ -399,6 +407,7 @@ Namespace Objects
                             Else
                                 MsgBox1(Translation.Translate("No master card selected!"), MsgBoxStyle.Critical, "")
                                 MasterCard.SelectedMasterCard = Nothing
+                                frmMasterCardManagement.Unload()
                                 Return False
                             End If
                         End If
