@@ -37,6 +37,22 @@ Public Class DatabaseTests
         Assert.Null(LockPlanDBConnector.Load(dev.ID, 0))
     End Sub
 
+    ' A MifarePRO (0x53) and an ACM 26 (38, its settings in the extended data) keep what was saved.
+    <Fact>
+    Public Sub Devices_KeepTheirSettings()
+        Dim pro As Device = Device.Create(&H53, &H5353, "Door", Nothing)
+        pro.Info.DeviceID = &H12345 : pro.Info.CouplingTime = 12 : pro.Info.SpecialFunction = 3
+        Assert.True(DeviceDBConnector.Save(pro))
+        Dim p As DeviceInfo = DeviceDBConnector.Find(&H53, &H5353).Info
+        Assert.Equal({&H12345, 12, 3}, {p.DeviceID, CInt(p.CouplingTime), CInt(p.SpecialFunction)})
+
+        Dim acm As Device = Device.Create(38, &H2626, "Door", Nothing)
+        acm.Info.CouplingTime = 12 : acm.Info.FreeDoorTZ = 4 : acm.Info.SpecialFunction = 1 : acm.Info.OverrideTZ0 = 3 : acm.Info.sFctTZ = 7
+        Assert.True(DeviceDBConnector.Save(acm))
+        Dim a As DeviceInfo = DeviceDBConnector.Find(38, &H2626).Info
+        Assert.Equal({12, 4, 1, 3, 7}, {CInt(a.CouplingTime), CInt(a.FreeDoorTZ), CInt(a.SpecialFunction), CInt(a.OverrideTZ0), CInt(a.sFctTZ)})
+    End Sub
+
     ' A new transponder has no validity stored (the defaults up to 2099); names (beyond ASCII), period
     ' and modes saved come back through Find; a deleted one is not found.
     <Fact>

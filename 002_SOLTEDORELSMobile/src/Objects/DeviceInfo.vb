@@ -196,7 +196,7 @@ Namespace Objects
                 ' This type has no OverrideTZ1 in the record. It is forced to 0 rather than kept
                 ' from an earlier call.
                 Me.OverrideTZ1 = 0
-                Me.sFctTZ = DLL_DECLARES.dllMID(value, 26)
+                Me.sFctTZ = DLL_DECLARES.dllMID(value, 25)
 
                 ' ReaderCount is derived here, not read from the record. A reader slot counts only
                 ' when its type is neither 0 nor 255. Example: types 0x10, 0 and 255 give
@@ -292,7 +292,7 @@ Namespace Objects
                 DLL_DECLARES.dllSetMID(value, 36, 0)
 
             ElseIf Me.DeviceType = &H40S Or Me.DeviceType = &H41S Or Me.DeviceType = &H47S Or Me.DeviceType = &H48S Or _
-                   Me.DeviceType = &H49 Or Me.DeviceType = &H21 Or Me.DeviceType = &H22 Or _
+                   Me.DeviceType = &H53S Or Me.DeviceType = &H49 Or Me.DeviceType = &H21 Or Me.DeviceType = &H22 Or _
                    Me.DeviceType = &H4B Or Me.DeviceType = &H4D Or Me.DeviceType = &H4F Or Me.DeviceType = &H28 Or Me.DeviceType = &H29 Then 'Actors + Sensors
 
                 ' Every position from 1 to 36 is written here, so no template character remains in
