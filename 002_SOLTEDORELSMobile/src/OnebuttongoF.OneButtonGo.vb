@@ -137,9 +137,11 @@ START_IR_PROG:
 
                     halt = Not GO_FOR_PROTECTOR_OR_GUARDIAN(False)
 
-                ' An unknown type returns False at once, before cleanup_Communication.
+                ' An unknown type closes the connection, stops the sound and returns False.
                 Case Else
                     'Was wurde denn gefunden
+                    Call cleanup_Communication()
+                    StopPlayingSound()
                     OneButtonGo = False
                     Exit Function
 
