@@ -204,7 +204,7 @@ Partial Public Class OnebuttongoF
 						' Area and device IDs are written low byte first and repeated in all
 						' four slots.
 						Dim Convenientdata As String = hex0LoHi(DBSysArea, 4)
-						Dim ConvenientKeydata As String = hex0LoHi(valI(Hex(CStr(DBSysDevice))), 4)
+						Dim ConvenientKeydata As String = hex0LoHi(DBSysDevice, 4)
 						data = data & Convenientdata & Convenientdata & Convenientdata & Convenientdata
 						data = data & ConvenientKeydata & ConvenientKeydata & ConvenientKeydata & ConvenientKeydata
 						data = data & "000001"
@@ -310,16 +310,16 @@ Partial Public Class OnebuttongoF
 							TIMESOK = MifareProtocol.ReadDeviceDateTime(True, DeviceTyp, DeviceSNr, DeviceDesc, RPL_Command)
 					End Select
 
-					' This overwrites the result of the date/time read, so only the time zone
-					' comparison decides TIMESOK, and with it whether the date and time get
+					' The result of the date/time read and the time zone comparison together
+					' decide TIMESOK, and with it whether the date and time get
 					' written.
 					Select Case FUNCTIONS1.GetProtocolForDeviceType(DeviceTyp)
 						Case CommunicationProtocol.None
 							Exit Function
 						Case CommunicationProtocol.ELS
-							TIMESOK = ELSProtocol.CompareDeviceTimeZone(DeviceTyp, DeviceSNr, DeviceDesc, RPL_Command)
+							TIMESOK = ELSProtocol.CompareDeviceTimeZone(DeviceTyp, DeviceSNr, DeviceDesc, RPL_Command) AndAlso TIMESOK
 						Case CommunicationProtocol.Mifare
-							TIMESOK = MifareProtocol.CompareDeviceTimeZone(DeviceTyp, DeviceSNr, DeviceDesc, RPL_Command)
+							TIMESOK = MifareProtocol.CompareDeviceTimeZone(DeviceTyp, DeviceSNr, DeviceDesc, RPL_Command) AndAlso TIMESOK
 					End Select
 
 					DoEvents()
@@ -578,13 +578,24 @@ Partial Public Class OnebuttongoF
 
 										If go Then
 
-											RPL_Command = MifareProtocol.Get_SFDivRead(DeviceTyp, DeviceSNr, DeviceDesc)
-											' Replaces the third byte (hex characters 4-5) with
-											' 56, the value written with the ID data above, and
-											' keeps the rest of the block as read. This runs for
-											' every protocol, not only Mifare.
-											RPL_Command = RPL_Command.Substring(0, 4) & "56" & RPL_Command.Substring(6)
-											MifareProtocol.Set_SFDivRead(DeviceTyp, DeviceSNr, DeviceDesc, RPL_Command)
+											If FUNCTIONS1.GetProtocolForDeviceType(DeviceTyp) = CommunicationProtocol.Mifare Then
+												RPL_Command = MifareProtocol.Get_SFDivRead(DeviceTyp, DeviceSNr, DeviceDesc)
+												If Len(RPL_Command) < 6 Then
+													DisplayDebug("Command: (GetSFDiv) failed.!", True)
+													AppendText(Translate("txtBadConnection") & vbNewLine)
+													Exit Function
+												End If
+												' Replaces the third byte (hex characters 4-5) with
+												' 56, the value written with the ID data above, and
+												' keeps the rest of the block as read. This runs for
+												' Mifare only.
+												RPL_Command = RPL_Command.Substring(0, 4) & "56" & RPL_Command.Substring(6)
+												If MifareProtocol.Set_SFDivRead(DeviceTyp, DeviceSNr, DeviceDesc, RPL_Command) = "" Then
+													DisplayDebug("Command: D6 (SetSFDiv) failed.!", True)
+													AppendText(Translate("txtBadConnection") & vbNewLine)
+													Exit Function
+												End If
+											End If
 
 											If PROGRAM_TRANSPONDERS Then
 
