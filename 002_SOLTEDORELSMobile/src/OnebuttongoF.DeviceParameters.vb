@@ -313,7 +313,7 @@ Partial Public Class OnebuttongoF
                 specialFunctionText = Translation.Translate("txt_4EyesPrinciple") & " : " & ConvertToELSTimeZone(deviceExtendedData.TimeZoneOfficeFeature)
             Case 2
                 sendinfo = sendinfo + "00" + timeZonePermanentlyCloseMifare_2nd + "00" + hex0(timeZoneOfficeFeature, 2) + "000001"
-                specialFunctionText = Translation.Translate("txt_AntiPassBack") & " : " & timeZoneOfficeFeature
+                specialFunctionText = Translation.Translate("txt_AntiPassBack") & " : " & ConvertToELSTimeZone(deviceExtendedData.TimeZoneOfficeFeature)
             Case 3
                 sendinfo = sendinfo + "00" + timeZonePermanentlyCloseMifare_2nd + "0000" + hex0(timeZoneOfficeFeature, 2) + "0001"
                 specialFunctionText = Translation.Translate("txt_OfficeFunction") + " 1 : " & ConvertToELSTimeZone(deviceExtendedData.TimeZoneOfficeFeature)
@@ -368,7 +368,7 @@ Partial Public Class OnebuttongoF
             Select Case (SpecialFunction)
                 Case 1
                     'auto_date_hdlr_16-21=TimeSecondTransponder [h]
-                    retinfo = retinfo.Substring(0, 16) & hex0(deviceExtendedData.TimeSecondTransponderShown, 2) & "00" & retinfo.Substring(4)
+                    retinfo = retinfo.Substring(0, 8) & hex0(deviceExtendedData.TimeSecondTransponderShown, 2) & "00" & retinfo.Substring(12)
                 Case 2
                     'AntiPassBackTime
                     Dim strTimeAntiPassBack As String = hex0(deviceExtendedData.AntiPassBackTime, 2)
