@@ -12,7 +12,13 @@ Module REGISTRY1
             If rkUsr Is Nothing Then
                 Return (False)
             End If
-            Dim rNewKey As Microsoft.Win32.RegistryKey = rkUsr.CreateSubKey(sNewSubKeyName)
+            Dim rNewKey As Microsoft.Win32.RegistryKey = Nothing
+            Try
+                rNewKey = rkUsr.CreateSubKey(sNewSubKeyName)
+            Catch
+                rkUsr.Close()
+                Throw
+            End Try
             If rNewKey Is Nothing Then
                 rkUsr.Close()
                 Return (False)
