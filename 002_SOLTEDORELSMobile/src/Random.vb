@@ -13,9 +13,9 @@ Public Module Random
         Dim myRand As String = ""
 
         While myRand.Length < Length
-            ' CInt rounds, so the position can reach Len(charset) + 1. There Mid returns "", and
+            ' Int truncates, so the position stays between 1 and Len(charset), and
             ' the While loop keeps going until the length is reached.
-            myRand &= Mid(charset, CInt(Rnd() * Len(charset) + 1), 1)
+            myRand &= Mid(charset, CInt(Int(Rnd() * Len(charset))) + 1, 1)
         End While
 
         Return myRand
