@@ -25,7 +25,8 @@ Module SHOW_PDF
         psi.UseShellExecute = True
         psi.CreateNoWindow = True
         Try
-            System.Diagnostics.Process.Start(psi)
+            Using proc As System.Diagnostics.Process = System.Diagnostics.Process.Start(psi)
+            End Using
         Catch ex As Exception
             retinfo = FileName + vbCrLf + ex.Message
             Return False
