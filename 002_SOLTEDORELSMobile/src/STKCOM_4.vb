@@ -151,7 +151,7 @@ Module STKCOM_4
 
                         ' nach autorisation Broadcast wieder holen falls Script mit Nocnce 1 arbeitet 
                         Try
-                            If (WaitForDeviceBroadcast4(DeviceTyp2, DeviceSNr, CPU_ID) = False) Then Exit Function
+                            If (WaitForDeviceBroadcast4(DeviceTyp2, DeviceSNr, CPU_ID, , myISCommand) = False) Then Exit Function
                         Catch ex As Exception
                             MsgBox1(ex.Message, MsgBoxStyle.Exclamation, "") : Exit Function
                         End Try
@@ -597,16 +597,19 @@ continue_with_Waiting_Commands:
             Exit Sub
         End If
         ' Only these first bytes are accepted. Three of them mark the packet as nonce-active, and
-        ' that flag is cleared again only by Wait_BroadcastPacket4.
+        ' the other three clear that flag.
         Select Case bRecvData1(0)
             Case &H57 'ProCmdManual
+                RF_PacketNonceActive = False
             Case &H58 'ProCmdAutoResponse
+                RF_PacketNonceActive = False
 
             Case &H7B 'ProCmdAutoNonce
                 RF_PacketNonceActive = True
             Case &H7C
                 RF_PacketNonceActive = True
             Case &HB8 'ProCmdManualNonce
+                RF_PacketNonceActive = False
             Case &HDC 'ProCmdAutoNonceSuppX
                 RF_PacketNonceActive = True
             Case Else
