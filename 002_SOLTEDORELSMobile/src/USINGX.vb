@@ -98,7 +98,7 @@ Module USINGX
         If p = 0 Then
             using2I = erg
         Else
-            For sp = p + 1 To Len(u)
+            For sp = p + 1 To Len(u) + 1
                 pe1 = InStr(sp, u, "#")
                 If pe1 <> sp Then Exit For
                 ul = ul + 1
@@ -107,7 +107,7 @@ Module USINGX
             If L1 > ul Then
                 ps = L1 - ul
                 ' The second field moves right by the spaces inserted for the first.
-                pe1 = pe1 + ps
+                If pe1 > 0 Then pe1 = pe1 + ps
                 ss = erg
                 erg = Mid(ss, 1, p - 1) & Space(ps) & Mid(ss, p)
                 ul = L1
@@ -151,7 +151,7 @@ Module USINGX
         If p = 0 Then
             using2S = erg
         Else
-            For sp = p + 1 To Len(u)
+            For sp = p + 1 To Len(u) + 1
                 pe1 = InStr(sp, u, "#")
                 If pe1 <> sp Then Exit For
                 ul = ul + 1
@@ -161,7 +161,7 @@ Module USINGX
                 ps = L1 - ul
                 ' With "Error: Registry.SetValue(#, #)" and p1 "Name", the field is one wide, so 3
                 ' spaces go in and the second '#' shifts 3 places right.
-                pe1 = pe1 + ps
+                If pe1 > 0 Then pe1 = pe1 + ps
                 ss = erg
                 erg = Mid(ss, 1, p - 1) & Space(ps) & Mid(ss, p)
                 ul = L1
