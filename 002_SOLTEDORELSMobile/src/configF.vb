@@ -72,6 +72,7 @@ Friend Class configF
             splashF.Hide()
             MousePointer = 0
             Unloading = True
+            FormShown = False
             Me.DialogResult = Windows.Forms.DialogResult.OK
         End If
 
