@@ -2457,12 +2457,12 @@ PROCE1:
             ' was empty.
             If CancelRequest = True Then
                 msgText = "Einlesen wurde abgebrochen." & vbCrLf
-                If NewMifareCardAuthorisations.Length = 0 Then
+                If AdrCnt = 0 Then
                     msgText = msgText & "Keine Berechtigungen bisher vorhanden."
-                ElseIf NewMifareCardAuthorisations.Length = 1 Then
+                ElseIf AdrCnt = 1 Then
                     msgText = msgText & "(1 Berechtigung wurde bisher eingelesen.)"
                 Else
-                    msgText = msgText & USINGX.using1I("(# Berechtigungen wurden bisher eingelesen.)", NewMifareCardAuthorisations.Length)
+                    msgText = msgText & USINGX.using1I("(# Berechtigungen wurden bisher eingelesen.)", AdrCnt)
                 End If
                 Call MsgBox1(msgText, MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "")
                 DoEvents()
