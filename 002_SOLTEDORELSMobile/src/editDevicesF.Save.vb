@@ -92,8 +92,8 @@ Partial Friend Class editDevicesF
                             End If
                         End If
                     End If
-                    ' This count comes from non-empty fields, not from readers that pass the
-                    ' duplicate check below.
+                    ' This count comes from non-empty fields and is lowered below when the
+                    ' duplicate check rejects a reader.
                     dev.Info.ReaderCount = CByte(tmpRdrCount)
                     Dim rdrType As Byte
                     ' Each reader type is the device type minus one, for example &H32 gives &H31.
@@ -118,12 +118,14 @@ Partial Friend Class editDevicesF
                             ' this reader and any later one.
                             If Microsoft.VisualBasic.Right("00000000" & TXT_Rd2.Text, 8) = Microsoft.VisualBasic.Right("00000000" & TXT_Rd1.Text, 8) Then
                                 MsgBox1(Translate("txtExtReaderBad"), MsgBoxStyle.Exclamation, "[!]")
+                                dev.Info.ReaderCount = 1 : dev.Info.Reader2DeviceType = &HFF : dev.Info.Reader3DeviceType = &HFF
                             Else
                                 dev.Info.Reader2DeviceType = rdrType
                                 dev.Info.Reader2SerialNumber = Convert.ToInt32(TXT_Rd2.Text, 16)
                                 If Len(TXT_Rd3.Text) > 0 Then
                                     If Microsoft.VisualBasic.Right("00000000" & TXT_Rd3.Text, 8) = Microsoft.VisualBasic.Right("00000000" & TXT_Rd2.Text, 8) Or Microsoft.VisualBasic.Right("00000000" & TXT_Rd3.Text, 8) = Microsoft.VisualBasic.Right("00000000" & TXT_Rd1.Text, 8) Then
                                         MsgBox1(Translate("txtExtReaderBad"), MsgBoxStyle.Exclamation, "[!]")
+                                        dev.Info.ReaderCount = 2 : dev.Info.Reader3DeviceType = &HFF
                                     Else
                                         dev.Info.Reader3DeviceType = rdrType
                                         dev.Info.Reader3SerialNumber = Convert.ToInt32(TXT_Rd3.Text, 16)

@@ -155,6 +155,18 @@ Public Class EditDevicesTests
 
             f.set_devID2edit(dev.ID)
             Assert.Equal("000001A2", f.TXT_Rd1.Text)
+
+            ' A second reader equal to the first is refused: only reader 1 counts, and the reader 2
+            ' stored before does not come back.
+            f.TXT_Rd2.Text = "2b3"
+            Handler(f, "BUT_Save_Click")
+            Assert.Equal(2, CInt(DeviceDBConnector.Load(dev.ID).Info.ReaderCount))
+            f.TXT_Rd2.Text = "1a2"
+            OnDialog("MessageBoxForm", Sub(d) d.Controls.OfType(Of Button)().First().PerformClick())
+            Handler(f, "BUT_Save_Click")
+            Assert.Equal(1, CInt(DeviceDBConnector.Load(dev.ID).Info.ReaderCount))
+            f.set_devID2edit(dev.ID)
+            Assert.Equal("", f.TXT_Rd2.Text)
         Finally
             f.Dispose()
         End Try
