@@ -100,7 +100,7 @@ Partial Friend Class editDevicesF
                 ' 1, 6 and 11, and each is followed by four serial characters. A marker of 255
                 ' ends the list.
                 If Dev_one.DeviceType = 54 Then
-                    If Asc(Mid(Dev_one.Info.ToString(), 1, 1)) <> 255 Then
+                    If AscW(Mid(Dev_one.Info.ToString(), 1, 1)) <> 255 Then
                         ' Each character code becomes two hex digits, padded on the left. For
                         ' example, codes 0, 10, 171 and 255 give "000AABFF". A code above 255
                         ' would keep only its last two hex digits.
