@@ -114,7 +114,9 @@ Friend Class editTimezonesF
         ' schedule text is shorter.
         Dim tz As String = newTZstring & New String(dllChr(255), 84)
         Dim fsC As New frm_SaveChanges
-        If fsC.ShowDialog = System.Windows.Forms.DialogResult.Yes Then
+        Dim answer As System.Windows.Forms.DialogResult = fsC.ShowDialog
+        fsC.Dispose()
+        If answer = System.Windows.Forms.DialogResult.Yes Then
             savedinthissession = True
             For i = 0 To 72 Step 12
                 Select Case i
@@ -283,6 +285,7 @@ Friend Class editTimezonesF
     Private Sub editTimezonesF_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         If FormShown = True Then
             btnBack_Click(BUT_back, New System.EventArgs())
+            If FormShown = True Then e.Cancel = True
         End If
     End Sub
 
@@ -306,6 +309,7 @@ Friend Class editTimezonesF
         TZchangeactive = True
         If ask_save() = False Then
             newTZsaved = False
+            TXT_TzNr.Text = CStr(TZnum)
             TZchangeactive = False
             Exit Sub
         End If
