@@ -39,6 +39,7 @@ Friend Class editholidaysF
         ' Dates outside 2000–2099 are not saved.
         If Me.DateTimePicker1.Value.Year > 2099 Or Me.DateTimePicker1.Value.Year < 2000 Then
             FUNCTIONS1.MsgBox1(Translation.Translate("txtBadInput"), MsgBoxStyle.Critical, "[!]")
+            Exit Sub
         Else
             HolidayDBConnector.Save(tholiday)
         End If
