@@ -106,6 +106,7 @@ Partial Friend Class editDevicesF
             Else
                 dataSaved = True
             End If
+            dialog.Dispose()
         End If
         SaveFormSettings(Me)
         FormShown = False

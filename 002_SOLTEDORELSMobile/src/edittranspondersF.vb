@@ -116,11 +116,12 @@ Friend Class edittranspondersF
     Private Sub BUT_Back_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnBack.Click
         ' Answers other than Yes discard the changes.
         If Not dataSaved2 Then
-            Dim dialog As New frm_SaveChanges
-            Select Case dialog.ShowDialog
-                Case Windows.Forms.DialogResult.Yes
-                    BUT_Save_Click(BUT_Save, New System.EventArgs)
-            End Select
+            Using dialog As New frm_SaveChanges
+                Select Case dialog.ShowDialog
+                    Case Windows.Forms.DialogResult.Yes
+                        BUT_Save_Click(BUT_Save, New System.EventArgs)
+                End Select
+            End Using
         End If
         SaveFormSettings(Me)
         FormShown = False
@@ -374,8 +375,8 @@ Friend Class edittranspondersF
     Dim saving As Boolean = False
     Dim savedinthissession As Boolean = False
     Private Sub BUT_Save_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BUT_Save.Click
-        ' A second call while a save is running returns at once; saving is cleared only at the
-        ' very end, after DB_Save.
+        ' A second call while a save is running returns at once; saving is cleared at the very
+        ' end, after DB_Save, or when an inverted validity period stops the save.
         If saving = True Then Exit Sub
         saving = True
         savedinthissession = True
@@ -473,6 +474,11 @@ Friend Class edittranspondersF
 
         If dtFrom.Ticks > dtTo.Ticks Then
             MsgBox1(Translate("txtBadInput") & vbNewLine & Microsoft.VisualBasic.Right("00" & vdt_DD, 2) & "." & Microsoft.VisualBasic.Right("00" & vdt_MM, 2) & ".20" & Microsoft.VisualBasic.Right("00" & vdt_YY, 2) & " < " & Microsoft.VisualBasic.Right("00" & vdf_DD, 2) & "." & Microsoft.VisualBasic.Right("00" & vdf_MM, 2) & ".20" & Microsoft.VisualBasic.Right("00" & vdf_YY, 2) & " !", MsgBoxStyle.Critical, "[!]")
+            MousePointer = 0
+            dataSaved2 = False
+            BUT_Save.Enabled = True
+            saving = False
+            Exit Sub
         End If
 
 

@@ -55,8 +55,8 @@ Public Class TransponderEventJobsTests
 
     ' the transponders are listed as type.UID with their names; Details shows
     ' type and validity; Edit (double-click) changes name, validity (minutes rounded, with the
-    ' program's note) and the locks it opens, kept through Save in Back's question; Delete with Yes
-    ' removes the transponder.
+    ' program's note) and the locks it opens, kept through Save in Back's question, but not a validity
+    ' that ends before it starts; Delete with Yes removes the transponder.
     <Fact>
     Public Sub TranspondersAreListedShownEditedAndDeleted()
         Dim dev As Device = Nothing, pan As Transponder = Nothing
@@ -109,6 +109,21 @@ Public Class TransponderEventJobsTests
             Assert.Equal(New Date(2025, 3, 1, 8, 15, 0), stored.ValidFrom)
             Assert.Equal(New Date(2026, 2, 28, 17, 0, 0), stored.ValidTo)
             Assert.Equal(32, CInt(LockPlanDBConnector.Load(dev.ID, pan.ID).TimeZone))
+
+            ' A validity that ends before it starts is refused with the program's message and not stored.
+            Dim refused As New List(Of String)
+            OnDialog("edittranspondersF", Sub(e As Object)
+                                              CType(Member(e, "DTP_from"), DateTimePicker).Value = New Date(2026, 3, 1, 8, 0, 0)
+                                              CType(Member(e, "DTP_to"), DateTimePicker).Value = New Date(2025, 3, 1, 8, 0, 0)
+                                              OnDialog("frm_SaveChanges", Sub(q) DirectCast(q.Controls.Find("BUT_Yes", True)(0), Button).PerformClick())
+                                              OnMessage(refused)
+                                              Handler(e, "BUT_Back_Click", EventArgs.Empty)
+                                          End Sub)
+            Handler(f, "lvTransponders_DoubleClick", EventArgs.Empty)
+            Assert.Null(failure)
+            Assert.StartsWith(Translation.Translate("txtBadInput"), refused.Single())
+            stored = TransponderDBConnector.Find(TransponderType.HITAG1, &H1234ABCD)
+            Assert.Equal(New Date(2025, 3, 1, 8, 15, 0), stored.ValidFrom)
 
             lv.Items(0).Selected = False
             lv.Items(1).Selected = True
