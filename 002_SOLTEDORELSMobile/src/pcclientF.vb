@@ -96,6 +96,7 @@ Friend Class pcclientF
                     ScreenMousePointer = vbDefault
                     Call MsgBox1(Translation.Translate("txtIrPortNotOpen"), MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "")
                     btnBack_Click(btnBack, New System.EventArgs())
+                    Exit Sub
                 End If
             End If
 
