@@ -8,6 +8,7 @@ Friend Class statusF
         txtStatusMessages.Text = txtStatusMessages.Text & statusMsg & vbNewLine
         ' Putting the caret at the end scrolls the box to the newest message.
         txtStatusMessages.SelectionStart = Len(txtStatusMessages.Text)
+        txtStatusMessages.ScrollToCaret()
     End Sub
 
     Public Sub PowerOff()
@@ -48,9 +49,11 @@ Friend Class statusF
     End Sub
 
     Private Sub statusF_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
-        ' Cancel the close so the form stays alive for later PowerOn calls; closing counts as a
+        ' Cancel a user close so the form stays alive for later PowerOn calls; closing counts as a
         ' stop request.
-        e.Cancel = True
+        If e.CloseReason = System.Windows.Forms.CloseReason.UserClosing Then
+            e.Cancel = True
+        End If
         btnBack_Click(Me, New EventArgs())
     End Sub
 
