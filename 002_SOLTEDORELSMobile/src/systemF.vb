@@ -676,12 +676,14 @@ Friend Class systemF
                                                 If mid_f.ShowDialog() <> Windows.Forms.DialogResult.OK Then
                                                     MsgBox1(Translation.Translate("No master card selected!"), MsgBoxStyle.Critical, "")
                                                     MasterCard.SelectedMasterCard = Nothing
+                                                    mid_f.Unload()
                                                     GoTo LOOP_End
                                                 End If
 
                                                 If mid_f.SelectedMasterCard Is Nothing Then
                                                     MsgBox1(Translation.Translate("No master card selected!"), MsgBoxStyle.Critical, "")
                                                     MasterCard.SelectedMasterCard = Nothing
+                                                    mid_f.Unload()
                                                     GoTo LOOP_End
                                                 End If
 
@@ -724,14 +726,8 @@ Friend Class systemF
                                             MsgBox1(Txt, MsgBoxStyle.OkOnly + MsgBoxStyle.Exclamation)
 
                                         Else
-                                            ' The stored device record is removed in both
-                                            ' outcomes. Only the message differs.
-                                            Dim desDevice As Device = DeviceDBConnector.Find(CType("&H" & DeviceType, Byte), HStr2Int(DeviceNumber))
-                                            If desDevice IsNot Nothing Then
-                                                DeviceDBConnector.Delete(desDevice)
-                                                ELS_MOBILE.ReloadToDoList = True
-                                            End If
-
+                                            ' The stored device record is kept, because the
+                                            ' device is still authenticated.
                                             Txt = Translation.Translate("Authentisierung konnte nicht zurückgesetzt werden.") & vbCrLf
                                             Txt &= Translation.Translate("(Richtige Masterkarte ausgewählt?)") & vbCrLf
                                             MsgBox1(Txt, MsgBoxStyle.OkOnly + MsgBoxStyle.Critical)
@@ -1071,7 +1067,7 @@ LOOP_End:
             ButtonDatabase_1.Enabled = True
             ButtonDatabase_2.Enabled = True
             ButtonDatabase_3.Enabled = True
-        ElseIf PDA_PCAUTHDONE() >= 0 AndAlso MasterCard5 <> "00FFFFFF" Then
+        ElseIf PDA_PCAUTHDONE() > 0 AndAlso MasterCard5 <> "00FFFFFF" Then
             LabelMasterCardHRNumber.Text = Translation.Translate("LabelMasterCardHRNumber") & ": " & Translation.Translate("LabeelNoMasterCardAtDB")
             LabelMasterCardSystemNumber.Text = Translation.Translate("LabelMasterCardSystemNumber") & ": " & MasterCard5 & String.Format(" ({0})", Translation.Translate("ELS Software"))
 
@@ -1158,10 +1154,13 @@ LOOP_End:
 
             'Masterkarte neu beschreiben
             Dim LoopOK As Boolean = False
-            ' Answering No only repeats the prompt, so the loop ends only after a successful
-            ' write. The database gets the new keys only after the card holds them.
+            ' Answering No ends the action without saving, so the loop ends only after a
+            ' successful write or a No. The database gets the new keys only after the card holds them.
             Do While LoopOK = False
-                If MsgBox1(Translation.Translate("txtMIDPleasePutMIDOnCradReader"), MsgBoxStyle.YesNo, "") = MsgBoxResult.No Then Continue Do
+                If MsgBox1(Translation.Translate("txtMIDPleasePutMIDOnCradReader"), MsgBoxStyle.YesNo, "") = MsgBoxResult.No Then
+                    MousePointer = 0
+                    Exit Sub
+                End If
                 If WriteMasterCard(MC) = True Then
                     LoopOK = True
                 End If
