@@ -250,8 +250,9 @@ Public Function checkPassword() As Boolean
     If DB_CheckPassword(New String(dllChr(0), 8)) > 0 Then Return True
     Dim pwF As New frm_Password
     ' Only Cancel returns False; any other dialog result goes on to check the typed password.
-    If pwF.ShowDialog() = Windows.Forms.DialogResult.Cancel Then Return False
+    If pwF.ShowDialog() = Windows.Forms.DialogResult.Cancel Then pwF.Dispose() : Return False
     Dim pw = pwF.getPassword & New String(dllChr(0), 8)
+    pwF.Dispose()
     ' A result above 0 means the password was accepted. PasswordOK is not set here, so the next
     ' call checks again.
     Return (DB_CheckPassword(pw) > 0)

@@ -136,9 +136,10 @@ Friend Class userF
 		FRM_PW1.SetTitle(AppTitle)
         FRM_PW1.SetMessage(Translate("txtEnterNewPW1-1") & vbLf & Translate("txtEnterNewPW1-2"))
 
-        If FRM_PW1.ShowDialog() = Windows.Forms.DialogResult.Cancel Then Return
+        If FRM_PW1.ShowDialog() = Windows.Forms.DialogResult.Cancel Then FRM_PW1.Dispose() : Return
 		
 		testpw = FRM_PW1.getPassword
+		FRM_PW1.Dispose()
 		If testpw = "" Then ' Passwort löschen
 			
             MsgBox1(Translate("txtPWdeleted"), MsgBoxStyle.OkOnly, AppTitle)
@@ -154,10 +155,11 @@ Friend Class userF
 			FRM_PW1.SetTitle(AppTitle)
             FRM_PW1.SetMessage(Translate("txtEnterNewPW2-1") & vbLf & Translate("txtEnterNewPW2-2"))
 			
-            If FRM_PW1.ShowDialog() = Windows.Forms.DialogResult.Cancel Then Return
+            If FRM_PW1.ShowDialog() = Windows.Forms.DialogResult.Cancel Then FRM_PW1.Dispose() : Return
 
 			
 			testpw1 = FRM_PW1.getPassword
+			FRM_PW1.Dispose()
 			
 			' A mismatch removes the password entirely instead of keeping the previous one.
 			If Not testpw = testpw1 Then ' Prüfen ob das Passwort richtig wiederholt wurde
