@@ -1551,8 +1551,8 @@ nextlin:
         ' Type-level nodes have no parent and get no action. Only device nodes below them can be
         ' shown or deleted.
         If TvDevices Is Nothing OrElse TvDevices.SelectedNode Is Nothing OrElse TvDevices.SelectedNode.Parent Is Nothing Then Return
-        ' The child node key is "IDX_" plus the running counter ik from LoadEventFiles, so the
-        ' text from position 5 is that counter. Example: "IDX_023" gives 23.
+        ' The child node key is "IDX_" plus list number * 10 + entry number from LoadEventFiles, so
+        ' the text from position 5 is that number. Example: "IDX_023" gives 23.
         Dim dummy As Integer = valI(Mid(TvDevices.SelectedNode.Name, 5))
         Select Case intMenuResult
             Case 1
@@ -1621,9 +1621,6 @@ nextlin:
         Dim dev_type_str, dev_type_str1, tx As String
         Dim lwa As Byte
         Dim xoffs As Integer
-        Dim ik As Integer
-
-        ik = 0
 
 
         Me.MousePointer = 11
@@ -1739,8 +1736,6 @@ nextlin:
                 ' The Tag has the same "TT.NNNNNNNN" form as dev_num_lpt below: a 2-digit type
                 ' plus four 2-digit serial bytes. The reselection after a reload matches on it.
                 TvDevices.Nodes(ix_str).Nodes(idx_str).Tag = (dev_type_str & "." & dev_type_str1)
-
-                ik += 1
             Next
         Next retc
         Dim lbCD As Byte = 0
