@@ -281,8 +281,8 @@ Public Module EventCodesMifare
                     eventTypeExt = Translation.TranslateEventMessageMifare("Watchdog ausgelöst")
                 End If
 
-                ' Only the exact codes listed get a description. Other codes below 10 keep the
-                ' watchdog text, and the rest, from 10 upward, end with an empty eventTypeExt.
+                ' Only the exact codes listed get a description. Other codes below 0x10 keep the
+                ' watchdog text, and the rest, from 0x10 upward, end with an empty eventTypeExt.
                 Select Case code
                     'code:  0x00-0x0F -> watchdog casedetection
                     'code:  0x10-0x1F -> battery (residual power management)
