@@ -406,6 +406,12 @@ continue_with_Waiting_Commands:
         Else
             bytes = ELS_CONSTS_FCTS.CHANNEL2(0)
         End If
+        ' The channels without a table of their own take the frequency bytes FREQ1 and FREQ0
+        ' (registers &HE and &HF) from CHANNEL2. Channels 0 to 2 keep those of their table.
+        If i > 2 Then
+            RegistersCC1101(&HE) = valHexStrB(Mid$(bytes, 1, 2))
+            RegistersCC1101(&HF) = valHexStrB(Mid$(bytes, 3, 2))
+        End If
 
         Dim dwTimeoutInMs As UInteger
         dwTimeoutInMs = 2147483647
