@@ -637,12 +637,6 @@ Partial Public Class OnebuttongoF
         '*************** WRITE TRANSPONDERS ********************
         If ELS_MOBILE.PROGRAM_TRANSPONDERS = True Then
 
-            ' Authorisations are flushed and then all deleted from the device before the list is
-            ' rebuilt. Any abort after this point, including the limit checks below, leaves the
-            ' device without authorisations.
-            DLL_DECLARES.ELS_P_PDAflushAuthorisations()
-            DLL_DECLARES.ELS_P_PDAdelAllAuthorisations()
-
             qq = 0
             AppendText(Translation.Translate("obgTrdSearch") + vbCrLf)
             k = 0
@@ -695,6 +689,11 @@ Partial Public Class OnebuttongoF
                 End If
             End If
 
+            ' Authorisations are flushed and then all deleted from the device before the list is
+            ' rebuilt, once the limits above have passed. An abort after this point leaves the
+            ' device without authorisations.
+            DLL_DECLARES.ELS_P_PDAflushAuthorisations()
+            DLL_DECLARES.ELS_P_PDAdelAllAuthorisations()
 
             Me.StatusBar(1)
 

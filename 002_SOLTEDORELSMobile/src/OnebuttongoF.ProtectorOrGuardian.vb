@@ -498,13 +498,6 @@ Partial Public Class OnebuttongoF
 
             If PROGRAM_TRANSPONDERS = True Then
 
-                ' Pending authorisations are flushed and all are deleted before any are added, so
-                ' the unit ends up holding only the list built below.
-                PROTECTOR_flushAuthorisations()
-                If PROTECTOR_delAllAuthorisations() <> 1 Then
-                    AppendText(Translate("txtBadConnection") & vbNewLine)
-                    GoTo FILEERROR
-                End If
                 Dim ECNT As Integer
                 ECNT = 0
 
@@ -558,6 +551,14 @@ Partial Public Class OnebuttongoF
                 If DBCandidate > 3000 Then
                     AppendText(Translate("obgTooManyTransponders3000") & " " & DBCandidate)
                     PDA_log("OBG: too many transponders (" & DBCandidate & ") for this device! [0057]")
+                    GoTo FILEERROR
+                End If
+
+                ' Pending authorisations are flushed and all are deleted before any are added, once
+                ' the limits above have passed, so the unit ends up holding only the list built below.
+                PROTECTOR_flushAuthorisations()
+                If PROTECTOR_delAllAuthorisations() <> 1 Then
+                    AppendText(Translate("txtBadConnection") & vbNewLine)
                     GoTo FILEERROR
                 End If
 

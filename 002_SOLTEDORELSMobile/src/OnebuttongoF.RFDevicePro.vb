@@ -599,24 +599,8 @@ Partial Public Class OnebuttongoF
 
 											If PROGRAM_TRANSPONDERS Then
 
-												' Existing authorisations on the device are deleted
-												' before the new list is built, so a failure after
-												' this leaves the device without authorisations.
 												StatusBar(0.0)
 												Pause(100)
-
-												Select Case FUNCTIONS1.GetProtocolForDeviceType(DeviceTyp)
-													Case CommunicationProtocol.None
-														Exit Function
-													Case CommunicationProtocol.ELS
-														If Not ELSProtocol.ProgrammDeleteAuthorizations(DeviceTyp, DeviceSNr, DeviceDesc, RPL_Command) Then
-															Exit Function
-														End If
-													Case CommunicationProtocol.Mifare
-														If Not MifareProtocol.ProgrammDeleteAuthorizations(DeviceTyp, DeviceSNr, DeviceDesc, RPL_Command) Then
-															Exit Function
-														End If
-												End Select
 
 												AppendText(Translate("obgTrdSearch") & vbNewLine)
 												Dim trsCount As Integer = 0
@@ -667,6 +651,22 @@ Partial Public Class OnebuttongoF
 													DLL_DECLARES.PDA_log(pdaLog)
 													Exit Function
 												End If
+												' Existing authorisations on the device are deleted
+												' once the limits above have passed, before the new
+												' list is built, so a failure after this leaves the
+												' device without authorisations.
+												Select Case FUNCTIONS1.GetProtocolForDeviceType(DeviceTyp)
+													Case CommunicationProtocol.None
+														Exit Function
+													Case CommunicationProtocol.ELS
+														If Not ELSProtocol.ProgrammDeleteAuthorizations(DeviceTyp, DeviceSNr, DeviceDesc, RPL_Command) Then
+															Exit Function
+														End If
+													Case CommunicationProtocol.Mifare
+														If Not MifareProtocol.ProgrammDeleteAuthorizations(DeviceTyp, DeviceSNr, DeviceDesc, RPL_Command) Then
+															Exit Function
+														End If
+												End Select
 												StatusBar(1.0)
 												Pause(100)
 												StatusBar(0.0)
