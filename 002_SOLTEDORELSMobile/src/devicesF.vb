@@ -2152,14 +2152,16 @@ PROCE1:
 
         End If
 
-        ' For Mifare, DevicePara is replaced by the extended reader list. For ELS, it still holds
-        ' the parameter string read above when the reader fields are parsed.
+        ' For Mifare, DevicePara is replaced by the extended reader list. ELS has no such list, so
+        ' it is emptied and no reader is taken from the parameter string read above.
         If GetProtocolForDeviceType(DeviceTyp) = CommunicationProtocol.Mifare Then
             DevicePara = MifareProtocol.GET_ExtReader(DeviceTyp, DeviceSNr, DeviceDesc)
             If DevicePara = "" Then
                 DisplayDebug("Command: XA (GetExtReader) failed.!", True)
                 GoTo EXIT_PROC
             End If
+        Else
+            DevicePara = ""
         End If
 
 
