@@ -174,12 +174,12 @@ Friend Class transpondersF
                     End If
                     Pause(100)
                 Loop
-
-                ' Runs after the loop whether a transponder was added or the read timed out. It
-                ' does not run on the no-reader or no-transponder branches above.
-                soltedorComDll_setPROGINFRARED(1)
-                cleanup_Communication()
             End If
+
+            ' Runs on every branch, so the port the reader check opened is reset and closed also
+            ' when no reader or no transponder was found.
+            soltedorComDll_setPROGINFRARED(1)
+            cleanup_Communication()
 
         End With
 
